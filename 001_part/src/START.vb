@@ -269,13 +269,13 @@ L0:
             ' zhangtaoquanxian against 账套管理员权限设定. A row with both needs both. A row with neither
             ' stays hidden unless marked 所有用户可见.
             If aTb1.Rows(i)("quanxian").ToString <> "" And aTb1.Rows(i)("zhangtaoquanxian").ToString = "" Then
-                If bybh.get_qx权限单个(aTb1.Rows(i)("quanxian").ToString, gllei.gShezhi公设置.G_ZhuTi) = True Then bh = True
+                If bybh.qx权限单个(aTb1.Rows(i)("quanxian").ToString, gllei.gShezhi公设置.G_ZhuTi) = True Then bh = True
             ElseIf aTb1.Rows(i)("zhangtaoquanxian").ToString <> "" And aTb1.Rows(i)("quanxian").ToString = "" Then
-                If bybh.get_qx权限单个(aTb1.Rows(i)("zhangtaoquanxian").ToString, "账套管理员权限设定") = True Then bh = True
+                If bybh.qx权限单个(aTb1.Rows(i)("zhangtaoquanxian").ToString, "账套管理员权限设定") = True Then bh = True
             ElseIf aTb1.Rows(i)("quanxian").ToString <> "" And aTb1.Rows(i)("zhangtaoquanxian").ToString <> "" Then
 
 
-                If bybh.get_qx权限单个(aTb1.Rows(i)("zhangtaoquanxian").ToString, "账套管理员权限设定") = True And bybh.get_qx权限单个(aTb1.Rows(i)("quanxian").ToString, gllei.gShezhi公设置.G_ZhuTi) = True Then bh = True
+                If bybh.qx权限单个(aTb1.Rows(i)("zhangtaoquanxian").ToString, "账套管理员权限设定") = True And bybh.qx权限单个(aTb1.Rows(i)("quanxian").ToString, gllei.gShezhi公设置.G_ZhuTi) = True Then bh = True
 
             End If
             If aTb1.Rows(i)("zhangtaoquanxian").ToString = "所有用户可见" Then bh = True
@@ -309,11 +309,11 @@ L0:
         For i = 0 To aTb1.Rows.Count - 1
             Dim bh As Boolean = False
             If aTb1.Rows(i)("quanxian").ToString <> "" And aTb1.Rows(i)("zhangtaoquanxian").ToString = "" Then
-                If byhlei.get_qx权限单个(aTb1.Rows(i)("quanxian").ToString, gllei.gShezhi公设置.G_ZhuTi) = True Then bh = True
+                If byhlei.qx权限单个(aTb1.Rows(i)("quanxian").ToString, gllei.gShezhi公设置.G_ZhuTi) = True Then bh = True
             ElseIf aTb1.Rows(i)("zhangtaoquanxian").ToString <> "" And aTb1.Rows(i)("quanxian").ToString = "" Then
-                If byhlei.get_qx权限单个(aTb1.Rows(i)("zhangtaoquanxian").ToString, "账套管理员权限设定") = True Then bh = True
+                If byhlei.qx权限单个(aTb1.Rows(i)("zhangtaoquanxian").ToString, "账套管理员权限设定") = True Then bh = True
             ElseIf aTb1.Rows(i)("quanxian").ToString <> "" And aTb1.Rows(i)("zhangtaoquanxian").ToString <> "" Then
-                If byhlei.get_qx权限单个(aTb1.Rows(i)("zhangtaoquanxian").ToString, "账套管理员权限设定") = True And byhlei.get_qx权限单个(aTb1.Rows(i)("quanxian").ToString, gllei.gShezhi公设置.G_ZhuTi) = True Then bh = True
+                If byhlei.qx权限单个(aTb1.Rows(i)("zhangtaoquanxian").ToString, "账套管理员权限设定") = True And byhlei.qx权限单个(aTb1.Rows(i)("quanxian").ToString, gllei.gShezhi公设置.G_ZhuTi) = True Then bh = True
             Else : bh = False
             End If
             If aTb1.Rows(i)("zhangtaoquanxian").ToString = "所有用户可见" Then bh = True
@@ -357,11 +357,11 @@ L0:
         Dim aj As New TextSet.XMLfast类似(setstr, "|<|>|#|;", "|#>>")
         Dim fm As FontFamily
         If aj.GText <> "" Then
-            T.ForeColor = Color.FromArgb(Int(aj.get_SetOrGet属性("字体设置", "颜色", True)))
-            fm = New FontFamily(aj.get_SetOrGet属性("字体设置", "字体", True))
-            T.Font = New System.Drawing.Font(fm, CSng(aj.get_SetOrGet属性("字体设置", "字号", True)), CType(CInt(aj.get_SetOrGet属性("字体设置", "字形", True)), System.Drawing.FontStyle), System.Drawing.GraphicsUnit.Point)
+            T.ForeColor = Color.FromArgb(Int(aj.SetOrGet属性("字体设置", "颜色", True)))
+            fm = New FontFamily(aj.SetOrGet属性("字体设置", "字体", True))
+            T.Font = New System.Drawing.Font(fm, CSng(aj.SetOrGet属性("字体设置", "字号", True)), CType(CInt(aj.SetOrGet属性("字体设置", "字形", True)), System.Drawing.FontStyle), System.Drawing.GraphicsUnit.Point)
             Try
-                T.BackColor = Color.FromArgb(Int(aj.get_SetOrGet属性("颜色设置", "背景", True)))
+                T.BackColor = Color.FromArgb(Int(aj.SetOrGet属性("颜色设置", "背景", True)))
             Catch ex As Exception
 
             End Try
@@ -409,7 +409,7 @@ L0:
             gllei.gShezhi公设置.G_ZhuTiAllName = gllei.ts.QuKongHou空后(xzfrm.G_ztName, True)
             gllei.SetG_Shezhi赋值设置()
             ' Both trees depend on the entity, so they are rebuilt after the change is saved.
-            byhlei.set_HSZTbid(gllei.gShezhi公设置.G_yonghu, gllei.gShezhi公设置.G_ZhuTi)
+            byhlei.HSZTbid(gllei.gShezhi公设置.G_yonghu) = gllei.gShezhi公设置.G_ZhuTi
             W写命令树()
             '写业务命令树
             W写业务命令树()

@@ -317,14 +317,14 @@ Public Class zhuanghuan
         If AlltxtR = "" Then Exit Function
         Bxml.GText = AlltxtR
 
-        Dim set属性名 As String = Bxml.get_Intsforid所有属性名("top_shujuleixing")
+        Dim set属性名 As String = Bxml.Intsforid所有属性名("top_shujuleixing")
         Dim 列数 As Integer = bTs.ZuShu(set属性名)
 
         Dim B As New System.Data.DataTable
         Dim i, a, c As Integer
 
         For i = 1 To 列数
-            B.Columns.Add(bTs.QuShu(set属性名, i), System.Type.GetType(Bxml.get_SetOrGet属性("top_shujuleixing", bTs.QuShu(set属性名, i), True)))
+            B.Columns.Add(bTs.QuShu(set属性名, i), System.Type.GetType(Bxml.SetOrGet属性("top_shujuleixing", bTs.QuShu(set属性名, i), True)))
         Next
 
         ' All ids but the header's are row indexes. For example, 3 rows give ids top_shujuleixing,
@@ -336,7 +336,7 @@ Public Class zhuanghuan
 
             wz = ""
             For c = 0 To B.Columns.Count - 1
-                wz = Bxml.get_SetOrGet属性(Trim(Str(i - 1)), B.Columns(c).ColumnName, True)
+                wz = Bxml.SetOrGet属性(Trim(Str(i - 1)), B.Columns(c).ColumnName, True)
                 ' An empty value leaves the field null rather than converting an empty string to
                 ' the column type.
                 If wz <> "" Then

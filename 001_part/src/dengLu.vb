@@ -39,7 +39,7 @@ Public Class dengLu
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         If Me.ComboBox1.Text <> "" Then
-            If (DateTime.Compare(ztlei.get_RiQi(Me.ComboBox1.Text), DateTimePicker1.Value)) > 0 Then
+            If (DateTime.Compare(ztlei.RiQi(Me.ComboBox1.Text), DateTimePicker1.Value)) > 0 Then
                 MsgBox("指定的登陆日期不可小于建账日期!", MsgBoxStyle.Information, "提示")
                 Exit Sub
             End If
@@ -80,19 +80,19 @@ Public Class dengLu
         '2007-6-10
         If Trim(TextBox1.Text.ToLower) = "admin" Then
             gllei.gShezhi公设置.G_yonghu = Trim(Me.TextBox1.Text).ToLower
-            ztlei.morenzhangtao = ztlei.get_GetIDOrName(ComboBox1.Text) '2007-7-5
+            ztlei.morenzhangtao = ztlei.GetIDOrName(ComboBox1.Text) '2007-7-5
         Else
             gllei.gShezhi公设置.G_yonghu = yhlei.GetbbidForid(Me.TextBox1.Text)
         End If
 
         yhlei.bzt = gllei.gShezhi公设置.G_zhangTao
 
-        gllei.gShezhi公设置.g_YongHu权限 = yhlei.get_WR(gllei.gShezhi公设置.G_yonghu, "Quanxian")
+        gllei.gShezhi公设置.g_YongHu权限 = yhlei.WR(gllei.gShezhi公设置.G_yonghu, "Quanxian")
         gllei.gShezhi公设置.G_YongHuName = yhlei.GetNameforid(Me.TextBox1.Text)
-        gllei.gShezhi公设置.G_ZhuTi = yhlei.get_HSZTbid(gllei.gShezhi公设置.G_yonghu)
+        gllei.gShezhi公设置.G_ZhuTi = yhlei.HSZTbid(gllei.gShezhi公设置.G_yonghu)
         ' A user with no accounting entity who is neither an account-set administrator nor admin
         ' cannot continue, and the program ends.
-        If gllei.gShezhi公设置.G_ZhuTi = "" And yhlei.get_qx权限单个("账套管理员", "") = False Then  '2007-5-2
+        If gllei.gShezhi公设置.G_ZhuTi = "" And yhlei.qx权限单个("账套管理员", "") = False Then  '2007-5-2
             If gllei.gShezhi公设置.G_yonghu.ToLower <> "admin" Then
                 MsgBox("管理员没有为你指定主体，请联系管理员！", MsgBoxStyle.Information, "提示")
                 End
@@ -200,7 +200,7 @@ Public Class dengLu
         ' button, but without the registration step.
         If Asc(e.KeyChar) = 13 Then
             If Me.ComboBox1.Text <> "" Then
-                If (DateTime.Compare(ztlei.get_RiQi(Me.ComboBox1.Text), DateTimePicker1.Value)) > 0 Then
+                If (DateTime.Compare(ztlei.RiQi(Me.ComboBox1.Text), DateTimePicker1.Value)) > 0 Then
                     MsgBox("指定的登陆日期不可小于建账日期!", MsgBoxStyle.Information, "提示")
                     Exit Sub
                 End If
@@ -221,7 +221,7 @@ Public Class dengLu
         If Me.ComboBox1.Text <> "" Then
             ' An earlier date than the account set's creation date is refused; an equal or later
             ' one passes. The check is skipped when no account set is selected.
-            If (DateTime.Compare(ztlei.get_RiQi(Me.ComboBox1.Text), DateTimePicker1.Value)) > 0 Then
+            If (DateTime.Compare(ztlei.RiQi(Me.ComboBox1.Text), DateTimePicker1.Value)) > 0 Then
                 MsgBox("指定的登陆日期不可小于建账日期!", MsgBoxStyle.Information, "提示")
                 Exit Sub
             End If
