@@ -91,8 +91,8 @@ L0:
             Dim bX1 As New System.IO.StreamWriter(G_LuJing & "\edit.txt")
             bX1.WriteLine("localhost")
             bX1.WriteLine("JiTuanGuanKong")
-            bX1.WriteLine("sa")
-            bX1.WriteLine("")
+            bX1.WriteLine(mypass.Pass加密("sa", 2013))
+            bX1.WriteLine(mypass.Pass加密("", 2010))
             bX1.Close()
             G_ip = "127.0.0.1"
             G_Data = "JiTuanGuanKong"

@@ -603,3 +603,41 @@ INSERT INTO edit (Lei, Name, zhi1) VALUES ('自动更新程序', '最新号', ''
 INSERT INTO edit (Lei, Name, zhi1, zhi2) VALUES ('版本信息', '最新版本', '1.1', '')
 INSERT INTO edit (Lei, Name, zhi5) VALUES ('系统设置', '网络报表中数据保存规则', '')
 GO
+
+-- section: 001
+-- admin's password is admin (Pass加密 with key 2010): the login refuses an empty password.
+UPDATE edit SET zhi1 = '-3331,-3328,-3319,-3323,-3318,-4736' WHERE Lei = '用户账户' AND Name = 'admin'
+-- The command trees (基础设置 by rule 2,2,2,2; 业务管理 by 2,2,2,2,2): bianhao places the node,
+-- zhixingbianhao is the code KongZhi.Show功能 opens, quanxian/zhangtaoquanxian the rights it needs.
+INSERT INTO mingling (bid, bianhao, name, zhu, jiemian, zhixingbianhao, shuming, quanxian, zhangtaoquanxian) VALUES ('mlj01', '01', '系统设置', '基础设置', '主界面', NULL, NULL, NULL, NULL)
+INSERT INTO mingling (bid, bianhao, name, zhu, jiemian, zhixingbianhao, shuming, quanxian, zhangtaoquanxian) VALUES ('mlj0101', '0101', '编号规则', '基础设置', '主界面', '0101', '各基本信息的编码规则', NULL, '账套管理员')
+INSERT INTO mingling (bid, bianhao, name, zhu, jiemian, zhixingbianhao, shuming, quanxian, zhangtaoquanxian) VALUES ('mlj0102', '0102', '命令设置', '基础设置', '主界面', '0102', '命令树维护', NULL, '公共版隐藏')
+INSERT INTO mingling (bid, bianhao, name, zhu, jiemian, zhixingbianhao, shuming, quanxian, zhangtaoquanxian) VALUES ('mlj02', '02', '基本信息', '基础设置', '主界面', NULL, NULL, NULL, NULL)
+INSERT INTO mingling (bid, bianhao, name, zhu, jiemian, zhixingbianhao, shuming, quanxian, zhangtaoquanxian) VALUES ('mlj0201', '0201', '核算主体', '基础设置', '主界面', '0201', '核算主体维护', NULL, '账套管理员')
+INSERT INTO mingling (bid, bianhao, name, zhu, jiemian, zhixingbianhao, shuming, quanxian, zhangtaoquanxian) VALUES ('mlj0202', '0202', '部门设置', '基础设置', '主界面', '0202', '当前主体的部门', '主体内部门设置', NULL)
+INSERT INTO mingling (bid, bianhao, name, zhu, jiemian, zhixingbianhao, shuming, quanxian, zhangtaoquanxian) VALUES ('mlj0203', '0203', '用户设置', '基础设置', '主界面', '0203', '用户与权限', NULL, '用户设置')
+INSERT INTO mingling (bid, bianhao, name, zhu, jiemian, zhixingbianhao, shuming, quanxian, zhangtaoquanxian) VALUES ('mlj0204', '0204', '项目', '基础设置', '主界面', NULL, NULL, NULL, NULL)
+INSERT INTO mingling (bid, bianhao, name, zhu, jiemian, zhixingbianhao, shuming, quanxian, zhangtaoquanxian) VALUES ('mlj020401', '020401', '项目分类', '基础设置', '主界面', '020401', '项目分类', '主体内项目设置', NULL)
+INSERT INTO mingling (bid, bianhao, name, zhu, jiemian, zhixingbianhao, shuming, quanxian, zhangtaoquanxian) VALUES ('mlj020402', '020402', '项目维护', '基础设置', '主界面', '020402', '项目明细', '主体内项目明细维护', NULL)
+INSERT INTO mingling (bid, bianhao, name, zhu, jiemian, zhixingbianhao, shuming, quanxian, zhangtaoquanxian) VALUES ('mlj0205', '0205', '客商', '基础设置', '主界面', '0205', '客户与供应商', NULL, '所有用户可见')
+INSERT INTO mingling (bid, bianhao, name, zhu, jiemian, zhixingbianhao, shuming, quanxian, zhangtaoquanxian) VALUES ('mlj0206', '0206', '资金计划设置', '基础设置', '主界面', '0206', '资金计划', '主体管理员', NULL)
+INSERT INTO mingling (bid, bianhao, name, zhu, jiemian, zhixingbianhao, shuming, quanxian, zhangtaoquanxian) VALUES ('mlj0207', '0207', '开发设置', '基础设置', '主界面', '0207', NULL, NULL, '账套管理员')
+INSERT INTO mingling (bid, bianhao, name, zhu, jiemian, zhixingbianhao, shuming, quanxian, zhangtaoquanxian) VALUES ('mlj020701', '020701', '保存模板设置', '基础设置', '主界面', '020701', '保存模板对应关系', NULL, '账套管理员')
+INSERT INTO mingling (bid, bianhao, name, zhu, jiemian, zhixingbianhao, shuming, quanxian, zhangtaoquanxian) VALUES ('mlj0208', '0208', '账套项目', '基础设置', '主界面', NULL, NULL, NULL, NULL)
+INSERT INTO mingling (bid, bianhao, name, zhu, jiemian, zhixingbianhao, shuming, quanxian, zhangtaoquanxian) VALUES ('mlj020801', '020801', '账套级项目设置', '基础设置', '主界面', '020801', '账套级项目', NULL, '账套级项目设置')
+INSERT INTO mingling (bid, bianhao, name, zhu, jiemian, zhixingbianhao, shuming, quanxian, zhangtaoquanxian) VALUES ('mlj020802', '020802', '账套子项目设置', '基础设置', '主界面', '020802', '账套子项目', NULL, '账套级项目维护')
+INSERT INTO mingling (bid, bianhao, name, zhu, jiemian, zhixingbianhao, shuming, quanxian, zhangtaoquanxian) VALUES ('mlj0220', '0220', '通知', '基础设置', '主界面', '0220', '账套与主体通知', '主体管理员', NULL)
+INSERT INTO mingling (bid, bianhao, name, zhu, jiemian, zhixingbianhao, shuming, quanxian, zhangtaoquanxian) VALUES ('mlj09', '09', '管理员工具', '基础设置', '主界面', NULL, NULL, NULL, NULL)
+INSERT INTO mingling (bid, bianhao, name, zhu, jiemian, zhixingbianhao, shuming, quanxian, zhangtaoquanxian) VALUES ('mlj0901', '0901', '在线情况与报表系统设置', '基础设置', '主界面', '99', '仅admin', NULL, '账套管理员')
+INSERT INTO mingling (bid, bianhao, name, zhu, jiemian, zhixingbianhao, shuming, quanxian, zhangtaoquanxian) VALUES ('mly03', '03', '固定资产', '业务管理', '主界面', NULL, NULL, NULL, NULL)
+INSERT INTO mingling (bid, bianhao, name, zhu, jiemian, zhixingbianhao, shuming, quanxian, zhangtaoquanxian) VALUES ('mly0301', '0301', '卡片模板设置', '业务管理', '主界面', '030102', '卡片分类、字段与模板', '主体管理员', NULL)
+INSERT INTO mingling (bid, bianhao, name, zhu, jiemian, zhixingbianhao, shuming, quanxian, zhangtaoquanxian) VALUES ('mly0302', '0302', '卡片测试', '业务管理', '主界面', '030202', NULL, '主体管理员', NULL)
+INSERT INTO mingling (bid, bianhao, name, zhu, jiemian, zhixingbianhao, shuming, quanxian, zhangtaoquanxian) VALUES ('mly04', '04', '费用控制', '业务管理', '主界面', NULL, NULL, NULL, NULL)
+INSERT INTO mingling (bid, bianhao, name, zhu, jiemian, zhixingbianhao, shuming, quanxian, zhangtaoquanxian) VALUES ('mly0401', '0401', '年初计划', '业务管理', '主界面', '0401', '年度费用预算', '主体管理员', NULL)
+INSERT INTO mingling (bid, bianhao, name, zhu, jiemian, zhixingbianhao, shuming, quanxian, zhangtaoquanxian) VALUES ('mly0402', '0402', '成本管理账户', '业务管理', '主界面', '040201', '标记设置', '主体管理员', NULL)
+INSERT INTO mingling (bid, bianhao, name, zhu, jiemian, zhixingbianhao, shuming, quanxian, zhangtaoquanxian) VALUES ('mly0403', '0403', '读写操作', '业务管理', '主界面', '0403', NULL, '主体管理员', NULL)
+INSERT INTO mingling (bid, bianhao, name, zhu, jiemian, zhixingbianhao, shuming, quanxian, zhangtaoquanxian) VALUES ('mly05', '05', '报表', '业务管理', '主界面', NULL, NULL, NULL, NULL)
+INSERT INTO mingling (bid, bianhao, name, zhu, jiemian, zhixingbianhao, shuming, quanxian, zhangtaoquanxian) VALUES ('mly0501', '0501', '表设置', '业务管理', '主界面', '0501', '报表模板与子表', NULL, '账套报表管理员')
+INSERT INTO mingling (bid, bianhao, name, zhu, jiemian, zhixingbianhao, shuming, quanxian, zhangtaoquanxian) VALUES ('mly0502', '0502', '选择表', '业务管理', '主界面', '0502', '打开报表', NULL, '打开报表体系')
+INSERT INTO mingling (bid, bianhao, name, zhu, jiemian, zhixingbianhao, shuming, quanxian, zhangtaoquanxian) VALUES ('mly0503', '0503', '我的报表', '业务管理', '主界面', '0503', '我的报表', NULL, '所有用户可见')
+GO
