@@ -49,6 +49,20 @@ Public Class TongYongData
         S数据库_SetGrid = 25
         特别数据列 = 26
 
+        ' Names other screens use for the same settings.
+        条件 = 1 : 特殊条件 = 26 : 保存的数据库列 = 1 : shuxing = 1 : zu = 1 : 员工 = 1 : 附条件 = 1 : relcol = 1 : tj条件 = 1 : 字段 = 1 : 两级目录列 = 1 : Filter = 1 : 规则名称 = 1
+        Table = 0 : 单表 = 0
+        Bid = 2 : id = 2 : 显示用唯一值3 = 2 : 工号 = 2
+        编号 = 3
+        表 = 4 : 选择项目 = 4 : 值4 = 4 : 帮助前提条件 = 4 : BMBID = 4 : 编号新规则 = 4 : FXiang属性 = 4
+        Name = 5 : 全名称 = 5 : 简称 = 5 : 显示用主要值8 = 5 : 显示返回值字段 = 5 : 表名Name = 5 : 表名称Name = 5
+        名称 = 6 : Name1 = 6 : 表名Name1 = 6 : 表名称 = 6
+        NameZhi = 7 : 项目附加内容 = 7 : 插入条件 = 7
+        SSLie = 8 : SSzhi = 9 : FXiang无则增加列 = 11 : 数学列 = 12 : Mo机 = 13 : Shijian = 15
+        项目名5 = 22 : 数据对应列 = 22
+        关联关键字字段 = 26
+        ' Settings of a storage rule with no column of their own above; stored under their own names.
+        存储表名 = 27 : 账套列 = 28 : 主体列 = 29 : 日期列 = 30
     End Enum
     ''' <summary>
     ''' The returned text is the key looked up in the 属性 column. It must match the names written by
@@ -112,6 +126,8 @@ Public Class TongYongData
                 a = "S数据库_SetGrid"
             Case sx属性.特别数据列
                 a = "特别数据列"
+            Case Else
+                a = sx.ToString
 
         End Select
         Return a
@@ -137,7 +153,7 @@ Public Class TongYongData
     ''' </summary>
     Private Sub newgbdata()
         gbdata = gllei.GetNewDateTableStrOrDouble新表("属性,值,说明", "")
-        Dim ss As String = "表名,where,Bid名称,编号列名,编号规则,名称列,名称列名称,本项目名称,不为空列名,不为空列提示名,可以没有编号,可为空列名,数值名称,末级标志列名,非末级可改,最后修改时间列名,ShowFrm数据列名称,ShowFrm文本列名称,ShowFrm筛选列,Text非焦点显示列,Text焦点显示列,ShowFrm只要末级,ShowFrm窗口名称,W文本_SetGrid,S数据库_SetGrid,特别数据列"
+        Dim ss As String = "表名,where,Bid名称,编号列名,编号规则,名称列,名称列名称,本项目名称,不为空列名,不为空列提示名,可以没有编号,可为空列名,数值名称,末级标志列名,非末级可改,最后修改时间列名,ShowFrm数据列名称,ShowFrm文本列名称,ShowFrm筛选列,Text非焦点显示列,Text焦点显示列,ShowFrm只要末级,ShowFrm窗口名称,text分级显示名称,W文本_SetGrid,S数据库_SetGrid,特别数据列,存储表名,账套列,主体列,日期列"
         Dim i, zus As Integer
         zus = gllei.ts.ZuShu(ss)
         For i = 1 To zus
