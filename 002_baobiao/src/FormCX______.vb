@@ -20,8 +20,8 @@ Public Class FormCX查询预制条件
         bXiangMuname = "查询预制条件-" & gllei.gShezhi公设置.G_yonghu
         Grid1.ExtendLastCol = True
         bSave = New JiBenXinXi.JianDanset简单设置(bXiangMuname, gllei.gShezhi公设置.G_zhangTao)
-        bSave.bty.set_Col(TongYong.TongYongData.sx属性.Name, "Name,Guanlian1")
-        bSave.bty.set_Col(TongYong.TongYongData.sx属性.名称, "名称,关键项目")
+        bSave.bty.Col(TongYong.TongYongData.sx属性.Name) = "Name,Guanlian1"
+        bSave.bty.Col(TongYong.TongYongData.sx属性.名称) = "名称,关键项目"
         bSave.bty.showGrid(Grid1)
         ' Without report-administrator rights only personal categories can be used.
         If byhlei.qx权限单个("账套报表管理员") = False Then
@@ -92,14 +92,14 @@ Public Class FormCX查询预制条件
                     Dim Table1 As New DataTable
                     ' This flag picks the name-only layout (5 columns) over the code-plus-name
                     ' layout (6 columns).
-                    If SelectKongJian1.bSelLei.Gty.get_Col(10) = "1" Then
+                    If SelectKongJian1.bSelLei.Gty.Col(10) = "1" Then
                         bgset.setGeShi("选择,名称,排序,显示时的文本", "", Grid2, True)
                         Table1 = SelectKongJian1.bSelLei.Gty.GetAllTab
                         Grid2.Cols = 5
 
                         bgset.ColLocked("名称", Grid2, False)
                     Else
-                        Table1 = SelectKongJian1.bSelLei.Gty.GetAllTab(, SelectKongJian1.bSelLei.Gty.get_Col(3))
+                        Table1 = SelectKongJian1.bSelLei.Gty.GetAllTab(, SelectKongJian1.bSelLei.Gty.Col(3))
                         bgset.setGeShi("选择,编号,名称,排序,显示时的文本", "", Grid2, True)
                         bgset.ColLocked("编号,名称", Grid2, False)
                         Grid2.Cols = 6
@@ -108,10 +108,10 @@ Public Class FormCX查询预制条件
                     If Table1.Rows.Count > 0 Then
                         ' The extra row is the header.
                         Grid2.Rows = Table1.Rows.Count + 1
-                        If SelectKongJian1.bSelLei.Gty.get_Col(10) = "1" Then
-                            bgset.DataToGridcol(Table1, "名称", SelectKongJian1.bSelLei.Gty.get_Col(5), Grid2, 0, 1, SelectKongJian1.bSelLei.Gty.get_Col(2), 0)
+                        If SelectKongJian1.bSelLei.Gty.Col(10) = "1" Then
+                            bgset.DataToGridcol(Table1, "名称", SelectKongJian1.bSelLei.Gty.Col(5), Grid2, 0, 1, SelectKongJian1.bSelLei.Gty.Col(2), 0)
                         Else
-                            bgset.DataToGridcol(Table1, "名称,编号", SelectKongJian1.bSelLei.Gty.get_Col(5) & "," & SelectKongJian1.bSelLei.Gty.get_Col(3), Grid2, 0, 1, SelectKongJian1.bSelLei.Gty.get_Col(2), 0)
+                            bgset.DataToGridcol(Table1, "名称,编号", SelectKongJian1.bSelLei.Gty.Col(5) & "," & SelectKongJian1.bSelLei.Gty.Col(3), Grid2, 0, 1, SelectKongJian1.bSelLei.Gty.Col(2), 0)
                         End If
                     Else
                         Grid2.Rows = 1
@@ -229,8 +229,8 @@ Public Class FormCX查询预制条件
             End If
             ' bSave is WithEvents, so assigning a new instance moves the Add增加时 handler to it.
             bSave = New JiBenXinXi.JianDanset简单设置(bXiangMuname, gllei.gShezhi公设置.G_zhangTao)
-            bSave.bty.set_Col(TongYong.TongYongData.sx属性.Name, "Name,Guanlian1")
-            bSave.bty.set_Col(TongYong.TongYongData.sx属性.名称, "名称,关键项目")
+            bSave.bty.Col(TongYong.TongYongData.sx属性.Name) = "Name,Guanlian1"
+            bSave.bty.Col(TongYong.TongYongData.sx属性.名称) = "名称,关键项目"
             bSave.bty.showGrid(Grid1)
         Else
             MsgBox("修改模式中，不可以进行分类切换")

@@ -133,7 +133,7 @@ Public Class TongYongData
         Return a
 
     End Function
-    Default Public Property Col(ByVal sx As sx属性) As String
+    Public Property Col(Optional ByVal sx As sx属性 = sx属性.[Where]) As String
         Get
             Dim c As String = ""
             c = gllei.FindTabGetColtext(gbdata, "属性", GetSXName(sx), "值")
