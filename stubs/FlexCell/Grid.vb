@@ -204,9 +204,9 @@ Partial Public Class Grid
     End Property
     Public Sub InsertRow(row As Integer, count As Integer)
         row = Math.Max(0, Math.Min(row, rowL.Count))
-        For i = 1 To count
-            rowL.Insert(row, New LineData(DefRowHeight))
-            grid.Insert(row, NewLine())
+        For i = 0 To count - 1
+            rowL.Insert(row + i, New LineData(DefRowHeight))
+            grid.Insert(row + i, NewLine())
         Next
         ShiftMerges(True, row, count)
         If actRow >= row AndAlso rowL.Count > count Then actRow += count : selR1 += count : selR2 += count
@@ -214,9 +214,9 @@ Partial Public Class Grid
     End Sub
     Public Sub InsertCol(col As Integer, count As Integer)
         col = Math.Max(0, Math.Min(col, colL.Count))
-        For i = 1 To count
-            colL.Insert(col, New LineData(If(col = 0 AndAlso colL.Count = 0, 30, DefColWidth)))
-            For Each l In grid : l.Insert(col, Nothing) : Next
+        For i = 0 To count - 1
+            colL.Insert(col + i, New LineData(If(col + i = 0 AndAlso colL.Count = 0, 30, DefColWidth)))
+            For Each l In grid : l.Insert(col + i, Nothing) : Next
         Next
         ShiftMerges(False, col, count)
         AfterResize()

@@ -218,6 +218,7 @@ Partial Public Class Grid
             g.DrawImage(img, inner.X, inner.Y + (inner.Height - s) \ 2, s * img.Width \ Math.Max(1, img.Height), s)
             inner.X += s + 2 : inner.Width -= s + 2
         End If
+        Dim align = If(isFixed AndAlso (d Is Nothing OrElse Not d.Alignment.HasValue), AlignmentEnum.CenterCenter, CellAlign(r, c))
         Select Case If(isFixed, CellTypeEnum.Label, CellTypeAt(r, c))
             Case CellTypeEnum.CheckBox
                 Dim isOn = text = "1" OrElse String.Equals(text, "True", StringComparison.OrdinalIgnoreCase)
@@ -231,6 +232,7 @@ Partial Public Class Grid
                 text = ""
             Case CellTypeEnum.Button
                 ControlPaint.DrawButton(g, Rectangle.Inflate(rc, -1, -1), ButtonState.Normal)
+                If d Is Nothing OrElse Not d.Alignment.HasValue Then align = AlignmentEnum.CenterCenter
             Case CellTypeEnum.CellTypeHyperLink
                 fore = Color.Blue : font = New Font(font, font.Style Or FontStyle.Underline)
             Case CellTypeEnum.ComboBox, CellTypeEnum.PopList, CellTypeEnum.Calendar
@@ -241,7 +243,7 @@ Partial Public Class Grid
                 End If
         End Select
         If text <> "" Then
-            Using sf = MakeFormat(If(isFixed AndAlso (d Is Nothing OrElse Not d.Alignment.HasValue), AlignmentEnum.CenterCenter, CellAlign(r, c)), text, d)
+            Using sf = MakeFormat(align, text, d)
                 Using b As New SolidBrush(fore)
                     g.DrawString(text, font, b, inner, sf)
                 End Using
