@@ -13,7 +13,7 @@ Public Class MeButtonColl
         newButton = New MeButton
         newButton.ButtonText = ButtonText
         newButton.LabelText = SuoMingText
-        newButton.说明(, ) = xml说明
+        newButton.XMl说明("", "") = xml说明
         newButton.Location = New Point(0, 0)
         newButton.Visible = True
         bconctrol.Add(newButton)

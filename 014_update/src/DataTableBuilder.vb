@@ -1,6 +1,6 @@
 Imports System.Data.SqlClient
 Public Class DataTableBuilder
-    Public _segmenter As New TextSet
+    Public _segmenter As New TextSet.TextSet
 
     ''' <summary>
     ''' 获取自定义一个数据表的结构

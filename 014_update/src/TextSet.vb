@@ -67,7 +67,7 @@ Public Class ZhiFu任意字符分段
 End Class
 Public Class PassWordzh2
 
-    Private TS As New TextSet
+    Private TS As New TextSet.TextSet
 
     ''' <summary>
     ''' 密码加密
