@@ -379,29 +379,7 @@ CREATE TABLE [dbo].[FeiYongKongzhi_JiHuaAndShiyong] (
 	[nian] [nvarchar] (255) NULL ,
 	[yue] [nvarchar] (255) NULL ,
 	[delCheck] [nvarchar] (255) NULL ,
-	[shunxu] [nvarchar] (255) NULL ,
-	[Bid] [nvarchar] (255) NULL ,
-	[Bh] [nvarchar] (255) NULL ,
-	[Bianhao] [nvarchar] (255) NULL ,
-	[name] [nvarchar] (255) NULL ,
-	[danwei] [nvarchar] (255) NULL ,
-	[jihuajine] [float] NULL ,
-	[zhanghu] [nvarchar] (255) NULL ,
-	[riqi] [datetime] NULL ,
-	[zhidanren] [nvarchar] (255) NULL ,
-	[beizhu] [nvarchar] (4000) NULL ,
-	[id] [bigint] IDENTITY (1, 1) NOT NULL PRIMARY KEY
-)
-GO
-
-CREATE TABLE [dbo].[JiHuaAndShiyong_DanWei] (
-	[zhangtao] [nvarchar] (255) NULL ,
-	[zztid] [nvarchar] (255) NULL ,
-	[Leixing] [nvarchar] (255) NULL ,
-	[nian] [nvarchar] (255) NULL ,
-	[yue] [nvarchar] (255) NULL ,
-	[delCheck] [nvarchar] (255) NULL ,
-	[shunxu] [nvarchar] (255) NULL ,
+	[shunxu] [int] NULL ,
 	[Bid] [nvarchar] (255) NULL ,
 	[Bh] [nvarchar] (255) NULL ,
 	[Bianhao] [nvarchar] (255) NULL ,
@@ -602,4 +580,11 @@ INSERT INTO edit (Lei, Name, zhi1) VALUES ('自动更新程序', '最新号', ''
 -- The version START sets (G_BanBen = "1.1"); dengLu shows zhi2 when they differ.
 INSERT INTO edit (Lei, Name, zhi1, zhi2) VALUES ('版本信息', '最新版本', '1.1', '')
 INSERT INTO edit (Lei, Name, zhi5) VALUES ('系统设置', '网络报表中数据保存规则', '')
+GO
+
+-- section: 004/011
+-- 004 FeiYongKongZhi.Form1 loads the budget rows with the unit's code and name (dwbh, dwname) from
+-- this view: FeiYongKongzhi_JiHuaAndShiyong.danwei holds the department's bid (ztdanwei, 部门设置).
+CREATE VIEW JiHuaAndShiyong_DanWei AS
+SELECT f.*, d.bh AS dwbh, d.name AS dwname FROM FeiYongKongzhi_JiHuaAndShiyong f LEFT JOIN ztdanwei d ON d.bid = f.danwei
 GO
