@@ -3,7 +3,7 @@
 ''' Gengxinglei reports back (g_YiYou: the keys filename|Banben|Lujing done so far, joined with ",";
 ''' G_UPdataShuliang: how many files it wrote).
 ''' </summary>
-Module Module1
+Public Module Module1
     Public Conn As New System.Data.SqlClient.SqlConnection
     Public bxg_XTML As String = ""
     Public G_LuJing As String = ""
