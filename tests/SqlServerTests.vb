@@ -79,6 +79,23 @@ Public Class SqlServerTests
         Assert.Equal(0, Table("select * from edit where lei='测试'").Rows.Count)
     End Sub
 
+    ' shuju数据控制.Begin/update: a plain select top 1 with the builder; a datetime written as a
+    ' literal still matches in the builder's WHERE.
+    <Fact>
+    Public Sub BuilderOnPlainTopSelect()
+        Exec(Nothing, "insert into BaoBiaoName (bid, name, shijian) values ('b1', '表一', '2014-1-5 8:00')")
+        Using c As New SqlConnection(db.ConnectionString)
+            Dim ad As New SqlDataAdapter(New SqlCommand("select top 1 * from BaoBiaoName where bid='b1'", c))
+            Dim cb As New SqlCommandBuilder(ad)
+            Dim ds As New DataSet
+            ad.Fill(ds, "b")
+            Assert.Equal(New Date(2014, 1, 5, 8, 0, 0), ds.Tables("b").Rows(0)("shijian"))
+            ds.Tables("b").Rows(0)("name") = "表二"
+            Assert.Equal(1, ad.Update(ds, "b"))
+        End Using
+        Assert.Equal("表二", Table("select name from BaoBiaoName where bid='b1'").Rows(0)(0))
+    End Sub
+
     ' shuju数据控制.Begin and ZhangTaoLei: select top N, and delete T where without FROM.
     <Fact>
     Public Sub SelectTopAndDeleteWithoutFrom()
