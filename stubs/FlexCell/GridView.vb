@@ -551,6 +551,7 @@ Partial Public Class Grid
         If Not Char.IsControl(e.KeyChar) AndAlso Not MaskAllows(MaskAt(editR, editC), e.KeyChar) Then e.Handled = True
     End Sub
     Private Sub editor_Leave(sender As Object, e As EventArgs) Handles tb.Leave, dtp.Leave, cb.Leave
+        If sender IsNot editor OrElse sender Is cb AndAlso cb.DroppedDown Then Return
         EndEdit(True)
     End Sub
     Private Sub cb_SelectionChangeCommitted(sender As Object, e As EventArgs) Handles cb.SelectionChangeCommitted
@@ -561,7 +562,7 @@ Partial Public Class Grid
     End Sub
     Private Sub cb_KeyDown(sender As Object, e As KeyEventArgs) Handles cb.KeyDown, dtp.KeyDown
         If e.KeyCode = Keys.Escape Then EndEdit(False) : e.Handled = True
-        If e.KeyCode = Keys.Enter Then EndEdit(True) : e.Handled = True
+        If e.KeyCode = Keys.Enter AndAlso Not (sender Is cb AndAlso cb.DroppedDown) Then EndEdit(True) : e.Handled = True
     End Sub
     Private Sub dtp_CloseUp(sender As Object, e As EventArgs) Handles dtp.CloseUp
         EndEdit(True)
