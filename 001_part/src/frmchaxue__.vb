@@ -739,7 +739,7 @@ Public Class frmchaxue查询
     Private Sub GridShow_SelChange(ByVal Sender As Object, ByVal e As FlexCell.Grid.SelChangeEventArgs) Handles GridShow.SelChange
         ' Label1提示 holds the base text, so repeated selection changes replace the totals instead
         ' of appending to them.
-        Me.Label1.Text = Me.Label1提示 & "  " & bgset.GetSel合计或计数(Me.GridShow, SetGrid.SetGrid.fh计算返回.全部)
+        Me.Label1.Text = Me.Label1提示 & "  " & bgset.GetSel合计或计数(Me.GridShow, SetGrid.SetGrid.fh计算返回.all合计计数平均)
 
     End Sub
 

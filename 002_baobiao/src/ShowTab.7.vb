@@ -225,8 +225,8 @@ Partial Public Class ShowTab
                         Dim ph, pl As Integer
                         ' The value part holds "row|col". Val turns a missing or non-numeric part
                         ' into 0.
-                        ph = Val(gllei.ts.GetGangText树杠(dt.Rows(ii).Item("value").ToString, TextSet.TextSet.Gang树杠前后.前))
-                        pl = Val(gllei.ts.GetGangText树杠(dt.Rows(ii).Item("value").ToString, TextSet.TextSet.Gang树杠前后.后))
+                        ph = Val(gllei.ts.GetGangText树杠(dt.Rows(ii).Item("value").ToString, TextSet.TextSet.Gang树杠前后.树杠前))
+                        pl = Val(gllei.ts.GetGangText树杠(dt.Rows(ii).Item("value").ToString, TextSet.TextSet.Gang树杠前后.树杠后))
                         ' Positions of 0 or beyond the alias grid are skipped, so stale entries
                         ' from a larger template are ignored.
                         If ph > 0 And pl > 0 And ph < Grid记录别名.Rows And pl < Grid记录别名.Cols Then

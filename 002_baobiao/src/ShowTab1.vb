@@ -409,7 +409,7 @@ Partial Public Class ShowTab
             Me.字体ToolStripMenuItemClickToolStripMenuItem.Visible = False
             Me.PictureBox1.Visible = False
             Me.退出浏览模式ToolStripMenuItem.Visible = True
-            bgset.Suao锁单元格(SetGrid.SetGrid.s锁定方式.锁定, Me.Grid1)
+            bgset.Suao锁单元格(SetGrid.SetGrid.s锁定方式.sd锁定, Me.Grid1)
 
             If Not bchaxun Is Nothing Then
                 If bchaxun.Visible Then

@@ -106,7 +106,7 @@ Public Class Form1
             b2.SelectAsCol返回列别名 = "zhname"
             ' A left join keeps plan rows whose account no longer exists in JiBen_GG. Their
             ' account name is then empty.
-            dt2 = gllei.LJ_OUTERJoin联接(b1, b2, gl.gl.连接方式.左连接)
+            dt2 = gllei.LJ_OUTERJoin联接(b1, b2, gl.gl.连接方式.左联接)
 
             ' Leaves blank rows for new entries, and the last row becomes the total. For example,
             ' 3 saved rows give 203 rows: the header, rows 1-3 as data, blank rows 4-201 and the

@@ -91,7 +91,7 @@ Public Class K写入控件
                         For j = 2 To Re中
                             aCH = fenduan2.QuShu(aCT, j)
                             If Not aCH = "" Then
-                                ss2 = dh.ts.GetGangText树杠(aCH, TextSet.TextSet.Gang树杠前后.前)
+                                ss2 = dh.ts.GetGangText树杠(aCH, TextSet.TextSet.Gang树杠前后.树杠前)
                                 If Not ss2 = "" Then
                                     ss1 = [tO].AddTextTo串中无就增加(ss1, ss2)
                                 End If
@@ -119,13 +119,13 @@ Public Class K写入控件
                         For j = 2 To Re中
                             aCH = fenduan2.QuShu(aCT, j)
                             If Not aCH = "" Then
-                                ss2 = dh.ts.GetGangText树杠(aCH, TextSet.TextSet.Gang树杠前后.前)
+                                ss2 = dh.ts.GetGangText树杠(aCH, TextSet.TextSet.Gang树杠前后.树杠前)
                                 If Not ss2 = "" Then
                                     If DeNewRow Then
                                         DerCOw = newD1.NewRow
                                         DeNewRow = False
                                     End If
-                                    DerCOw(ss2) = dh.ts.GetGangText树杠(aCH, TextSet.TextSet.Gang树杠前后.后)
+                                    DerCOw(ss2) = dh.ts.GetGangText树杠(aCH, TextSet.TextSet.Gang树杠前后.树杠后)
 
                                 End If
                             End If

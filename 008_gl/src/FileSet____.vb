@@ -7,7 +7,7 @@ Imports System.IO
 ''' </summary>
 Public Class FileSet文件控制
     Public _accountSet, nian, _category, xitong, _month, zhuti As String
-    Dim gllei As New LedgerData(True)
+    Dim gllei As New gl(True)
     ''' <summary>
     ''' A limit of zero or less disables that check.
     ''' </summary>
@@ -351,7 +351,7 @@ Public Class FileSet文件控制
                     If DownLoad下载 = "" Then
                         DownLoad下载 = "未能对" & dt.Rows(i).Item("Name").ToString & "(" & filename & ") 进行更新；" & Err.Description
                     Else
-                        DownLoad下载 = DownLoad下载 & gllei.Splitter.H回车 & "未能对" & dt.Rows(i).Item("Name").ToString & "(" & filename & ") 进行更新；" & Err.Description
+                        DownLoad下载 = DownLoad下载 & gllei.ts.H回车 & "未能对" & dt.Rows(i).Item("Name").ToString & "(" & filename & ") 进行更新；" & Err.Description
                     End If
                 End Try
             Next

@@ -2,10 +2,10 @@ Option Strict Off
 Imports System.Net
 Imports System.Data.SqlClient
 
-Public Class LedgerData
+Public Class gl
     Public GConn As New System.Data.SqlClient.SqlConnection
     Public mypass As New TextSet.PassWordzh
-    Public Splitter As New TextSet.TextSet
+    Public ts As New TextSet.TextSet
 
     Public Sub New(Optional ByVal du读取公设置 As Boolean = False)
         GConn = Conn
@@ -53,21 +53,21 @@ Public Class LedgerData
             ada.Fill(dset, "edit")
             If dset.Tables("edit").Rows.Count > 0 Then
                 Dim z1, i, j As Integer
-                z1 = Splitter.ZuShu(Lie)
+                z1 = ts.ZuShu(Lie)
                 For i = 1 To z1
-                    j = Int(Splitter.QuShu(Lie, i)) + 1
-                    dset.Tables("edit").Rows(0).Item(j) = Splitter.QuShu(zhi, i)
+                    j = Int(ts.QuShu(Lie, i)) + 1
+                    dset.Tables("edit").Rows(0).Item(j) = ts.QuShu(zhi, i)
                 Next
                 ada.Update(dset, "edit")
             Else
                 Dim z1, i, j As Integer, dr As DataRow
-                z1 = Splitter.ZuShu(Lie)
+                z1 = ts.ZuShu(Lie)
                 dr = dset.Tables("edit").NewRow
                 dr(0) = Lei
                 dr(1) = Name
                 For i = 1 To z1
-                    j = Int(Splitter.QuShu(Lie, i)) + 1
-                    dr(j) = Splitter.QuShu(zhi, i)
+                    j = Int(ts.QuShu(Lie, i)) + 1
+                    dr(j) = ts.QuShu(zhi, i)
                 Next
                 dset.Tables("edit").Rows.Add(dr)
                 ada.Update(dset, "edit")
@@ -82,11 +82,11 @@ Public Class LedgerData
         If dat1.Rows.Count <> dat2.Rows.Count Then Return False
         If dat1.Rows.Count = 0 Then Return True
         Dim zs, i, j As Integer
-        zs = Splitter.ZuShu(lie)
+        zs = ts.ZuShu(lie)
         If zs = 0 Then Return True
         Dim ss As String
         For i = 1 To zs
-            ss = Splitter.QuShu(lie, i)
+            ss = ts.QuShu(lie, i)
             For j = 0 To dat1.Rows.Count - 1
                 If dat1.Rows(j).Item(ss).ToString <> dat2.Rows(j).Item(ss).ToString Then Return False
             Next
@@ -112,12 +112,12 @@ Public Class LedgerData
            ByVal fb取数表 As DataTable, ByVal get得到的列 As String)
         If fb取数表.Rows.Count > 0 Then
             Dim zs, i, j As Integer
-            zs = Splitter.ZuShu(get得到的列)
+            zs = ts.ZuShu(get得到的列)
             Dim sGet() As String, SPut() As String
             ReDim sGet(zs), SPut(zs)
             For i = 1 To zs
-                sGet(i) = Splitter.QuShu(get得到的列, i)
-                SPut(i) = Splitter.QuShu(z写入的列, i)
+                sGet(i) = ts.QuShu(get得到的列, i)
+                SPut(i) = ts.QuShu(z写入的列, i)
             Next
             Dim dr As DataRow
             For j = 0 To fb取数表.Rows.Count - 1
@@ -136,10 +136,10 @@ Public Class LedgerData
         nEwtab = tab.Clone
         If tab.Rows.Count > 0 And findzhi <> "" Then
             Dim zs, i, j, K, jishu As Integer
-            zs = Splitter.ZuShu(lie)
+            zs = ts.ZuShu(lie)
             Dim ss(zs + 1) As String
             For i = 1 To zs
-                ss(i) = Splitter.QuShu(lie, i)
+                ss(i) = ts.QuShu(lie, i)
             Next
             Dim dr As DataRow
             For j = 0 To tab.Rows.Count - 1
@@ -179,7 +179,7 @@ Public Class LedgerData
         qc.tab = HB分组合并(qc.tab, qc.LianJieCol联接列, qc.SelectCol返回数值列)
         zj.tab = HB分组合并(zj.tab, zj.LianJieCol联接列, zj.SelectCol返回数值列)
         js.tab = HB分组合并(js.tab, js.LianJieCol联接列, js.SelectCol返回数值列)
-        nEwtab = LJ_OUTERJoin联接(KeMutab, qc, 连接方式.z左)
+        nEwtab = LJ_OUTERJoin联接(KeMutab, qc, 连接方式.左联接)
         Dim lianjieKBQC As New LianJieBiao联接表结构
         lianjieKBQC.tab = nEwtab
         lianjieKBQC.LianJieCol联接列 = KeMutab.LianJieCol联接列
@@ -210,7 +210,7 @@ Public Class LedgerData
         '-----------------------------------
 
         Dim nEWtabzj As New DataTable
-        nEWtabzj = LJ_OUTERJoin联接(lianjieKBQC, zj, 连接方式.z左)
+        nEWtabzj = LJ_OUTERJoin联接(lianjieKBQC, zj, 连接方式.左联接)
 
         '-----------------------------------------------------------------
         Dim lianjieqc_zj As New LianJieBiao联接表结构
@@ -237,21 +237,21 @@ Public Class LedgerData
 
         '------------------------------------------------
         Dim nEWtabjs As New DataTable
-        nEWtabjs = LJ_OUTERJoin联接(lianjieqc_zj, js, 连接方式.z左)
+        nEWtabjs = LJ_OUTERJoin联接(lianjieqc_zj, js, 连接方式.左联接)
         '------------
 
         Dim NumberJS As String
         NumberJS = GetBinName(js.SelectAsCol返回列别名, js.SelectCol返回数值列, False)
         ReNumber(3) = NumberJS '这列是重要的
         Dim yuezongshu As String
-        yuezongshu = Splitter.ZuShu(yue余额名称)
+        yuezongshu = ts.ZuShu(yue余额名称)
         Dim yueText(yuezongshu), SGetQC(yuezongshu), SGetZJ(yuezongshu), SGetJS(yuezongshu) As String
         Dim i As Integer
         For i = 1 To yuezongshu
-            yueText(i) = Splitter.QuShu(yue余额名称, i)
-            SGetQC(i) = Splitter.QuShu(ReNumber(1), i)
-            SGetZJ(i) = Splitter.QuShu(ReNumber(2), i)
-            SGetJS(i) = Splitter.QuShu(ReNumber(3), i)
+            yueText(i) = ts.QuShu(yue余额名称, i)
+            SGetQC(i) = ts.QuShu(ReNumber(1), i)
+            SGetZJ(i) = ts.QuShu(ReNumber(2), i)
+            SGetJS(i) = ts.QuShu(ReNumber(3), i)
             nEWtabjs.Columns.Add(yueText(i), Type.GetType("System.Double"))
         Next
         Dim j As Integer
@@ -269,16 +269,16 @@ Public Class LedgerData
     End Function
     Public Sub EditDatatabColName列名修改(ByRef tab As DataTable, ByVal tablie As String, ByVal NewLie As String)
         Dim Zs, i, j As Integer
-        Zs = Splitter.ZuShu(tablie)
+        Zs = ts.ZuShu(tablie)
         Dim Slie() As String
         ReDim Slie(Zs)
         For i = 1 To Zs
-            Slie(i) = Splitter.QuShu(tablie, i)
+            Slie(i) = ts.QuShu(tablie, i)
         Next
         For j = 0 To tab.Columns.Count - 1
             For i = 1 To Zs
                 If tab.Columns(j).ColumnName.ToLower = Slie(i).ToLower Then
-                    tab.Columns(j).ColumnName = Splitter.QuShu(NewLie, i)
+                    tab.Columns(j).ColumnName = ts.QuShu(NewLie, i)
                 End If
             Next
         Next
@@ -287,27 +287,27 @@ Public Class LedgerData
         If binname = "" Then Return zhi
         If zy左或右 = True Then
             Dim zs, i As Integer
-            zs = Splitter.ZuShu(zhi)
+            zs = ts.ZuShu(zhi)
             Dim gettext As String = ""
             For i = 1 To zs
                 If gettext <> "" Then
-                    gettext = gettext & "," & Splitter.QuShu(binname, i)
+                    gettext = gettext & "," & ts.QuShu(binname, i)
                 Else
-                    gettext = Splitter.QuShu(binname, i)
+                    gettext = ts.QuShu(binname, i)
                 End If
             Next
             Return gettext
         Else
             Dim ss, i As Integer, RSt As String = ""
-            ss = Splitter.ZuShu(zhi)
+            ss = ts.ZuShu(zhi)
             Dim ss2, ssz As Integer
-            ss2 = Splitter.ZuShu(binname)
+            ss2 = ts.ZuShu(binname)
             ssz = ss2 - ss + 1
             For i = ssz To ss2
                 If RSt <> "" Then
-                    RSt = RSt & "," & Splitter.QuShu(binname, i)
+                    RSt = RSt & "," & ts.QuShu(binname, i)
                 Else
-                    RSt = Splitter.QuShu(binname, i)
+                    RSt = ts.QuShu(binname, i)
                 End If
             Next
             Return RSt
@@ -372,15 +372,15 @@ Public Class LedgerData
 
             newtab = tab.Clone
             Dim ss1, i, j, zb As Integer
-            ss1 = Splitter.ZuShu(tiaojian)
+            ss1 = ts.ZuShu(tiaojian)
             Dim T1(ss1), t2(ss1) As String
             Dim lz(2) As String
-            lz(1) = Splitter.QuShu(lie, 1)
-            lz(2) = Splitter.QuShu(lie, 2)
+            lz(1) = ts.QuShu(lie, 1)
+            lz(2) = ts.QuShu(lie, 2)
 
             For j = 1 To ss1
-                T1(j) = Splitter.QuShu(tiaojian, j).ToLower
-                t2(j) = Splitter.QuShu(tiaojian2, j).ToLower
+                T1(j) = ts.QuShu(tiaojian, j).ToLower
+                t2(j) = ts.QuShu(tiaojian2, j).ToLower
             Next
             For zb = 0 To tab.Rows.Count - 1
 
@@ -421,7 +421,7 @@ Public Class LedgerData
 
             Case "大于等于"
                 Do While x < btab.Rows.Count
-                    If Val(Splitter.Del删除指定的字符(btab.Rows(x).Item(lie).ToString, "%")) < zhi Then
+                    If Val(ts.Del删除指定的字符(btab.Rows(x).Item(lie).ToString, "%")) < zhi Then
                         btab.Rows(x).Delete()
                     Else
                         x += 1
@@ -430,7 +430,7 @@ Public Class LedgerData
             Case "等于"
 
                 Do While i < btab.Rows.Count
-                    If Val(Splitter.Del删除指定的字符(btab.Rows(i).Item(lie).ToString, "%")) <> zhi Then
+                    If Val(ts.Del删除指定的字符(btab.Rows(i).Item(lie).ToString, "%")) <> zhi Then
                         btab.Rows(i).Delete()
                     Else
                         i += 1
@@ -439,7 +439,7 @@ Public Class LedgerData
             Case "小于等于"
 
                 Do While j < btab.Rows.Count
-                    If Val(Splitter.Del删除指定的字符(btab.Rows(j).Item(lie).ToString, "%")) > zhi Then
+                    If Val(ts.Del删除指定的字符(btab.Rows(j).Item(lie).ToString, "%")) > zhi Then
                         btab.Rows(j).Delete()
                     Else
                         j += 1
@@ -448,7 +448,7 @@ Public Class LedgerData
             Case "不等于"
 
                 Do While K < btab.Rows.Count
-                    If Val(Splitter.Del删除指定的字符(btab.Rows(K).Item(lie).ToString, "%")) = zhi Then
+                    If Val(ts.Del删除指定的字符(btab.Rows(K).Item(lie).ToString, "%")) = zhi Then
                         btab.Rows(K).Delete()
                     Else
                         K += 1
@@ -457,7 +457,7 @@ Public Class LedgerData
             Case "趋于±间"
                 If zhi < 0 Then zhi = -zhi
                 Do While ss2 < btab.Rows.Count
-                    vxa = Val(Splitter.Del删除指定的字符(btab.Rows(ss2).Item(lie).ToString, "%")) : If vxa < 0 Then vxa = -vxa
+                    vxa = Val(ts.Del删除指定的字符(btab.Rows(ss2).Item(lie).ToString, "%")) : If vxa < 0 Then vxa = -vxa
                     If vxa > zhi Then
                         btab.Rows(ss2).Delete()
                     Else
@@ -467,7 +467,7 @@ Public Class LedgerData
             Case "趋于±之外"
                 If zhi < 0 Then zhi = -zhi
                 Do While K < btab.Rows.Count
-                    vxaxx = Val(Splitter.Del删除指定的字符(btab.Rows(K).Item(lie).ToString, "%")) : If vxaxx < 0 Then vxaxx = -vxaxx
+                    vxaxx = Val(ts.Del删除指定的字符(btab.Rows(K).Item(lie).ToString, "%")) : If vxaxx < 0 Then vxaxx = -vxaxx
                     If vxaxx <= zhi Then
                         btab.Rows(K).Delete()
                     Else
@@ -490,10 +490,10 @@ Public Class LedgerData
 
             newtab = tab.Clone
             Dim ss1, i, j, zb As Integer
-            ss1 = Splitter.ZuShu(tiaojian)
+            ss1 = ts.ZuShu(tiaojian)
             Dim T1(ss1) As String
             For j = 1 To ss1
-                T1(j) = Splitter.QuShu(tiaojian, j).ToLower
+                T1(j) = ts.QuShu(tiaojian, j).ToLower
             Next
             For zb = 0 To tab.Rows.Count - 1
 
@@ -533,10 +533,10 @@ Public Class LedgerData
                 Dim Tcuzhi(10) As String
                 Dim i, ss As Integer
                 If TiaoJianLie <> "" Then
-                    ss = Splitter.ZuShu(TiChuXian)
+                    ss = ts.ZuShu(TiChuXian)
                     If ss > 0 Then
                         For i = 1 To ss
-                            Tcuzhi(i) = Splitter.QuShu(TiChuXian, i)
+                            Tcuzhi(i) = ts.QuShu(TiChuXian, i)
                         Next
                     End If
                 End If
@@ -613,7 +613,7 @@ Public Class LedgerData
 ErrorHandler:
         UpDatadata = "出错(" & Err.Number & ")：" & Err.Description
     End Function
-    Public Sub SaveEditValue(ByVal Lei As String, ByVal Name As String, ByVal Lie As String, ByVal zhi As String)
+    Public Sub W(ByVal Lei As String, ByVal Name As String, ByVal Lie As String, ByVal zhi As String)
         If Lei <> "" And Name <> "" Then '20080731加入:需求lei name 有指定，
             If Conn.State = ConnectionState.Closed Then Conn.Open()
             Dim ada As New SqlDataAdapter(NewCommand("select * from edit where lei=@p0 and name=@p1 order by id", Lei, Name))
@@ -686,7 +686,7 @@ ErrorHandler:
         findTorowsCount = dset.Tables("b").Rows.Count
     End Function
 
-    Public Sub SaveZhangTaoEditValue(ByVal zt As String, ByVal nian As String, ByVal Lei As String, ByVal Name As String, ByVal Lie As String, ByVal zhi As String)
+    Public Sub W(ByVal zt As String, ByVal nian As String, ByVal Lei As String, ByVal Name As String, ByVal Lie As String, ByVal zhi As String)
         If Lei <> "" And Name <> "" Then
             If Conn.State = ConnectionState.Closed Then Conn.Open()
             Dim ada As New SqlDataAdapter
@@ -778,8 +778,8 @@ ErrorHandler:
 
 
     End Function
-    Public Function ReadEditValue(ByVal Lei As String, ByVal Name As String, ByVal Lie As String) As String
-        ReadEditValue = ""
+    Public Function R(ByVal Lei As String, ByVal Name As String, ByVal Lie As String) As String
+        R = ""
         If Lei <> "" And Name <> "" Then
             Dim dset As New DataSet
             If Val(Lie) > 0 Or Left(Lie, 1) = "0" Then
@@ -791,17 +791,17 @@ ErrorHandler:
                 If Val(Lie) > 0 Or Left(Lie, 1) = "0" Then
                     Dim i As Integer
                     i = Int(Val(Lie)) + 1
-                    ReadEditValue = dset.Tables("edit").Rows(0).Item(i).ToString
+                    R = dset.Tables("edit").Rows(0).Item(i).ToString
                 Else
-                    ReadEditValue = dset.Tables("edit").Rows(0).Item(Lie).ToString
+                    R = dset.Tables("edit").Rows(0).Item(Lie).ToString
                 End If
             Else
             End If
         Else
         End If
     End Function
-    Public Function ReadZhangTaoEditValue(ByVal zt As String, ByVal nian As String, ByVal Lei As String, ByVal Name As String, ByVal Lie As String) As String
-        ReadZhangTaoEditValue = ""
+    Public Function R(ByVal zt As String, ByVal nian As String, ByVal Lei As String, ByVal Name As String, ByVal Lie As String) As String
+        R = ""
         If Lei <> "" And Name <> "" Then
             If zt = "" Then MsgBox("没的指定帐套，在 gl.R中。")
             Dim dset As New DataSet
@@ -823,12 +823,12 @@ ErrorHandler:
                 If Val(Lie) > 0 Or Left(Lie, 1) = "0" Then
                     Dim i As Integer
                     i = Int(Val(Lie)) + 3
-                    ReadZhangTaoEditValue = dset.Tables("edit").Rows(0).Item(i).ToString
+                    R = dset.Tables("edit").Rows(0).Item(i).ToString
                 Else
-                    ReadZhangTaoEditValue = dset.Tables("edit").Rows(0).Item(Lie).ToString
+                    R = dset.Tables("edit").Rows(0).Item(Lie).ToString
                 End If
             Else
-                ReadZhangTaoEditValue = ""
+                R = ""
             End If
         Else
 
@@ -935,10 +935,10 @@ ErrorHandler:
             For i = 0 To com.Items.Count - 1
                 If T = com.Items(i).ToString Then com.SelectedIndex = i : Exit Sub
             Next
-            T = Splitter.QuKongQian(T)
+            T = ts.QuKongQian(T)
             If T <> "" Then
                 For i = 0 To com.Items.Count - 1
-                    If T = Splitter.QuKongQian(com.Items(i).ToString) Then com.SelectedIndex = i : Exit Sub
+                    If T = ts.QuKongQian(com.Items(i).ToString) Then com.SelectedIndex = i : Exit Sub
                 Next
             End If
         End If
@@ -1042,11 +1042,11 @@ ErrorHandler:
         AddTo = ToDataTabDesc(btab, bh, "ASC")
         If btab.Rows.Count = 0 Then Return AddTo
         Dim i, j, rowsi, jishu, z As Integer
-        j = Splitter.ZuShu(lie)
+        j = ts.ZuShu(lie)
         Dim sj() As String
         ReDim sj(j)
         For i = 1 To j
-            sj(i) = Splitter.QuShu(lie, i)
+            sj(i) = ts.QuShu(lie, i)
         Next
         Dim nowbh As String
         nowbh = ""
@@ -1183,11 +1183,11 @@ ErrorHandler:
             AddTo = HiuZongTab汇总一个(tab2, tab2bh, lie)
             '1)汇总要加的，（不排序）
             Dim zs, i, j, z As Integer
-            zs = Splitter.ZuShu(lie)
+            zs = ts.ZuShu(lie)
             Dim sj() As String
             ReDim sj(zs)
             For i = 1 To zs
-                sj(i) = Splitter.QuShu(lie, i)
+                sj(i) = ts.QuShu(lie, i)
             Next
             '2》先添加OldTab的全部到新表，边添加边合并或累加：必须2者双方的编码都排好序
             Dim dba As DataRow
@@ -1233,15 +1233,15 @@ ErrorHandler:
         Dim jishu, j As Integer
         GetNewDateTableStrOrDouble新表 = New DataTable
         If bstring <> "" Then
-            j = Splitter.ZuShu(bstring)
+            j = ts.ZuShu(bstring)
             For jishu = 1 To j
-                GetNewDateTableStrOrDouble新表.Columns.Add(Splitter.QuShu(bstring, jishu), Type.GetType("System.String"))
+                GetNewDateTableStrOrDouble新表.Columns.Add(ts.QuShu(bstring, jishu), Type.GetType("System.String"))
             Next
         End If
         If bdouble <> "" Then
-            j = Splitter.ZuShu(bdouble)
+            j = ts.ZuShu(bdouble)
             For jishu = 1 To j
-                GetNewDateTableStrOrDouble新表.Columns.Add(Splitter.QuShu(bdouble, jishu), Type.GetType("System.Double"))
+                GetNewDateTableStrOrDouble新表.Columns.Add(ts.QuShu(bdouble, jishu), Type.GetType("System.Double"))
             Next
         End If
     End Function
@@ -1287,17 +1287,17 @@ ErrorHandler:
         If btab2 Is Nothing Then Exit Function
         If btab2.Rows.Count = 0 Then Return newtab
         '1候，先添加右表全部行到新表，
-        zs1 = Splitter.ZuShu(btab1lie)
+        zs1 = ts.ZuShu(btab1lie)
         ReDim slz2(zs1)
         If btab1lie <> "" Then
             For j = 1 To zs1
-                slz2(j) = Splitter.QuShu(btab1lie, j)
+                slz2(j) = ts.QuShu(btab1lie, j)
             Next
         End If
-        zs2 = Splitter.ZuShu(tab2zhi)
+        zs2 = ts.ZuShu(tab2zhi)
         ReDim slz(zs2)
         For j = 1 To zs2
-            slz(j) = Splitter.QuShu(tab2zhi, j)
+            slz(j) = ts.QuShu(tab2zhi, j)
         Next
         Dim dr As DataRow
         For j = 0 To btab2.Rows.Count - 1
@@ -1403,12 +1403,12 @@ ErrorHandler:
         If btab1 Is Nothing Then Exit Function
         If btab1.Rows.Count = 0 Then Get左联接文本 = newtab : Exit Function
         Dim z, zs1 As Integer
-        zs1 = Splitter.ZuShu(btab1lie)
+        zs1 = ts.ZuShu(btab1lie)
         Dim slz1(), slz2() As String
         ReDim slz1(zs1)
         If btab1lie <> "" Then
             For z = 1 To zs1
-                slz1(z) = Splitter.QuShu(btab1lie, z)
+                slz1(z) = ts.QuShu(btab1lie, z)
             Next
         End If
         Dim j As Integer, dr As DataRow
@@ -1445,10 +1445,10 @@ ErrorHandler:
         row2 = GetBHrow编号行(btab2, bh2, lzText, True)
         '-----------------------------------------------------------------
         Dim zs, i As Integer
-        zs = Splitter.ZuShu(tab2zhi)
+        zs = ts.ZuShu(tab2zhi)
         ReDim slz2(zs)
         For jishu = 1 To zs
-            slz2(jishu) = Splitter.QuShu(tab2zhi, jishu)
+            slz2(jishu) = ts.QuShu(tab2zhi, jishu)
         Next
 
         For i = row2 To btab2.Rows.Count - 1
@@ -1506,10 +1506,10 @@ ErrorHandler:
         row2 = GetBHrow编号行(btab2, bh2, lzText, True)
         '-----------------------------------------------------------------
         Dim zs As Integer
-        zs = Splitter.ZuShu(tab2zhi)
+        zs = ts.ZuShu(tab2zhi)
         Dim sl(zs) As String
         For i = 1 To zs
-            sl(i) = Splitter.QuShu(tab2zhi, i)
+            sl(i) = ts.QuShu(tab2zhi, i)
         Next
         Dim zdz As Integer
         For i = row2 To btab2.Rows.Count - 1
@@ -1556,12 +1556,12 @@ ErrorHandler:
 
         Dim zhangjie(2) As Integer
         Dim BhLen() As Integer
-        zs = Splitter.ZuShu(zerobh)
+        zs = ts.ZuShu(zerobh)
         ReDim BhLen(zs)
         Dim j As Integer
 
         For i = 1 To zs
-            j = j + Val(Splitter.QuShu(zerobh, i))
+            j = j + Val(ts.QuShu(zerobh, i))
             BhLen(i) = j
             If j = c(1) Then zhangjie(1) = i
             If j = c(2) Then zhangjie(2) = i
@@ -1573,10 +1573,10 @@ ErrorHandler:
         Dim Getsumlie As String
         Getsumlie = ""
         Dim zsSum As Integer
-        zsSum = Splitter.ZuShu(sumlie)
+        zsSum = ts.ZuShu(sumlie)
         Dim Lz(zsSum) As Double, Lzm(zsSum) As String, xk As Integer
         For i = 1 To zsSum
-            Lzm(i) = Splitter.QuShu(sumlie, i)
+            Lzm(i) = ts.QuShu(sumlie, i)
         Next
         With tab
 
@@ -1638,11 +1638,11 @@ ErrorHandler:
     End Sub
     Public Sub HeJi增一行合计(ByRef tab As DataTable, ByVal bh As String, ByVal sumlie As String, ByVal Wei As Integer)
         Dim zsSum As Integer
-        zsSum = Splitter.ZuShu(sumlie)
+        zsSum = ts.ZuShu(sumlie)
         Dim Lzm(zsSum) As String, hj(zsSum) As Double, i As Integer
         Dim j As Integer
         For i = 1 To zsSum
-            Lzm(i) = Splitter.QuShu(sumlie, i)
+            Lzm(i) = ts.QuShu(sumlie, i)
         Next
 
         '3）计算加一级的总和
@@ -1673,11 +1673,11 @@ ErrorHandler:
     Public Sub DelRowTab删零行(ByRef tab As DataTable, ByVal lie As String, Optional ByVal GX更新 As Boolean = False)
         If tab.Rows.Count > 0 Then
             Dim zs, i, j, k As Integer
-            zs = Splitter.ZuShu(lie)
+            zs = ts.ZuShu(lie)
             Dim slie() As String
             ReDim slie(zs)
             For i = 1 To zs
-                slie(i) = Splitter.QuShu(lie, i)
+                slie(i) = ts.QuShu(lie, i)
             Next
             If GX更新 = False Then
                 Dim bl As Boolean
@@ -1715,11 +1715,11 @@ ErrorHandler:
     Public Sub DelRowTab删空行(ByRef tab As DataTable, ByVal lie As String, Optional ByVal GX更新 As Boolean = False)
         If tab.Rows.Count > 0 Then
             Dim zs, i, j, k As Integer
-            zs = Splitter.ZuShu(lie)
+            zs = ts.ZuShu(lie)
             Dim slie() As String
             ReDim slie(zs)
             For i = 1 To zs
-                slie(i) = Splitter.QuShu(lie, i)
+                slie(i) = ts.QuShu(lie, i)
             Next
             If GX更新 = False Then
                 Dim bl As Boolean
@@ -1804,12 +1804,12 @@ ErrorHandler:
                 Next
             End If
         Else 'else 后 tablie 列名不可相同，tablie可以不等于tabie
-            zs = Splitter.ZuShu(tab1lie)
+            zs = ts.ZuShu(tab1lie)
             ReDim sj1(zs), sj2(zs)
             FHtab = tab1.Clone
             For i = 1 To zs
-                sj1(i) = Splitter.QuShu(tab1lie, i)
-                sj2(i) = Splitter.QuShu(tab2lie, i)
+                sj1(i) = ts.QuShu(tab1lie, i)
+                sj2(i) = ts.QuShu(tab2lie, i)
             Next
             If tab1.Rows.Count > 0 Then
                 Dim j As Integer, dr1 As DataRow
@@ -1867,16 +1867,16 @@ ErrorHandler:
         SrcTab = ToDataTabDesc(btab, FZ, "ASC")
         If btab.Rows.Count = 0 Then Return SrcTab
         Dim zsFZ As Integer, zsHB As Integer
-        zsFZ = Splitter.ZuShu(FZ)
-        zsHB = Splitter.ZuShu(Hbzong)
+        zsFZ = ts.ZuShu(FZ)
+        zsHB = ts.ZuShu(Hbzong)
         Dim Slz(zsFZ), Sdz(zsHB), LasFz(zsFZ) As String
         Dim HeJiLz(zsHB) As Double
         For i = 1 To zsFZ
-            Slz(i) = Splitter.QuShu(FZ, i) '分组的列，
+            Slz(i) = ts.QuShu(FZ, i) '分组的列，
             LasFz(i) = ""
         Next
         For i = 1 To zsHB '合并的项目，
-            Sdz(i) = Splitter.QuShu(Hbzong, i)
+            Sdz(i) = ts.QuShu(Hbzong, i)
             HeJiLz(i) = 0
         Next
         '2)再取分组的第一行，扫描下面所有分组一样的行，合并要合并的列(LZ次)
@@ -1927,11 +1927,11 @@ ErrorHandler:
     ByVal FenZuLie As String, ByVal ZuZhi As String, ByVal GetLie As String) As DataTable
         Dim Ztab As New DataTable, ii As Integer
         Ztab = GetNewDateTableStrOrDouble新表("lie", "")
-        For ii = 1 To Splitter.ZuShu(ZuZhi)
+        For ii = 1 To ts.ZuShu(ZuZhi)
             Dim dr1 As DataRow
             dr1 = Nothing
             dr1 = Ztab.NewRow
-            dr1.Item("lie") = Splitter.QuShu(ZuZhi, ii)
+            dr1.Item("lie") = ts.QuShu(ZuZhi, ii)
             Ztab.Rows.Add(dr1)
         Next
         Dim Pzutab, Bdaytab, feilei, newtab As DataTable, i, zs, j As Integer
@@ -1942,11 +1942,11 @@ ErrorHandler:
         Bdaytab = ToDataTabDesc(tab, FenZuLie, "ASC")
         newtab = New DataTable
         newtab = GetNewDateTableStrOrDouble新表(FanHuiLie & "," & ZuZhi & ",qita", "")
-        zs = Splitter.ZuShu(FanHuiLie)
+        zs = ts.ZuShu(FanHuiLie)
         Dim dr As DataRow
         ReDim sFan(zs)
         For i = 1 To zs
-            sFan(i) = Splitter.QuShu(FanHuiLie, i)
+            sFan(i) = ts.QuShu(FanHuiLie, i)
         Next
 
         Dim bl As Boolean
@@ -2024,11 +2024,11 @@ ErrorHandler:
         Dim zs, i As Integer, slie(), DuiY() As String
         '-----------------------------------------
         If tab1.Rows.Count > 0 Then
-            zs = Splitter.ZuShu(tab1lie)
+            zs = ts.ZuShu(tab1lie)
             ReDim slie(zs), DuiY(zs)
             For i = 1 To zs
-                slie(i) = Splitter.QuShu(tab1lie, i)
-                DuiY(i) = Splitter.QuShu(DuiYing1, i)
+                slie(i) = ts.QuShu(tab1lie, i)
+                DuiY(i) = ts.QuShu(DuiYing1, i)
             Next
             Dim j As Integer
             Dim dr As DataRow
@@ -2043,11 +2043,11 @@ ErrorHandler:
         End If
         If tab2.Rows.Count > 0 Then
             Dim slie2(), DuiY2() As String
-            zs = Splitter.ZuShu(tab2lie)
+            zs = ts.ZuShu(tab2lie)
             ReDim slie2(zs), DuiY2(zs)
             For i = 1 To zs
-                slie2(i) = Splitter.QuShu(tab2lie, i)
-                DuiY2(i) = Splitter.QuShu(Duiying2, i)
+                slie2(i) = ts.QuShu(tab2lie, i)
+                DuiY2(i) = ts.QuShu(Duiying2, i)
             Next
             Dim j As Integer
             Dim dr As DataRow
@@ -2077,10 +2077,10 @@ ErrorHandler:
         If Text <> "" Then
             If tab Is Nothing = False Then
                 Dim zusu, i, j As Integer, lie2 As String
-                zusu = Splitter.ZuShu(Text)
+                zusu = ts.ZuShu(Text)
                 For i = 1 To zusu
                     lie2 = ""
-                    lie2 = Splitter.QuShu(Text, i)
+                    lie2 = ts.QuShu(Text, i)
                     For j = 0 To tab.Columns.Count - 1
                         If lie2 = tab.Columns(j).ColumnName Then
                             If Del表中没有的列对字符删除 = "" Then
@@ -2104,7 +2104,7 @@ ByVal tab2追加列别名 As String) As DataTable
         If tab2追加列别名 = "" Then lieziduan = tab2追加列
         Dim winlzu As Integer
         Dim lzzz() As String
-        winlzu = Splitter.ZuShu(lieziduan)
+        winlzu = ts.ZuShu(lieziduan)
         If lieziduan = "" Then Return Tab1
         Dim ztab As New DataTable
         ztab = GetNewDateTableStrOrDouble新表("#bhlie,#zhi", "")
@@ -2126,11 +2126,11 @@ ByVal tab2追加列别名 As String) As DataTable
         tab2xin.LianJieCol联接列 = tab2连接列
         tab2xin.SelectCol返回文本列 = tab2追加列
         tab2xin.SelectAsCol返回列别名 = tab2追加列别名
-        newzuolian = LJ_OUTERJoin联接(tab2shuju, tab2xin, 连接方式.z左)
+        newzuolian = LJ_OUTERJoin联接(tab2shuju, tab2xin, 连接方式.左联接)
         ReDim lzzz(winlzu)
         Dim z As Integer
         For z = 1 To winlzu
-            lzzz(z) = Splitter.QuShu(lieziduan, z)
+            lzzz(z) = ts.QuShu(lieziduan, z)
         Next
         '放到tab1
         Dim jishu, j As Integer
@@ -2149,7 +2149,7 @@ ByVal tab2追加列别名 As String) As DataTable
 
     End Function
     Public Function LJ_OUTERJoin联接(ByVal Gettab1 As LianJieBiao联接表结构, ByVal Gettab2 As LianJieBiao联接表结构, _
-    ByVal fanshi As 连接方式) As DataTable
+    Optional ByVal fanshi As 连接方式 = 连接方式.左联接) As DataTable
         Dim tab1, tab2 As New LianJieBiao联接表结构
         If fanshi = 连接方式.y右 Then '颠到一下最简单
             tab1 = Gettab2 : tab2 = Gettab1
@@ -2165,7 +2165,7 @@ ByVal tab2追加列别名 As String) As DataTable
         If tab1.SelectCol返回文本列 <> "" Then
             slz1 = tab1.SelectCol返回文本列
             alllz = alllz & "," & tab1.SelectCol返回文本列
-            zi = Splitter.ZuShu(tab1.SelectCol返回文本列)
+            zi = ts.ZuShu(tab1.SelectCol返回文本列)
             For zj = 1 To zi
                 gettypes = gettypes & ",System.String"
             Next
@@ -2177,7 +2177,7 @@ ByVal tab2追加列别名 As String) As DataTable
                 slz1 = slz1 & "," & tab1.SelectCol返回数值列
             End If
             alllz = alllz & "," & tab1.SelectCol返回数值列
-            zi = Splitter.ZuShu(tab1.SelectCol返回数值列)
+            zi = ts.ZuShu(tab1.SelectCol返回数值列)
             For zj = 1 To zi
                 gettypes = gettypes & ",System.Double"
             Next
@@ -2185,7 +2185,7 @@ ByVal tab2追加列别名 As String) As DataTable
         If tab2.SelectCol返回文本列 <> "" Then
             slz2 = tab2.SelectCol返回文本列
             alllz = alllz & "," & tab2.SelectCol返回文本列
-            zi = Splitter.ZuShu(tab2.SelectCol返回文本列)
+            zi = ts.ZuShu(tab2.SelectCol返回文本列)
             For zj = 1 To zi
                 gettypes = gettypes & ",System.String"
             Next
@@ -2197,7 +2197,7 @@ ByVal tab2追加列别名 As String) As DataTable
                 slz2 = slz2 & "," & tab2.SelectCol返回数值列
             End If
             alllz = alllz & "," & tab2.SelectCol返回数值列
-            zi = Splitter.ZuShu(tab2.SelectCol返回数值列)
+            zi = ts.ZuShu(tab2.SelectCol返回数值列)
             For zj = 1 To zi
                 gettypes = gettypes & ",System.Double"
             Next
@@ -2223,18 +2223,18 @@ ByVal tab2追加列别名 As String) As DataTable
         newTAB = Get生成datatab(alllz, gettypes)
         '按连接类型添加行到新表，
         If tab1.tab.Rows.Count > 0 Then
-            tags1 = Splitter.ZuShu(slz1)
+            tags1 = ts.ZuShu(slz1)
             If slz1 <> "" Then
                 ReDim sgetx(tags1)
                 For zj = 1 To tags1
-                    sgetx(zj) = Splitter.QuShu(slz1, zj)
+                    sgetx(zj) = ts.QuShu(slz1, zj)
                 Next
             End If
-            tags2 = Splitter.ZuShu(slz12)
+            tags2 = ts.ZuShu(slz12)
             If slz12 <> "" Then
                 ReDim sputx(tags2)
                 For zj = 1 To tags2
-                    sputx(zj) = Splitter.QuShu(slz12, zj)
+                    sputx(zj) = ts.QuShu(slz12, zj)
                 Next
             End If
             Dim i As Integer
@@ -2260,19 +2260,19 @@ ByVal tab2追加列别名 As String) As DataTable
         If tab2.tab Is Nothing = False Then
             If tab2.tab.Rows.Count > 0 Then
                 Dim tagss1 As Integer, tagss2 As Integer, tagss3 As Integer
-                tagss1 = Splitter.ZuShu(slz2)
+                tagss1 = ts.ZuShu(slz2)
                 If slz2 <> "" Then
                     ReDim sgetx(tagss1)
                     For zj = 1 To tagss1
-                        sgetx(zj) = Splitter.QuShu(slz2, zj)
+                        sgetx(zj) = ts.QuShu(slz2, zj)
                     Next
                 End If
 
-                tagss2 = Splitter.ZuShu(slz22)
+                tagss2 = ts.ZuShu(slz22)
                 If slz22 <> "" Then
                     ReDim sputx(tagss2)
                     For tags3 = 1 To tagss2
-                        sputx(tags3) = Splitter.QuShu(slz22, tags3)
+                        sputx(tags3) = ts.QuShu(slz22, tags3)
                     Next
                     For tagss1 = 0 To tab2.tab.Rows.Count - 1
                         Dim dr As DataRow
@@ -2298,11 +2298,11 @@ ByVal tab2追加列别名 As String) As DataTable
             ElseIf fanshi <> 连接方式.q全 Then
                 '将第二条件的相同者共用一个
                 Dim tabsu, ss2 As Integer, sputx2() As String
-                tabsu = retab.Rows.Count : ss2 = Splitter.ZuShu(slz22)
+                tabsu = retab.Rows.Count : ss2 = ts.ZuShu(slz22)
                 If slz22 <> "" Then
                     ReDim sputx2(ss2)
                     For zj = 1 To ss2
-                        sputx2(zj) = Splitter.QuShu(slz22, zj)
+                        sputx2(zj) = ts.QuShu(slz22, zj)
                     Next
                 End If
                 Dim tishadengyu, nowbh As String
@@ -2354,20 +2354,20 @@ ByVal tab2追加列别名 As String) As DataTable
         Dim ZSu, i As Integer
 
 
-        ZSu = Splitter.ZuShu(T1)
+        ZSu = ts.ZuShu(T1)
         GetNewText = ""
         For i = 1 To ZSu
-            If Splitter.QuShu(t2, i) <> "" Then
+            If ts.QuShu(t2, i) <> "" Then
                 If GetNewText <> "" Then
-                    GetNewText = GetNewText & "," & Splitter.QuShu(t2, i)
+                    GetNewText = GetNewText & "," & ts.QuShu(t2, i)
                 Else
-                    GetNewText = Splitter.QuShu(t2, i)
+                    GetNewText = ts.QuShu(t2, i)
                 End If
             Else
                 If GetNewText <> "" Then
-                    GetNewText = GetNewText & "," & Splitter.QuShu(T1, i)
+                    GetNewText = GetNewText & "," & ts.QuShu(T1, i)
                 Else
-                    GetNewText = Splitter.QuShu(T1, i)
+                    GetNewText = ts.QuShu(T1, i)
                 End If
             End If
         Next
@@ -2378,13 +2378,13 @@ ByVal tab2追加列别名 As String) As DataTable
             Dim ytext As String
             Dim tab As New DataTable, i, Zs As Integer
             tab = GetNewDateTableStrOrDouble新表("col1,col2", "")
-            Zs = Splitter.ZuShu(text)
+            Zs = ts.ZuShu(text)
             For i = 1 To Zs
                 Dim dr As DataRow
                 dr = tab.NewRow
-                ytext = Splitter.QuShu(text, i)
-                dr(0) = Splitter.GetGangText树杠(ytext, TextSet.TextSet.Gang树杠前后.s树杠前)
-                dr(1) = Splitter.GetGangText树杠(ytext, TextSet.TextSet.Gang树杠前后.h后)
+                ytext = ts.QuShu(text, i)
+                dr(0) = ts.GetGangText树杠(ytext, TextSet.TextSet.Gang树杠前后.树杠前)
+                dr(1) = ts.GetGangText树杠(ytext, TextSet.TextSet.Gang树杠前后.树杠后)
                 tab.Rows.Add(dr)
             Next
             Return tab
@@ -2394,16 +2394,16 @@ ByVal tab2追加列别名 As String) As DataTable
     End Function
     Public Function Get生成datatab(ByVal lie As String, ByVal types As String) As DataTable
         Dim Zs As Integer
-        Zs = Splitter.ZuShu(lie)
+        Zs = ts.ZuShu(lie)
         If Zs > 0 Then
             Dim tab As New DataTable, i As Integer
             For i = 1 To Zs
                 Dim sdz As DataColumn
                 '建立datacolum对象
                 sdz = New DataColumn
-                sdz.DataType = Type.GetType(Splitter.QuShu(types, i))
+                sdz.DataType = Type.GetType(ts.QuShu(types, i))
                 '将这个对象连接在与你所建立的column的名字，
-                sdz.ColumnName = Splitter.QuShu(lie, i)
+                sdz.ColumnName = ts.QuShu(lie, i)
                 tab.Columns.Add(sdz)
             Next
             Return tab
@@ -2416,13 +2416,13 @@ ByVal tab2追加列别名 As String) As DataTable
         Dim newtab As New DataTable
         If text <> "" Then
             Dim Zs, i As Integer
-            Zs = Splitter.ZuShu(text)
+            Zs = ts.ZuShu(text)
             Dim R_tab As New DataTable
             R_tab = GetNewDateTableStrOrDouble新表("col1", "")
             For i = 1 To Zs
                 Dim dr As DataRow, gtext As String
                 dr = R_tab.NewRow
-                gtext = Splitter.QuShu(text, i)
+                gtext = ts.QuShu(text, i)
                 If gtext <> "" Then dr(0) = gtext
                 R_tab.Rows.Add(dr)
             Next
@@ -2433,10 +2433,10 @@ ByVal tab2追加列别名 As String) As DataTable
             lianjie2.tab = tab
             lianjie2.LianJieCol联接列 = bhlie
             lianjie2.SelectCol返回文本列 = GetLie
-            If Splitter.ZuShu(GetLie) = 1 Then lianjie2.SelectAsCol返回列别名 = "col2"
+            If ts.ZuShu(GetLie) = 1 Then lianjie2.SelectAsCol返回列别名 = "col2"
             '----------
             Dim newtab_LJ As DataTable
-            newtab_LJ = LJ_OUTERJoin联接(lianjie1, lianjie2, 连接方式.z左)
+            newtab_LJ = LJ_OUTERJoin联接(lianjie1, lianjie2, 连接方式.左联接)
             Return newtab_LJ
         Else
         End If
@@ -2454,11 +2454,14 @@ ByVal tab2追加列别名 As String) As DataTable
         Public g_dengLuJieMian打开时的界面 As String
     End Structure
     Public Enum BanBen版本说明
-        ss三人 = 0
-        lr六人 = 1
-        es二十 = 2
-        ws五十 = 3
-        wx无限 = 4
+        标准版 = 0
+        试用版 = 1
+        银牌版 = 2
+        金牌版 = 3
+        无限制版 = 4
+        免费版 = 0
+        ban免费版 = 0
+        未验证试用版 = 0
         dingzhi定制开发 = 5
         jh要激活日期 = 6
     End Enum
@@ -2470,10 +2473,10 @@ ByVal tab2追加列别名 As String) As DataTable
         Public G_zhangTaoName As String
         Public G_YongHuName As String
         Public G_nian As String
-        Public Month As String
-        Public Day As String
-        Public Edition As String
-        Public Theme As String
+        Public G_Yue As String
+        Public G_ri As String
+        Public G_BanBen As String
+        Public G_ZhuTi As String
         Public G_ZhuTiName As String
         Public G_ZhuTiAllName As String
         Public bm编码规 As bh编码规则
@@ -2481,7 +2484,7 @@ ByVal tab2追加列别名 As String) As DataTable
         Public g_YongHu权限 As String
         Public g_GeXing用户个性化 As YongHu用户个性化
 
-        Public ReportNumber As String
+        Public BaoBiaoShuJuHao As String
         Public G_wangLuoBaoBiao报表规则设置 As String
         Public G_GongGongOrKaifa As String
         Public G_bb版本ForGongGong As BanBen版本说明
@@ -2530,7 +2533,7 @@ ByVal tab2追加列别名 As String) As DataTable
 
     End Structure
     Public Enum 连接方式
-        z左 = 0
+        左联接 = 0
         y右 = 1
         q全 = 2
     End Enum
@@ -2547,11 +2550,11 @@ ByVal tab2追加列别名 As String) As DataTable
         Dim bl As Boolean, zi, z As Integer
         bl = False
         If Trim(LJ1.FH返回的列) <> "" Then
-            zi = Splitter.ZuShu(LJ1.FH返回的列)
+            zi = ts.ZuShu(LJ1.FH返回的列)
             For z = 1 To zi
-                GetlianJieSQL = GetlianJieSQL & LJ1.TabbName表别名 & "." & Splitter.QuShu(LJ1.FH返回的列, z)
+                GetlianJieSQL = GetlianJieSQL & LJ1.TabbName表别名 & "." & ts.QuShu(LJ1.FH返回的列, z)
                 If LJ1.FHb返回的列别名 <> "" Then
-                    GetlianJieSQL = GetlianJieSQL & " as " & Splitter.QuShu(LJ1.FHb返回的列别名, z)
+                    GetlianJieSQL = GetlianJieSQL & " as " & ts.QuShu(LJ1.FHb返回的列别名, z)
                 End If
                 If z < zi Then
                     GetlianJieSQL = GetlianJieSQL & ","
@@ -2562,12 +2565,12 @@ ByVal tab2追加列别名 As String) As DataTable
             bl = True
         End If
         If Trim(lj2.FH返回的列) <> "" Then
-            zi = Splitter.ZuShu(lj2.FH返回的列)
+            zi = ts.ZuShu(lj2.FH返回的列)
             If bl = True Then GetlianJieSQL = GetlianJieSQL & ","
             For z = 1 To zi
-                GetlianJieSQL = GetlianJieSQL & lj2.TabbName表别名 & "." & Splitter.QuShu(lj2.FH返回的列, z)
+                GetlianJieSQL = GetlianJieSQL & lj2.TabbName表别名 & "." & ts.QuShu(lj2.FH返回的列, z)
                 If lj2.FHb返回的列别名 <> "" Then
-                    GetlianJieSQL = GetlianJieSQL & " as " & Splitter.QuShu(lj2.FHb返回的列别名, z)
+                    GetlianJieSQL = GetlianJieSQL & " as " & ts.QuShu(lj2.FHb返回的列别名, z)
                 End If
                 If z < zi Then
                     GetlianJieSQL = GetlianJieSQL & ","
@@ -2578,12 +2581,12 @@ ByVal tab2追加列别名 As String) As DataTable
             bl = True
         End If
         If Trim(lj3.FH返回的列) <> "" Then
-            zi = Splitter.ZuShu(lj3.FH返回的列)
+            zi = ts.ZuShu(lj3.FH返回的列)
             If bl = True Then GetlianJieSQL = GetlianJieSQL & ","
             For z = 1 To zi
-                GetlianJieSQL = GetlianJieSQL & lj3.TabbName表别名 & "." & Splitter.QuShu(lj3.FH返回的列, z)
+                GetlianJieSQL = GetlianJieSQL & lj3.TabbName表别名 & "." & ts.QuShu(lj3.FH返回的列, z)
                 If lj3.FHb返回的列别名 <> "" Then
-                    GetlianJieSQL = GetlianJieSQL & " as " & Splitter.QuShu(lj3.FHb返回的列别名, z)
+                    GetlianJieSQL = GetlianJieSQL & " as " & ts.QuShu(lj3.FHb返回的列别名, z)
                 End If
                 If z < zi Then
                     GetlianJieSQL = GetlianJieSQL & ","
@@ -2594,12 +2597,12 @@ ByVal tab2追加列别名 As String) As DataTable
             bl = True
         End If
         If Trim(lj4.FH返回的列) <> "" Then
-            zi = Splitter.ZuShu(lj4.FH返回的列)
+            zi = ts.ZuShu(lj4.FH返回的列)
             If bl = True Then GetlianJieSQL = GetlianJieSQL & ","
             For z = 1 To zi
-                GetlianJieSQL = GetlianJieSQL & lj4.TabbName表别名 & "." & Splitter.QuShu(lj4.FH返回的列, z)
+                GetlianJieSQL = GetlianJieSQL & lj4.TabbName表别名 & "." & ts.QuShu(lj4.FH返回的列, z)
                 If lj4.FHb返回的列别名 <> "" Then
-                    GetlianJieSQL = GetlianJieSQL & " as " & Splitter.QuShu(lj4.FHb返回的列别名, z)
+                    GetlianJieSQL = GetlianJieSQL & " as " & ts.QuShu(lj4.FHb返回的列别名, z)
                 End If
                 If z < zi Then
                     GetlianJieSQL = GetlianJieSQL & ","

@@ -1,6 +1,6 @@
 Public Class easyFileSave
     Public Gbid刚保存的文件bid号 As String = ""
-    Private gllei As New LedgerData(True)
+    Private gllei As New gl(True)
     ''' <summary>
     ''' Returns an empty string on success, otherwise a message. An empty bid adds a new record; a
     ''' given bid replaces that record.
@@ -41,7 +41,7 @@ Public Class easyFileSave
 
             Dim thebid As String
             If bid = "" Then
-                thebid = gllei.Splitter.GetRnd生成随机字符(Date.Now, 6, "0", "")
+                thebid = gllei.ts.GetRnd生成随机字符(Date.Now, 6, "0", "")
             Else
                 thebid = bid
             End If

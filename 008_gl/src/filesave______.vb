@@ -1,5 +1,5 @@
 Public Class filesave文件系统窗体
-    Public WithEvents FileStore As FileSet文件控制
+    Public WithEvents bxfilelei As FileSet文件控制
     Private bgset As New SetGrid
     Public bonly只读 As Boolean
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
@@ -15,9 +15,9 @@ Public Class filesave文件系统窗体
             If mynames <> "" Then
                 '存储该文件
                 Dim msga As String
-                ' FileStore calls return an empty string on success and a message text on failure.
+                ' bxfilelei calls return an empty string on success and a message text on failure.
                 ' The same rule applies to delete and download.
-                msga = FileStore.AddFile("", filename, "", "", False)
+                msga = bxfilelei.AddFile("", filename, "", "", False)
                 If msga <> "" Then
                     ' Clears any progress text the upload events already wrote, so a failed add
                     ' does not leave a "成功" message showing.
@@ -36,7 +36,7 @@ Public Class filesave文件系统窗体
     ''' <remarks></remarks>
     Sub Wgrid()
         Dim mytable As New DataTable
-        mytable = FileStore.Gettab条件("")
+        mytable = bxfilelei.Gettab条件("")
 
         ' Row 0 is the header, so the grid gets one row per file plus one. With no files only the
         ' header row stays, and the fill and size loops are skipped.
@@ -50,20 +50,20 @@ Public Class filesave文件系统窗体
                 ' Column 2 is filled with the raw byte count and then replaced by the readable
                 ' size text. Val turns non-numeric text into 0. This only works because every
                 ' refill writes fresh raw values first.
-                Grid1.Cell(i, 2).Text = FileStore.Get大小属性(CLng(Val(Grid1.Cell(i, 2).Text)))
+                Grid1.Cell(i, 2).Text = bxfilelei.Get大小属性(CLng(Val(Grid1.Cell(i, 2).Text)))
             Next
         End If
         bgset.AutoFit自动调整列宽(Grid1)
     End Sub
 
-    Private Sub FileStore_w写入前打开文件(ByVal name As String, ByVal filename真文件名 As String) Handles FileStore.w写入前打开文件
+    Private Sub FileStore_w写入前打开文件(ByVal name As String, ByVal filename真文件名 As String) Handles bxfilelei.w写入前打开文件
         ' DoEvents around the label update lets it repaint while a long transfer is still running.
         Application.DoEvents()
         Label2.Text = "打开文件 " & name & " 成功"
         Application.DoEvents()
     End Sub
 
-    Private Sub FileStore_w写入数据库成功(ByVal name As String, ByVal filename真文件名 As String) Handles FileStore.w写入数据库成功
+    Private Sub FileStore_w写入数据库成功(ByVal name As String, ByVal filename真文件名 As String) Handles bxfilelei.w写入数据库成功
         Application.DoEvents()
         Label2.Text = "上传 " & name & " 成功"
         Application.DoEvents()
@@ -84,7 +84,7 @@ Public Class filesave文件系统窗体
         ' FirstRow 0 is the header, so only rows 1 and up name a stored file.
         If Grid1.Selection.FirstRow > 0 Then
             If MsgBox("真的要删除吗？", MsgBoxStyle.Information + MsgBoxStyle.YesNo, "提示") = MsgBoxResult.Yes Then
-                Dim msga = FileStore.DelRow删(bgset.MeCell(Grid1, Grid1.Selection.FirstRow, "文件名"), "")
+                Dim msga = bxfilelei.DelRow删(bgset.MeCell(Grid1, Grid1.Selection.FirstRow, "文件名"), "")
                 If msga <> "" Then
                     MsgBox(msga, MsgBoxStyle.Exclamation, "提示")
 
@@ -118,7 +118,7 @@ Public Class filesave文件系统窗体
             SaveFileDialog1.DefaultExt = System.IO.Path.GetExtension(SaveFileDialog1.FileName)
             If SaveFileDialog1.ShowDialog = System.Windows.Forms.DialogResult.OK Then
                 If SaveFileDialog1.FileName <> "" Then
-                    Dim mydao = FileStore.DownLoad下载(bgset.MeCell(Grid1, Grid1.Selection.FirstRow, "文件名"), SaveFileDialog1.FileName)
+                    Dim mydao = bxfilelei.DownLoad下载(bgset.MeCell(Grid1, Grid1.Selection.FirstRow, "文件名"), SaveFileDialog1.FileName)
 
                     If mydao <> "" Then
                         MsgBox(mydao, MsgBoxStyle.Exclamation, "提示")
@@ -132,13 +132,13 @@ Public Class filesave文件系统窗体
         End If
     End Sub
 
-    Private Sub FileStore_ReadEnd读完数据库(ByVal name As String, ByVal filename真文件名 As String, ByVal count总数 As Integer) Handles FileStore.ReadEnd读完数据库
+    Private Sub FileStore_ReadEnd读完数据库(ByVal name As String, ByVal filename真文件名 As String, ByVal count总数 As Integer) Handles bxfilelei.ReadEnd读完数据库
         Application.DoEvents()
         Label2.Text = "已读取: " & name
         Application.DoEvents()
     End Sub
 
-    Private Sub FileStore_WrithEnd写入文件完成(ByVal name As String, ByVal path实际路径 As String, ByVal row第几个 As Integer) Handles FileStore.WrithEnd写入文件完成
+    Private Sub FileStore_WrithEnd写入文件完成(ByVal name As String, ByVal path实际路径 As String, ByVal row第几个 As Integer) Handles bxfilelei.WrithEnd写入文件完成
         Application.DoEvents()
         Label2.Text = "保存: " & name & "至 " & path实际路径 & " 完成"
         Application.DoEvents()
@@ -158,8 +158,8 @@ Public Class filesave文件系统窗体
 
         ' 此调用是 Windows 窗体设计器所必需的。
         InitializeComponent()
-        ' FileStore must exist before Load runs, because Load calls Wgrid.
-        FileStore = New FileSet文件控制(zt账套, zhuti主体, nian年, lei类, xi系统, yue月)
+        ' bxfilelei must exist before Load runs, because Load calls Wgrid.
+        bxfilelei = New FileSet文件控制(zt账套, zhuti主体, nian年, lei类, xi系统, yue月)
         bonly只读 = only只读
         ' Read-only mode only hides the add and delete buttons. Download and refresh stay
         ' available.

@@ -2,7 +2,7 @@ Imports System.Windows.Forms
 
 Public Class KongJian
 
-    Dim lei As New LedgerData(False)
+    Dim lei As New gl(False)
     Dim T As New TextSet.TextSet
     ''' <summary>
     ''' While True, AfterSelect leaves node icons untouched.
@@ -20,10 +20,10 @@ Public Class KongJian
     Sub ComboAddText(ByVal com As ComboBox, ByVal text As String)
         ' Items are 1-based in QuShu; the list is cleared first, and DropDownList stops the user
         ' typing values outside it.
-        Dim shu As Integer = lei.Splitter.ZuShu(text)
+        Dim shu As Integer = lei.ts.ZuShu(text)
         com.Items.Clear()
         For i As Integer = 1 To shu
-            com.Items.Add(lei.Splitter.QuShu(text, i))
+            com.Items.Add(lei.ts.QuShu(text, i))
         Next
         com.DropDownStyle = ComboBoxStyle.DropDownList
     End Sub
@@ -74,7 +74,7 @@ Public Class KongJian
             Else
                 ' A next visible node whose QuKongQian part is longer than this node's gives
                 ' selected icon 1; otherwise 0.
-                If Len(lei.Splitter.QuKongQian(e.Node.NextVisibleNode.Text)) > Len(lei.Splitter.QuKongQian(e.Node.Text)) Then
+                If Len(lei.ts.QuKongQian(e.Node.NextVisibleNode.Text)) > Len(lei.ts.QuKongQian(e.Node.Text)) Then
                     e.Node.SelectedImageIndex = 1
                 Else
                     e.Node.SelectedImageIndex = 0
@@ -171,7 +171,7 @@ Public Class KongJian
     Public Sub DelKongQianText()
         Dim qu As String
         For Each nod As TreeNode In TreeView1.Nodes
-            qu = lei.Splitter.QuKongQian(nod.Text)
+            qu = lei.ts.QuKongQian(nod.Text)
             If Len(nod.Text) > Len(qu) Then
                 ' Drops the QuKongQian part plus one following character. Example: a 9-character
                 ' text whose QuKongQian part has 4 characters keeps Mid(text, 6, 4).
@@ -184,7 +184,7 @@ Public Class KongJian
         Dim qu As String
         Dim node As New TreeNode
         For Each node In Nod.Nodes
-            qu = lei.Splitter.QuKongQian(node.Text)
+            qu = lei.ts.QuKongQian(node.Text)
             If Len(node.Text) > Len(qu) Then
                 node.Text = Mid(node.Text, Len(qu) + 2, Len(node.Text) - Len(qu) - 1)
             End If
@@ -281,7 +281,7 @@ Public Class KongJian
     Public Function forBianhaoGetNodText(ByVal bh As String) As String
         Dim Str As String = ""
         For Each Nod As TreeNode In TreeView1.Nodes
-            If lei.Splitter.QuKongQian(Nod.Text).ToLower = bh.ToLower Then
+            If lei.ts.QuKongQian(Nod.Text).ToLower = bh.ToLower Then
                 Return Nod.Text
             End If
 
@@ -298,7 +298,7 @@ Public Class KongJian
         ' against it by the caller.
         If bh = "" Then Return Nothing
         For Each Nod As TreeNode In n.Nodes
-            If lei.Splitter.QuKongQian(Nod.Text).ToLower = bh.ToLower Then
+            If lei.ts.QuKongQian(Nod.Text).ToLower = bh.ToLower Then
 
                 Return Nod
             End If
@@ -379,7 +379,7 @@ Public Class KongJian
     Private Sub Edit修改编号统一(ByVal Nod As TreeNode, ByVal oldbh As String)
         Dim bh As String
         If Nod Is Nothing = False Then
-            bh = lei.Splitter.QuKongQian(Nod.Text)
+            bh = lei.ts.QuKongQian(Nod.Text)
             For Each zi As TreeNode In Nod.Nodes
                 If zi Is Nothing = False Then
                     ' Only Len(oldbh) is used: the child's first Len(oldbh) characters are
@@ -389,7 +389,7 @@ Public Class KongJian
                     If zi.LastNode Is Nothing = False Then
                         ' Grandchildren are cut at the length of the child's new code, so their
                         ' prefixes line up only when each new code is as long as the old one.
-                        Edit修改编号统一(zi, lei.Splitter.QuKongQian(zi.Text))
+                        Edit修改编号统一(zi, lei.ts.QuKongQian(zi.Text))
                     End If
                 End If
             Next
@@ -440,7 +440,7 @@ Public Class KongJian
                             tre1.SelectedImageIndex = 2
                         End If
                     End If
-                    Edit修改编号统一(tre3, lei.Splitter.QuKongQian(XiuGaitext))
+                    Edit修改编号统一(tre3, lei.ts.QuKongQian(XiuGaitext))
                 Else
 
                     ' If NewParent is not found, the node keeps its new text but is not moved or
@@ -453,7 +453,7 @@ Public Class KongJian
 
                         ' Renumbering runs on the clone under the new parent, with the old code
                         ' taken from XiuGaitext.
-                        Edit修改编号统一(tr, lei.Splitter.QuKongQian(XiuGaitext))
+                        Edit修改编号统一(tr, lei.ts.QuKongQian(XiuGaitext))
                         tre5.Remove()
 
                         If tre1 Is Nothing = False Then
@@ -539,14 +539,14 @@ Public Class KongJian
         If gr.Tables("b").Rows.Count > 0 Then '启动自定义表格，为大于0
             st.MappingName = bxre.TableName
             If IDcol <> "" Then '如果有主键，生成主键列
-                Dim siz As Integer = lei.Splitter.ZuShu(IDcol)
+                Dim siz As Integer = lei.ts.ZuShu(IDcol)
                 Dim bl As Boolean
                 Dim valtext As String
 
                 For num As Integer = 1 To siz
 
                     bl = False
-                    valtext = lei.Splitter.QuShu(IDcol, num)
+                    valtext = lei.ts.QuShu(IDcol, num)
                     For it As Integer = 0 To gr.Tables("b").Rows.Count - 1
 
                         If LCase(gr.Tables("b").Rows(it)("name")) = LCase(valtext) Then

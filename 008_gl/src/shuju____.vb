@@ -4,7 +4,7 @@ Public Class shuju数据控制
     Public brow As DataRow
     Dim dapter As New SqlDataAdapter
     Dim sqlb As New SqlCommandBuilder
-    Public Records As New DataSet   '返回结果
+    Public re As New DataSet   '返回结果
 
     Dim Rjl As Boolean
     Public Count As Integer
@@ -23,16 +23,16 @@ Public Class shuju数据控制
         sqlb.DataAdapter = dapter    '自动添加或者删除'不加不能够插入数据需要记住
         '记录数量
         If Conn.State = ConnectionState.Closed Then Conn.Open()
-        Records.Tables.Clear() '清除表
-        dapter.Fill(Records, "b") '二写入数据是选择的
+        re.Tables.Clear() '清除表
+        dapter.Fill(re, "b") '二写入数据是选择的
         Conn.Close()
-        Count = Records.Tables("b").Rows.Count
+        Count = re.Tables("b").Rows.Count
         NewRow()
         If Count > 0 Then
-            brow = Records.Tables("b").Rows(0)
+            brow = re.Tables("b").Rows(0)
             Rjl = True
         Else
-            brow = Records.Tables("b").NewRow()
+            brow = re.Tables("b").NewRow()
             Rjl = False
         End If
     End Function
@@ -96,8 +96,8 @@ Public Class shuju数据控制
     Function update() As String '更新
         If Conn.State = ConnectionState.Closed Then Conn.Open()
 
-        If Rjl = False Then Records.Tables("b").Rows.Add(brow) '记录不存在则添加
-        dapter.Update(Records, "b")
+        If Rjl = False Then re.Tables("b").Rows.Add(brow) '记录不存在则添加
+        dapter.Update(re, "b")
         Conn.Close()
     End Function
     Function SQLdel(ByVal text As String) As Integer

@@ -1067,8 +1067,8 @@ L0:
             ' In multi-row mode GetGangText树杠 takes the first and last table rows, inclusive, from
             ' tabRow. For example, 5 and 7 with G开始row 2 fill grid rows 2..4 from table rows 5..7.
             ' Fractions are cut off by Int.
-            gangDabi1 = CInt(Int(Val(glei.ts.GetGangText树杠(tabRow, TextSet.TextSet.Gang树杠前后.前面))))
-            gangDabi2 = CInt(Int(Val(glei.ts.GetGangText树杠(tabRow, TextSet.TextSet.Gang树杠前后.后面))))
+            gangDabi1 = CInt(Int(Val(glei.ts.GetGangText树杠(tabRow, TextSet.TextSet.Gang树杠前后.树杠前))))
+            gangDabi2 = CInt(Int(Val(glei.ts.GetGangText树杠(tabRow, TextSet.TextSet.Gang树杠前后.树杠后))))
             chazhi = gangDabi1 - G开始row
             For I = G开始row To (gangDabi2 - gangDabi1) + G开始row
                 For C = 1 To zu数
@@ -1111,7 +1111,7 @@ L0:
             g.Cols = zuZu + 1
             ' A kuan such as "all80" gives every column width 80. Otherwise each column takes its
             ' own item from kuan, and kuan "" auto-fits instead.
-            If CStr(Left(kuan, 3)) = "all" Then
+            If CStr(Strings.Left(kuan, 3)) = "all" Then
                 C = CInt(Val(Mid(kuan, 4, Len(kuan))))
             End If
 
@@ -1265,7 +1265,7 @@ L0:
             SecTab.SelectCol返回文本列 = GettabCol得到的数据列
             returntab = New System.Data.DataTable
             '左联接 得到的dataTab 与number 对应的编号
-            returntab = glei.LJ_OUTERJoin联接(MainTab, SecTab, gl.gl.连接方式.左)
+            returntab = glei.LJ_OUTERJoin联接(MainTab, SecTab, gl.gl.连接方式.左联接)
             For gridhang = 1 To G.Rows - 1
                 For gridquan = 1 To zu数
                     ' Results are written by position: returntab row gridhang-1 must belong to

@@ -343,8 +343,8 @@ Public Class Frm单据模板设置
                     If j = 1 Then
                         Grid3.Cell(1, 1).Text = bty2.GetColZhi(bZFHC.QuShu(text, 1), "name")
                     Else
-                        Grid3.Cell(j, 0).Text = gllei.ts.GetGangText树杠(bZFHC.QuShu(text, j), TextSet.TextSet.Gang树杠前后.前左杠)
-                        Grid3.Cell(j, 1).Text = gllei.ts.GetGangText树杠(bZFHC.QuShu(text, j), TextSet.TextSet.Gang树杠前后.后右杠)
+                        Grid3.Cell(j, 0).Text = gllei.ts.GetGangText树杠(bZFHC.QuShu(text, j), TextSet.TextSet.Gang树杠前后.树杠前)
+                        Grid3.Cell(j, 1).Text = gllei.ts.GetGangText树杠(bZFHC.QuShu(text, j), TextSet.TextSet.Gang树杠前后.树杠后)
                     End If
 
                 Next

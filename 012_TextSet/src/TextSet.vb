@@ -17,8 +17,8 @@ Public Class TextSet
     End Function
 #End Region
     Public Enum Gang树杠前后
-        qian前
-        hou后
+        树杠前
+        树杠后
     End Enum
         ''' <summary>
         ''' 替换文本
@@ -809,7 +809,7 @@ End Function
                 ' Before the bar means text up to the first "|"; after means the text following
                 ' it. With no "|", or nothing after it, the result is "": "a|b|c" gives "a" or
                 ' "b|c".
-                If QianOrHou = Gang树杠前后.qian前 Then
+                If QianOrHou = Gang树杠前后.树杠前 Then
                     For gg_I = 1 To gang_Len
                         If Mid(Text, gg_I, 1) = "|" Then
                             Gang_qianhou = Mid(Text, 1, gg_I - 1)
@@ -817,7 +817,7 @@ End Function
                         End If
                     Next
                 End If
-                If QianOrHou = Gang树杠前后.hou后 Then
+                If QianOrHou = Gang树杠前后.树杠后 Then
                     For gg_I = 1 To gang_Len
                         If Mid(Text, gg_I, 1) = "|" Then
                             If gg_I < gang_Len Then
