@@ -1229,7 +1229,7 @@ ErrorHandler:
             Return tab2.Clone
         End If
     End Function
-    Public Function GetNewDateTableStrOrDouble新表(ByVal bstring As String, ByVal bdouble As String) As DataTable
+    Public Function GetNewDateTableStrOrDouble新表(ByVal bstring As String, Optional ByVal bdouble As String = "") As DataTable
         Dim jishu, j As Integer
         GetNewDateTableStrOrDouble新表 = New DataTable
         If bstring <> "" Then
