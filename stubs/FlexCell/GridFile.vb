@@ -325,7 +325,7 @@ Partial Public Class Grid
                     If t = "" Then Continue For
                     Dim size = Math.Max(4.0F, Math.Min(CellFont(r, c).SizeInPoints * scale, rh * k - 2))
                     Dim tw = t.Sum(Function(ch) If(AscW(ch) < 128, 0.5F, 1.0F)) * size
-                    Dim sf = MakeFormat(CellAlign(r, c), t, Data(r, c, False))
+                    Dim sf = MakeFormat(ShownAlign(r, c), t, Data(r, c, False))
                     Dim tx = If(sf.Alignment = StringAlignment.Far, px + cw * k - tw - 2, If(sf.Alignment = StringAlignment.Center, px + (cw * k - tw) / 2, px + 2))
                     Dim hex = String.Concat(t.Select(Function(ch) AscW(ch).ToString("X4")))
                     sb.AppendFormat("BT /F1 {0} Tf {1} {2} Td <{3}> Tj ET" & vbLf, f(size), f(Math.Max(px + 1, tx)), f(py + (rh * k - size) / 2 + 1), hex)
@@ -388,9 +388,29 @@ Partial Public Class Grid
             MessageBox.Show(ex.Message, PageSetup.DocumentName)
         End Try
     End Sub
+    ' The system preview where a printer is installed, else the pages drawn A4-sized (1/100 inch) in a window.
     Public Sub PrintPreview()
-        Using d As New PrintPreviewDialog With {.Document = MakeDocument(), .Width = 800, .Height = 600}
-            d.ShowDialog()
+        If PrinterSettings.InstalledPrinters.Count > 0 Then
+            Using d As New PrintPreviewDialog With {.Document = MakeDocument(), .Width = 800, .Height = 600}
+                d.ShowDialog()
+            End Using
+            Return
+        End If
+        Dim scale As Single, cls = ColLines()
+        Using f As New Form With {.Text = PageSetup.DocumentName, .Width = 900, .Height = 700, .StartPosition = FormStartPosition.CenterParent},
+              panel As New FlowLayoutPanel With {.Dock = DockStyle.Fill, .AutoScroll = True, .BackColor = SystemColors.AppWorkspace}
+            f.Controls.Add(panel)
+            For Each page In Pages(627, 969, scale)
+                Dim bmp As New Bitmap(827, 1169)
+                Using g = Graphics.FromImage(bmp)
+                    g.Clear(Color.White)
+                    g.TranslateTransform(100, 100) : g.ScaleTransform(scale, scale)
+                    If page.Count > 0 Then DrawCells(g, page, cls, False)
+                End Using
+                panel.Controls.Add(New PictureBox With {.Image = bmp, .SizeMode = PictureBoxSizeMode.AutoSize, .Margin = New Padding(10)})
+            Next
+            f.ShowDialog()
+            For Each pb As PictureBox In panel.Controls : pb.Image.Dispose() : Next
         End Using
     End Sub
     Public Sub ShowPageSetupDialog()

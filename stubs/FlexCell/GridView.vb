@@ -218,7 +218,7 @@ Partial Public Class Grid
             g.DrawImage(img, inner.X, inner.Y + (inner.Height - s) \ 2, s * img.Width \ Math.Max(1, img.Height), s)
             inner.X += s + 2 : inner.Width -= s + 2
         End If
-        Dim align = If(isFixed AndAlso (d Is Nothing OrElse Not d.Alignment.HasValue), AlignmentEnum.CenterCenter, CellAlign(r, c))
+        Dim align = ShownAlign(r, c)
         Select Case If(isFixed, CellTypeEnum.Label, CellTypeAt(r, c))
             Case CellTypeEnum.CheckBox
                 Dim isOn = text = "1" OrElse String.Equals(text, "True", StringComparison.OrdinalIgnoreCase)
@@ -263,6 +263,12 @@ Partial Public Class Grid
             If d.Comment <> "" Then g.FillPolygon(Brushes.Red, {New Point(rc.Right - 6, rc.Top), New Point(rc.Right - 1, rc.Top), New Point(rc.Right - 1, rc.Top + 5)})
         End If
     End Sub
+
+    ' Fixed cells centre their text unless given an alignment of their own.
+    Friend Function ShownAlign(r As Integer, c As Integer) As AlignmentEnum
+        Dim d = Data(r, c, False)
+        Return If((r < FixedRows OrElse c < FixedCols) AndAlso (d Is Nothing OrElse Not d.Alignment.HasValue), AlignmentEnum.CenterCenter, CellAlign(r, c))
+    End Function
 
     Friend Shared Function MakeFormat(a As AlignmentEnum, text As String, d As CellData) As StringFormat
         Dim sf As New StringFormat
