@@ -1,6 +1,6 @@
 ''' <summary>
-''' Joins two text boxes: Enter in the first moves the focus to the second (login: user name to
-''' password and back).
+''' Joins two text boxes: the up or down arrow key in the first moves the focus to the second (login:
+''' user name and password; Enter stays with the form's AcceptButton).
 ''' </summary>
 Public Class TextboxTOtextbox
     Private WithEvents b_box1 As TextBox
@@ -9,8 +9,8 @@ Public Class TextboxTOtextbox
         b_box1 = box1
         b_box2 = box2
     End Sub
-    Private Sub b_box1_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles b_box1.KeyPress
-        If e.KeyChar = ChrW(Keys.Enter) And b_box2 IsNot Nothing Then
+    Private Sub b_box1_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles b_box1.KeyDown
+        If (e.KeyCode = Keys.Down Or e.KeyCode = Keys.Up) And b_box2 IsNot Nothing Then
             e.Handled = True
             b_box2.Focus()
         End If
