@@ -379,29 +379,7 @@ CREATE TABLE [dbo].[FeiYongKongzhi_JiHuaAndShiyong] (
 	[nian] [nvarchar] (255) NULL ,
 	[yue] [nvarchar] (255) NULL ,
 	[delCheck] [nvarchar] (255) NULL ,
-	[shunxu] [nvarchar] (255) NULL ,
-	[Bid] [nvarchar] (255) NULL ,
-	[Bh] [nvarchar] (255) NULL ,
-	[Bianhao] [nvarchar] (255) NULL ,
-	[name] [nvarchar] (255) NULL ,
-	[danwei] [nvarchar] (255) NULL ,
-	[jihuajine] [float] NULL ,
-	[zhanghu] [nvarchar] (255) NULL ,
-	[riqi] [datetime] NULL ,
-	[zhidanren] [nvarchar] (255) NULL ,
-	[beizhu] [nvarchar] (4000) NULL ,
-	[id] [bigint] IDENTITY (1, 1) NOT NULL PRIMARY KEY
-)
-GO
-
-CREATE TABLE [dbo].[JiHuaAndShiyong_DanWei] (
-	[zhangtao] [nvarchar] (255) NULL ,
-	[zztid] [nvarchar] (255) NULL ,
-	[Leixing] [nvarchar] (255) NULL ,
-	[nian] [nvarchar] (255) NULL ,
-	[yue] [nvarchar] (255) NULL ,
-	[delCheck] [nvarchar] (255) NULL ,
-	[shunxu] [nvarchar] (255) NULL ,
+	[shunxu] [int] NULL ,
 	[Bid] [nvarchar] (255) NULL ,
 	[Bh] [nvarchar] (255) NULL ,
 	[Bianhao] [nvarchar] (255) NULL ,
@@ -651,4 +629,9 @@ INSERT INTO datatab (tabName, shuxing, zhi) VALUES (N'报表查询', N'表名', 
 INSERT INTO datatab (tabName, shuxing, zhi) VALUES (N'存储规则关键字表', N'表名', N'Guize_Key'), (N'存储规则关键字表', N'Bid名称', N'Bid'), (N'存储规则关键字表', N'编号列名', N'Bianhao'), (N'存储规则关键字表', N'名称列', N'name'), (N'存储规则关键字表', N'名称列名称', N'关键字'), (N'存储规则关键字表', N'本项目名称', N'关键字定义'), (N'存储规则关键字表', N'不为空列名', N'guizename'), (N'存储规则关键字表', N'不为空列提示名', N'规则名称'), (N'存储规则关键字表', N'可以没有编号', N'1'), (N'存储规则关键字表', N'可为空列名', N'name2,shuxing,texing'), (N'存储规则关键字表', N'W文本_SetGrid', N'关键字,别名,类型'), (N'存储规则关键字表', N'S数据库_SetGrid', N'name,name2,texing')
 -- 保存模板对应关系表: templates and their storage rule, guizi, and style file (frm对应表, Cla模板规则设定)
 INSERT INTO datatab (tabName, shuxing, zhi) VALUES (N'保存模板对应关系表', N'表名', N'MoBanDuiYing'), (N'保存模板对应关系表', N'Bid名称', N'bid'), (N'保存模板对应关系表', N'编号列名', N'Bianhao'), (N'保存模板对应关系表', N'名称列', N'filename'), (N'保存模板对应关系表', N'名称列名称', N'模板名称'), (N'保存模板对应关系表', N'本项目名称', N'模板'), (N'保存模板对应关系表', N'不为空列名', N'guizi'), (N'保存模板对应关系表', N'不为空列提示名', N'存储规则'), (N'保存模板对应关系表', N'可为空列名', N'Zhangtao,Zhuti,filename2,fileid'), (N'保存模板对应关系表', N'ShowFrm数据列名称', N'Bianhao,filename,guizi'), (N'保存模板对应关系表', N'ShowFrm文本列名称', N'编号,模板名称,存储规则'), (N'保存模板对应关系表', N'ShowFrm筛选列', N'Bianhao,filename')
+-- section: 004/011
+-- 004 FeiYongKongZhi.Form1 loads the budget rows with the unit's code and name (dwbh, dwname) from
+-- this view: FeiYongKongzhi_JiHuaAndShiyong.danwei holds the department's bid (ztdanwei, 部门设置).
+CREATE VIEW JiHuaAndShiyong_DanWei AS
+SELECT f.*, d.bh AS dwbh, d.name AS dwname FROM FeiYongKongzhi_JiHuaAndShiyong f LEFT JOIN ztdanwei d ON d.bid = f.danwei
 GO
