@@ -51,15 +51,29 @@ Public Class FlexCellTests
     End Sub
 
     <Fact>
-    Public Sub ComboCellTextChangeRaisesCellChange()
+    Public Sub LockedComboColumnTakesOnlyItsItemsThroughCellChange()
+        ' The screens hand CellChange to SetGrid.FangZhiCom防止下拉菜单粘贴, which keeps a locked
+        ' combo column to its items: "02" becomes the item "02 银行", text of no item is cleared.
+        Dim s As New SetGrid.SetGrid
         Dim g As New FlexCell.Grid
-        g.Rows = 3 : g.Cols = 3
+        g.Rows = 4 : g.Cols = 3
         g.Column(1).CellType = FlexCell.CellTypeEnum.ComboBox
-        g.ComboBox(1).Items.Add("是")
-        Dim seen As New List(Of String)
-        AddHandler g.CellChange, Sub(s, e) seen.Add(e.Row & "," & e.Col & "=" & g.Cell(e.Row, e.Col).Text)
-        g.Cell(2, 1).Text = "是"
-        g.Cell(2, 1).Text = "是"
-        Assert.Equal({"2,1=是"}, seen.ToArray())
+        g.ComboBox(1).Items.Add("01 现金") : g.ComboBox(1).Items.Add("02 银行")
+        g.ComboBox(1).Locked = True
+        Dim changes = 0
+        AddHandler g.CellChange, Sub(sender, e)
+                                     changes += 1
+                                     s.FangZhiCom防止下拉菜单粘贴(g, e)
+                                 End Sub
+        g.Cell(1, 1).Text = "02"
+        g.Cell(2, 1).Text = "09"
+        g.Cell(3, 1).Text = "01 现金"
+        Assert.Equal("02 银行", g.Cell(1, 1).Text)
+        Assert.Equal("", g.Cell(2, 1).Text)
+        Assert.Equal("01 现金", g.Cell(3, 1).Text)
+        Assert.Equal(5, changes)
+        g.ComboBox(1).Locked = False
+        g.Cell(2, 1).Text = "自由"
+        Assert.Equal("自由", g.Cell(2, 1).Text)
     End Sub
 End Class
