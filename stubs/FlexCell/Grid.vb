@@ -78,6 +78,7 @@ Partial Public Class Grid
     Private mAutoRedraw As Boolean = True
     Private mFont As Font = New Font("宋体", 9)
     Friend ClipText As String
+    Private scrollDirty As Boolean = True
 
     Public Sub New()
         SetStyle(System.Windows.Forms.ControlStyles.AllPaintingInWmPaint Or System.Windows.Forms.ControlStyles.OptimizedDoubleBuffer Or System.Windows.Forms.ControlStyles.UserPaint Or System.Windows.Forms.ControlStyles.Selectable, True)
@@ -352,9 +353,13 @@ Partial Public Class Grid
     End Property
     Friend Sub Redraw()
         If mAutoRedraw Then
-            UpdateScroll()
+            scrollDirty = True
             Invalidate()
         End If
+    End Sub
+    Public Overrides Sub Refresh()
+        scrollDirty = True
+        MyBase.Refresh()
     End Sub
     Public Shadows Property DefaultFont As Font
         Get

@@ -147,6 +147,7 @@ Partial Public Class Grid
 
 #Region "Painting"
     Protected Overrides Sub OnPaint(e As PaintEventArgs)
+        If scrollDirty Then scrollDirty = False : UpdateScroll()
         Dim g = e.Graphics
         g.Clear(BackColorBkg)
         LayoutLines()
