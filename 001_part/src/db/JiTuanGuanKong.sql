@@ -618,6 +618,7 @@ INSERT INTO mingling (bid, bianhao, name, zhu, jiemian, zhixingbianhao, shuming,
 INSERT INTO mingling (bid, bianhao, name, zhu, jiemian, zhixingbianhao, shuming, quanxian, zhangtaoquanxian) VALUES ('mly0501', '0501', '表设置', '业务管理', '主界面', '0501', '报表模板与子表', NULL, '账套报表管理员')
 INSERT INTO mingling (bid, bianhao, name, zhu, jiemian, zhixingbianhao, shuming, quanxian, zhangtaoquanxian) VALUES ('mly0502', '0502', '选择表', '业务管理', '主界面', '0502', '打开报表', NULL, '打开报表体系')
 INSERT INTO mingling (bid, bianhao, name, zhu, jiemian, zhixingbianhao, shuming, quanxian, zhangtaoquanxian) VALUES ('mly0503', '0503', '我的报表', '业务管理', '主界面', '0503', '我的报表', NULL, '所有用户可见')
+GO
 
 -- section: datatab
 -- The settings rows of TongYongData (013), one set per module name the code opens: tabName, shuxing = the
@@ -666,6 +667,7 @@ INSERT INTO datatab (tabName, shuxing, zhi) VALUES (N'报表查询', N'表名', 
 INSERT INTO datatab (tabName, shuxing, zhi) VALUES (N'存储规则关键字表', N'表名', N'Guize_Key'), (N'存储规则关键字表', N'Bid名称', N'Bid'), (N'存储规则关键字表', N'编号列名', N'Bianhao'), (N'存储规则关键字表', N'名称列', N'name'), (N'存储规则关键字表', N'名称列名称', N'关键字'), (N'存储规则关键字表', N'本项目名称', N'关键字定义'), (N'存储规则关键字表', N'不为空列名', N'guizename'), (N'存储规则关键字表', N'不为空列提示名', N'规则名称'), (N'存储规则关键字表', N'可以没有编号', N'1'), (N'存储规则关键字表', N'可为空列名', N'name2,shuxing,texing'), (N'存储规则关键字表', N'W文本_SetGrid', N'关键字,别名,类型'), (N'存储规则关键字表', N'S数据库_SetGrid', N'name,name2,texing')
 -- 保存模板对应关系表: templates and their storage rule, guizi, and style file (frm对应表, Cla模板规则设定)
 INSERT INTO datatab (tabName, shuxing, zhi) VALUES (N'保存模板对应关系表', N'表名', N'MoBanDuiYing'), (N'保存模板对应关系表', N'Bid名称', N'bid'), (N'保存模板对应关系表', N'编号列名', N'Bianhao'), (N'保存模板对应关系表', N'名称列', N'filename'), (N'保存模板对应关系表', N'名称列名称', N'模板名称'), (N'保存模板对应关系表', N'本项目名称', N'模板'), (N'保存模板对应关系表', N'不为空列名', N'guizi'), (N'保存模板对应关系表', N'不为空列提示名', N'存储规则'), (N'保存模板对应关系表', N'可为空列名', N'Zhangtao,Zhuti,filename2,fileid'), (N'保存模板对应关系表', N'ShowFrm数据列名称', N'Bianhao,filename,guizi'), (N'保存模板对应关系表', N'ShowFrm文本列名称', N'编号,模板名称,存储规则'), (N'保存模板对应关系表', N'ShowFrm筛选列', N'Bianhao,filename')
+GO
 -- section: 004/011
 -- 004 FeiYongKongZhi.Form1 loads the budget rows with the unit's code and name (dwbh, dwname) from
 -- this view: FeiYongKongzhi_JiHuaAndShiyong.danwei holds the department's bid (ztdanwei, 部门设置).
