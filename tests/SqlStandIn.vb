@@ -34,8 +34,11 @@ Public Class SqlStandIn
                                                End SyncLock
                                            End Sub
         proc.BeginErrorReadLine()
-        Dim line As String = proc.StandardOutput.ReadLine()
-        If line Is Nothing OrElse Not line.StartsWith("listening on 127.0.0.1:") Then
+        Dim line As String
+        Do
+            line = proc.StandardOutput.ReadLine()
+        Loop Until line Is Nothing OrElse line.StartsWith("listening on 127.0.0.1:")
+        If line Is Nothing Then
             proc.WaitForExit(2000)
             Throw New InvalidOperationException("the SQL Server stand-in did not start: " & line & " " & Log)
         End If
