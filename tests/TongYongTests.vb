@@ -6,6 +6,11 @@ Imports TongYong
 ''' (table XiangMuMingXi), in a fresh catalog of the SQL Server stand-in.
 ''' </summary>
 Public Class TongYongTests
+    Implements IDisposable
+    ' The engine leaves the shared connection open, as gl's reads do; other tests set its string.
+    Public Sub Dispose() Implements IDisposable.Dispose
+        gl.Module1.Conn.Close()
+    End Sub
     Private Shared Function MingXi(ByVal db As SqlStandIn) As TongYongData
         gl.Module1.Conn.Close()
         gl.Module1.Conn.ConnectionString = db.ConnectionString
