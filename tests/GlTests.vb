@@ -106,3 +106,34 @@ Public Class SetGridTests
         Assert.Equal("银行", back.Rows(1)("name"))
     End Sub
 End Class
+
+Public Class GlSettingsTests
+    <Fact>
+    Public Sub SettingsRoundTripOnEditAndZtedit()
+        Using db As New SqlStandIn()
+            Dim old = gl.Module1.Conn
+            gl.Module1.Conn = New SqlClient.SqlConnection(db.ConnectionString)
+            Try
+                Dim g As New gl.gl(False)
+                ' edit: a new row, then the same row updated; a number names the column by position.
+                g.W("测试", "甲", "zhi3", "三")
+                Assert.Equal("三", g.R("测试", "甲", "zhi3"))
+                g.W("测试", "甲", "zhi3", "四")
+                Assert.Equal("四", g.R("测试", "甲", "3"))
+                Assert.Equal(1, g.GetDataTable("select * from edit where lei='测试'").Rows.Count)
+                ' An empty value clears the column; a row that is not there reads as "".
+                g.W("测试", "甲", "zhi3", "")
+                Assert.Equal("", g.R("测试", "甲", "zhi3"))
+                Assert.Equal("", g.R("测试", "乙", "zhi3"))
+                ' ztedit, for the seeded account set 001: with and without the year.
+                g.W("001", "2024", "编码规则", "部门", "zhi1", "2,2,2")
+                Assert.Equal("2,2,2", g.R("001", "2024", "编码规则", "部门", "zhi1"))
+                Assert.Equal("", g.R("001", "2025", "编码规则", "部门", "zhi1"))
+                g.W("001", "", "编码规则", "部门", "zhi1", "4,2")
+                Assert.Equal("4,2", g.R("001", "2024", "编码规则", "部门", "zhi1"))
+            Finally
+                gl.Module1.Conn = old
+            End Try
+        End Using
+    End Sub
+End Class
