@@ -429,12 +429,12 @@ Public Class Cla模板规则设定
                 Exit For
             End If
         Next
-        BianHaoName = bSxlei.GetPro单个属性(BianHaoShuXing)
+        BianHaoName = bSxlei.GetPro单个属性(BianHaoShuXing, "规则关键字")
 
         If BianHaoName = "" Then
             Exit Sub
         End If
-        ShuJuKuColName = bSxlei.GetPro单个属性(BianHaoShuXing)
+        ShuJuKuColName = bSxlei.GetPro单个属性(BianHaoShuXing, "保存的数据库列")
 
 
         If ShuJuKuColName = "" Then
@@ -559,12 +559,12 @@ Public Class Cla模板规则设定
                 If r > 0 And c > 0 Then
                     Dim shuxing As String
                     shuxing = bGuanJianZi.Rows(i).Item("shuxing").ToString
-                    Dim BstrCeT As String = bSxlei.GetPro单个属性(shuxing)
-                    Dim bstr As String = bSxlei.GetPro单个属性(shuxing)
-                    Dim bstrS As String = bSxlei.GetPro单个属性(shuxing)
-                    Dim bStr血协R As String = bSxlei.GetPro单个属性(shuxing)
-                    Dim bsrtT As String = bSxlei.GetPro单个属性(shuxing)
-                    Dim bsrtG As String = bSxlei.GetPro单个属性(shuxing)
+                    Dim BstrCeT As String = bSxlei.GetPro单个属性(shuxing, "保存的数据库列")
+                    Dim bstr As String = bSxlei.GetPro单个属性(shuxing, "保存时的取值")
+                    Dim bstrS As String = bSxlei.GetPro单个属性(shuxing, "选择项目")
+                    Dim bStr血协R As String = bSxlei.GetPro单个属性(shuxing, "项目附加内容")
+                    Dim bsrtT As String = bSxlei.GetPro单个属性(shuxing, "选择时grid的text得到的项目列")
+                    Dim bsrtG As String = bSxlei.GetPro单个属性(shuxing, "选择时grid的tag得到的项目列")
                     If BstrCeT <> "" Then
                         If bstr.ToLower = "tag" Then
                             G.Cell(r, c).Tag = SaveGuiZe.GBRow(BstrCeT)
@@ -583,11 +583,11 @@ Public Class Cla模板规则设定
                         End If
 
                     End If
-                    If Not bSxlei.GetPro单个属性(shuxing) = "" Then
-                        Dim shuxingColName As String = bSxlei.GetPro单个属性(shuxing)
+                    If Not bSxlei.GetPro单个属性(shuxing, "关联关键字字段") = "" Then
+                        Dim shuxingColName As String = bSxlei.GetPro单个属性(shuxing, "关联关键字字段")
 
-                        Dim QuShuZu As Integer = Me.gllei.ts.ZuShu(bSxlei.GetPro单个属性(shuxing))
-                        Dim SaveCol As String = bSxlei.GetPro单个属性(shuxing)
+                        Dim QuShuZu As Integer = Me.gllei.ts.ZuShu(bSxlei.GetPro单个属性(shuxing, "关联关键字字段取值"))
+                        Dim SaveCol As String = bSxlei.GetPro单个属性(shuxing, "关联关键字字段取值")
                         For j As Integer = 1 To QuShuZu
                             Me.SetGridTextOrTagForName(shuxingColName) = drows.Item(bstrS & bStr血协R & Me.gllei.ts.QuShu(SaveCol, j)).ToString
                         Next
@@ -831,7 +831,7 @@ Public Class Cla模板规则设定
             End If
         Next
 
-        Return bSxlei.GetPro单个属性(bGuanJianZigz)
+        Return bSxlei.GetPro单个属性(bGuanJianZigz, "编号规则")
 
     End Function
 
@@ -922,7 +922,7 @@ Public Class Cla模板规则设定
         For i = 0 To bGuanJianZi.Rows.Count - 1
             sname = bGuanJianZi.Rows(i).Item("shuxing").ToString
 
-            sSharename = bSxlei.GetPro单个属性(sname)
+            sSharename = bSxlei.GetPro单个属性(sname, "保存的数据库列")
             writer_shu = bGuanJianZi.Rows(i).Item("texing").ToString
             If writer_shu = "" Then
                 writer_shu = "文本"
@@ -934,23 +934,23 @@ Public Class Cla模板规则设定
             If rw > 0 And cl > 0 Then
                 If writer_shu = "日期" Then
                     Dim nianR, yueR, riR As String
-                    nianR = bSxlei.GetPro单个属性(sname)
-                    yueR = bSxlei.GetPro单个属性(sname)
-                    riR = bSxlei.GetPro单个属性(sname)
-                    If Me.GetGrid分取值内容(rw, cl, bSxlei.GetPro单个属性(sname)) <> "" Then
+                    nianR = bSxlei.GetPro单个属性(sname, "年保存的列")
+                    yueR = bSxlei.GetPro单个属性(sname, "月保存的列")
+                    riR = bSxlei.GetPro单个属性(sname, "日保存的列")
+                    If Me.GetGrid分取值内容(rw, cl, bSxlei.GetPro单个属性(sname, "保存时的取值")) <> "" Then
                         Dim bdte As Date
                         Try
 
                             If nianR <> "" Then
-                                bdte = Me.GetGrid分取值内容(rw, cl, bSxlei.GetPro单个属性(sname))
+                                bdte = Me.GetGrid分取值内容(rw, cl, bSxlei.GetPro单个属性(sname, "保存时的取值"))
                                 Me.SaveGuiZe.GBRow(nianR) = bdte.Year
                             End If
                             If yueR <> "" Then
-                                bdte = Me.GetGrid分取值内容(rw, cl, bSxlei.GetPro单个属性(sname))
+                                bdte = Me.GetGrid分取值内容(rw, cl, bSxlei.GetPro单个属性(sname, "保存时的取值"))
                                 Me.SaveGuiZe.GBRow(yueR) = bdte.Month
                             End If
                             If riR <> "" Then
-                                bdte = Me.GetGrid分取值内容(rw, cl, bSxlei.GetPro单个属性(sname))
+                                bdte = Me.GetGrid分取值内容(rw, cl, bSxlei.GetPro单个属性(sname, "保存时的取值"))
                                 Me.SaveGuiZe.GBRow(riR) = bdte.Day
                             End If
                         Catch ex As Exception
@@ -975,7 +975,7 @@ Public Class Cla模板规则设定
                 End If
                 If sSharename <> "" Then
                     Dim bqz As String
-                    bqz = Me.GetGrid分取值内容(rw, cl, bSxlei.GetPro单个属性(sname))
+                    bqz = Me.GetGrid分取值内容(rw, cl, bSxlei.GetPro单个属性(sname, "保存时的取值"))
                     If writer_shu = "日期" Then
                         If bqz <> "" Then
                             Try
@@ -996,8 +996,8 @@ Public Class Cla模板规则设定
                     End If
                 End If
             Else
-                If Not Me.bSxlei.GetPro单个属性(sname) = "" Then
-                    Dim csh As String = bSxlei.GetPro单个属性(sname)
+                If Not Me.bSxlei.GetPro单个属性(sname, "特殊值") = "" Then
+                    Dim csh As String = bSxlei.GetPro单个属性(sname, "特殊值")
                     If Not csh = "" Then
                         Select Case csh
                             Case "账套号"
@@ -1010,7 +1010,7 @@ Public Class Cla模板规则设定
 
                         End Select
                     End If
-                    Dim Fzbl As String = Me.bSxlei.GetPro单个属性(sname)
+                    Dim Fzbl As String = Me.bSxlei.GetPro单个属性(sname, "固定值")
                     If Fzbl <> "" Then
                         Me.SaveGuiZe.GBRow(sSharename) = Fzbl
                     End If

@@ -30,7 +30,7 @@ Public Class FrmXiaoXi
         Grid1.ExtendLastCol = True
 
         byhlei.bzt = gllei.gShezhi公设置.G_zhangTao
-        If byhlei.get_qx权限单个("主体管理员", gllei.gShezhi公设置.G_ZhuTi) Then
+        If byhlei.qx权限单个("主体管理员", gllei.gShezhi公设置.G_ZhuTi) Then
             CheckBox2.Visible = True
         Else
             CheckBox2.Visible = False

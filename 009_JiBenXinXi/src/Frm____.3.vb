@@ -21,7 +21,7 @@ Partial Public Class Frm资金计划
         ' the 资金计划设置 table, keyed by shuxing with values in zhi.
         bty = New TongYongData(bty.GetTab("资金计划设置", gllei.G_TongYong通用表.gSJ所有对应数据), "shuxing", "zhi")
         ' Limits the rows to the current account set and entity before the tree is built.
-        bty.set_Col(TongYongData.sx属性.zu, "zhangtao='" & gllei.gShezhi公设置.G_zhangTao & "' and Zztid='" & gllei.gShezhi公设置.G_ZhuTi & "'")
+        bty.Col(TongYongData.sx属性.zu) = "zhangtao='" & gllei.gShezhi公设置.G_zhangTao & "' and Zztid='" & gllei.gShezhi公设置.G_ZhuTi & "'"
         bty.showTree(TreeView1)
         TreeView1.ImageList = bFrmTuPian.ImageList1
     End Sub
@@ -32,16 +32,16 @@ Partial Public Class Frm资金计划
         If b_bh = "" Then
             bty.Add()
         End If
-        bty.set_GBRow("bianhao", TextBox1.Text)
-        bty.set_GBRow("Name", TextBox2.Text)
-        bty.set_GBRow("xinghao", TextBox3.Text)
-        bty.set_GBRow("jiliang", TextBox4.Text)
-        bty.set_GBRow("Beizhu", TextBox5.Text)
-        bty.set_GBRow("Name2", TextBox6.Text)
+        bty.GBRow("bianhao") = TextBox1.Text
+        bty.GBRow("Name") = TextBox2.Text
+        bty.GBRow("xinghao") = TextBox3.Text
+        bty.GBRow("jiliang") = TextBox4.Text
+        bty.GBRow("Beizhu") = TextBox5.Text
+        bty.GBRow("Name2") = TextBox6.Text
 
         ' Stamped on every save so the item always belongs to the current account set and entity.
-        bty.set_GBRow("zhangtao", gllei.gShezhi公设置.G_zhangTao)
-        bty.set_GBRow("Zztid", gllei.gShezhi公设置.G_ZhuTi)
+        bty.GBRow("zhangtao") = gllei.gShezhi公设置.G_zhangTao
+        bty.GBRow("Zztid") = gllei.gShezhi公设置.G_ZhuTi
         Dim ybtext As String
         ybtext = bty.update("")
         ' An empty result means success; any text is shown to the user.
@@ -58,12 +58,12 @@ Partial Public Class Frm资金计划
                 Exit Sub
             End If
 
-            TextBox1.Text = bty.get_GBRow("bianhao")
-            TextBox2.Text = bty.get_GBRow("name")
-            TextBox3.Text = bty.get_GBRow("xinghao")
-            TextBox4.Text = bty.get_GBRow("jiliang")
-            TextBox5.Text = bty.get_GBRow("Beizhu")
-            TextBox6.Text = bty.get_GBRow("Name2")
+            TextBox1.Text = bty.GBRow("bianhao")
+            TextBox2.Text = bty.GBRow("name")
+            TextBox3.Text = bty.GBRow("xinghao")
+            TextBox4.Text = bty.GBRow("jiliang")
+            TextBox5.Text = bty.GBRow("Beizhu")
+            TextBox6.Text = bty.GBRow("Name2")
             ' Set only after edit succeeded, so a failed load leaves the earlier add or edit mode
             ' unchanged.
             b_bh = CStr(TreeView1.SelectedNode.Tag)

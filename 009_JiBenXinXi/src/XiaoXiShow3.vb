@@ -47,7 +47,7 @@ Public Class XiaoXiShow3
             sjy.row("Openok") = gllei.ts.del串内容(sjy.row("Openok").ToString, gllei.gShezhi公设置.G_yonghu) '已看过的
             Call sjy.update()
             Dim sxXml As New TextSet.XMLfast类似(sjy.row("shuxing").ToString, "|<|>|#|;", "|#>>")
-            bFsr发送人bid = sxXml.get_SetOrGet属性("原始信息", "最开始的发送人", True)
+            bFsr发送人bid = sxXml.SetOrGet属性("原始信息", "最开始的发送人", True)
             Label2.Text = "时间:" & gllei.ts.DateToZhengChang得到正常日期(CDate(sjy.row("shijian").ToString), " y")
         Else
             MsgBox("消息不存在！可能已被删除", MsgBoxStyle.Exclamation, "提示")

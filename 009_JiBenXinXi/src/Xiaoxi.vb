@@ -31,30 +31,30 @@ Public Class XiaoXi
             End If
         End If
 
-        s.set_row("Zhangtao", gllei.gShezhi公设置.G_zhangTao)
-        s.set_row("Jieshouren", jinShou接收人id)
-        s.set_row("Fasongren", gllei.gShezhi公设置.G_yonghu)
-        s.set_row("YuanFasongren", gllei.gShezhi公设置.G_yonghu)
-        s.set_row("Paixu", CStr(px排序))
-        s.set_row("shijian", gllei.ts.DateToZhengChang得到正常日期(dqtime, "g"))
-        s.set_row("biaoti", biaoti标题)
-        s.set_row("neirong", NeiRong内容)
-        s.set_row("Bid", BBid)
+        s.row("Zhangtao") = gllei.gShezhi公设置.G_zhangTao
+        s.row("Jieshouren") = jinShou接收人id
+        s.row("Fasongren") = gllei.gShezhi公设置.G_yonghu
+        s.row("YuanFasongren") = gllei.gShezhi公设置.G_yonghu
+        s.row("Paixu") = CStr(px排序)
+        s.row("shijian") = gllei.ts.DateToZhengChang得到正常日期(dqtime, "g")
+        s.row("biaoti") = biaoti标题
+        s.row("neirong") = NeiRong内容
+        s.row("Bid") = BBid
         If save保存于发件箱 Then
-            s.set_row("SaveForfajian", gllei.gShezhi公设置.G_yonghu)
+            s.row("SaveForfajian") = gllei.gShezhi公设置.G_yonghu
         End If
         btset.GText = texing属性配置
         ' The original recipients and sender are kept in shuxing because the Jieshouren and
         ' Fasongren columns are emptied as users delete, and get属性 reads them back from here.
-        btset.set_SetOrGet属性("原始信息", "最开始的接收人", True, jinShou接收人id)
-        btset.set_SetOrGet属性("原始信息", "最开始的发送人", True, gllei.gShezhi公设置.G_yonghu)
-        s.set_row("shuxing", btset.GText)
+        btset.SetOrGet属性("原始信息", "最开始的接收人", True) = jinShou接收人id
+        btset.SetOrGet属性("原始信息", "最开始的发送人", True) = gllei.gShezhi公设置.G_yonghu
+        s.row("shuxing") = btset.GText
         '统计文件数量
-        s.set_row("Wenjiandaxiao", CStr(bWenJian.bxfilelei.Get计算文件数量("")))
+        s.row("Wenjiandaxiao") = CStr(bWenJian.bxfilelei.Get计算文件数量(""))
         ' Openok starts as the full recipient list; the received grid shows the GoToMail icon only
         ' when the user's id is not found in it.
-        s.set_row("Openok", jinShou接收人id)
-        s.set_row("jieshourenName", byhlei.Get串bid名称_fortab(jinShou接收人id, ds))
+        s.row("Openok") = jinShou接收人id
+        s.row("jieshourenName") = byhlei.Get串bid名称_fortab(jinShou接收人id, ds)
         Return s.update()
     End Function
     Sub show我的消息(ByVal g As FlexCell.Grid, ByVal bxme As String, Optional ByVal jia加复选 As Boolean = False)
@@ -72,7 +72,7 @@ Public Class XiaoXi
             Else
                 ' The checkbox column moves every later column one place right, up to 6 columns.
                 bgset.setGeShi("选择,状态,主题,时间,发送人", "", g, False)
-                bgset.set_Celltype("选择", g, FlexCell.CellTypeEnum.CheckBox)
+                bgset.Celltype("选择", g) = FlexCell.CellTypeEnum.CheckBox
                 g.Cols = 6
             End If
             Dim mypic As New Bitmap(Me.GetType.Assembly.GetManifestResourceStream("JiBenXinXi.SharingOpenMailFolder.ico"))
@@ -168,18 +168,18 @@ Public Class XiaoXi
         ds.Begin("xiaoxi", "zhangtao='" & gllei.gShezhi公设置.G_zhangTao & "' and Bid='" & Replace(bxbid, "'", "''") & "'")
         If ds.Count = 0 Then Return "要删除的消息已不存在。"
         Dim r收信人 As String
-        r收信人 = ds.get_row("Jieshouren")
+        r收信人 = ds.row("Jieshouren")
         If Trim(r收信人) = "" Then Return "你已看不到此消息"
         ' Removes only the current user from the comma list; the row is deleted for real only when
         ' no recipient is left and the sender kept no sent copy.
         r收信人 = gllei.ts.DelText(r收信人, gllei.gShezhi公设置.G_yonghu)
         If Trim(r收信人) = "" Then
-            If ds.get_row("SaveForfajian") = "" Then
+            If ds.row("SaveForfajian") = "" Then
                 Return del消息真删除(bxbid)
             End If
         End If
         ' Otherwise the shortened list is written back, so other recipients still see the message.
-        ds.set_row("Jieshouren", r收信人)
+        ds.row("Jieshouren") = r收信人
         ds.update()
         Return r
     End Function
@@ -190,7 +190,7 @@ Public Class XiaoXi
         ds.Begin("xiaoxi", "zhangtao='" & gllei.gShezhi公设置.G_zhangTao & "' and Bid='" & Replace(bxbid, "'", "''") & "'")
         If ds.Count = 0 Then Return "要删除的消息已不存在。"
         Dim strjieshou As String
-        strjieshou = ds.get_row("Jieshouren")
+        strjieshou = ds.row("Jieshouren")
         ' With no recipient left, nobody can still see the message, so it and its attachments are
         ' deleted.
         If strjieshou = "" Then
@@ -198,7 +198,7 @@ Public Class XiaoXi
         End If
         ' Clearing Fasongren drops the message from GetMe我发送的消息, which filters on that column,
         ' while recipients keep it.
-        ds.set_row("Fasongren", "")
+        ds.row("Fasongren") = ""
         Return ds.update
     End Function
 
@@ -223,7 +223,7 @@ Public Class XiaoXi
         g.Rows = 1
         g.Cols = 5
         bgset.setGeShi("选择,主题,发送时间,接收人", "", g, False)
-        bgset.set_Celltype("选择", g, FlexCell.CellTypeEnum.CheckBox)
+        bgset.Celltype("选择", g) = FlexCell.CellTypeEnum.CheckBox
         Dim ds As New DataTable
         ds = GetMe我发送的消息("")
 
@@ -261,19 +261,19 @@ Public Class XiaoXi
         If qx权限限制 Then
             ' With the limit on, only admin or the original sender may see the properties.
             If gllei.gShezhi公设置.G_yonghu <> "admin" Then
-                If s.get_row("YuanFasongren") <> gllei.gShezhi公设置.G_yonghu Then
+                If s.row("YuanFasongren") <> gllei.gShezhi公设置.G_yonghu Then
                     Return "你无权查看消息属性。"
                 End If
             End If
         End If
         Dim rs As String
-        rs = s.get_row("shuxing")
+        rs = s.row("shuxing")
         If rs = "" Then Return "属性没有信息"
         btset.GText = rs
         Dim dstable As New DataTable
         dstable = byhlei.GetAllYongHu(gllei.gShezhi公设置.G_zhangTao)
-        Return "接收人：" & byhlei.Get串bid名称_fortab(btset.get_SetOrGet属性("原始信息", "最开始的接收人", True), dstable) & gllei.ts.H回车 & _
-        gllei.ts.H回车 & "发送人：" & byhlei.Get串bid名称_fortab(btset.get_SetOrGet属性("原始信息", "最开始的发送人", True), dstable) & gllei.ts.H回车 & _
+        Return "接收人：" & byhlei.Get串bid名称_fortab(btset.SetOrGet属性("原始信息", "最开始的接收人", True), dstable) & gllei.ts.H回车 & _
+        gllei.ts.H回车 & "发送人：" & byhlei.Get串bid名称_fortab(btset.SetOrGet属性("原始信息", "最开始的发送人", True), dstable) & gllei.ts.H回车 & _
         gllei.ts.H回车
     End Function
     Public Sub New()

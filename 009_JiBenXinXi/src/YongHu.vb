@@ -891,7 +891,7 @@ Public Class YongHu
         g.Rows = nu + 1
         g.Cols = 4
         bgset.setGeShi("是否有权,权限名称,说明", "", g, True)
-        bgset.set_Celltype("是否有权", g, FlexCell.CellTypeEnum.CheckBox)
+        bgset.Celltype("是否有权", g) = FlexCell.CellTypeEnum.CheckBox
         Dim i As Integer
         For i = 1 To nu
             g.Cell(i, 1).Text = ""
@@ -918,7 +918,7 @@ Public Class YongHu
         g.Rows = nu + 1
         g.Cols = 4
         bgset.setGeShi("是否有权,权限名称,说明", "", g, True)
-        bgset.set_Celltype("是否有权", g, FlexCell.CellTypeEnum.CheckBox)
+        bgset.Celltype("是否有权", g) = FlexCell.CellTypeEnum.CheckBox
         Dim i As Integer
         For i = 1 To nu
             g.Cell(i, 1).Text = ""

@@ -50,7 +50,7 @@ Public Class bumenlei
     End Function
     Public Function del(ByVal bid As String, ByVal zt主体 As String, ByVal Ytext树上的文本 As String) As String
         If zt主体 = "" Then Return "没有指定核算主体！"
-        tylei.Del(bid, False, "", gbYiYong(bid), Ytext树上的文本)
+        Return tylei.Del(bid, False, "", gbYiYong(bid), Ytext树上的文本)
     End Function
     Public Function gbYiYong(ByVal bid As String) As Boolean
         Return False

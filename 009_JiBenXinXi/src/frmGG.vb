@@ -13,14 +13,14 @@ Public Class frmGG
         ' current entity and this list name; otherwise only the account set and list name limit
         ' it.
         If Not bzt不指定主体 Then
-            bty.set_Col(TongYong.TongYongData.sx属性.附条件, "Zhangtao = '" & gllei.gShezhi公设置.G_zhangTao & "' and Zztid='" & gllei.gShezhi公设置.G_ZhuTi & "' and biaojiname='" & GbiaoJiname & "'")
+            bty.Col(TongYong.TongYongData.sx属性.附条件) = "Zhangtao = '" & gllei.gShezhi公设置.G_zhangTao & "' and Zztid='" & gllei.gShezhi公设置.G_ZhuTi & "' and biaojiname='" & GbiaoJiname & "'"
         Else
-            bty.set_Col(TongYong.TongYongData.sx属性.附条件, "Zhangtao = '" & gllei.gShezhi公设置.G_zhangTao & "'  and biaojiname='" & GbiaoJiname & "'")
+            bty.Col(TongYong.TongYongData.sx属性.附条件) = "Zhangtao = '" & gllei.gShezhi公设置.G_zhangTao & "'  and biaojiname='" & GbiaoJiname & "'"
         End If
 
-        bty.set_Col(TongYong.TongYongData.sx属性.插入条件, GbiaoJiname)
+        bty.Col(TongYong.TongYongData.sx属性.插入条件) = GbiaoJiname
         ' An empty rule keeps the default numbering.
-        If Not bhGuiZe = "" Then bty.set_Col(TongYong.TongYongData.sx属性.编号新规则, bhGuiZe)
+        If Not bhGuiZe = "" Then bty.Col(TongYong.TongYongData.sx属性.编号新规则) = bhGuiZe
         bty.showTree(Me.TreeView1)
         Me.Text = GbiaoJiname
         Me.TreeView1.ImageList = bxima.ImageList1
@@ -31,16 +31,16 @@ Public Class frmGG
         If blsjl = "" Then
             bty.Add()
         End If
-        bty.set_GBRow("Zhangtao", gllei.gShezhi公设置.G_zhangTao)
+        bty.GBRow("Zhangtao") = gllei.gShezhi公设置.G_zhangTao
         ' Zztid is written only when the entity is specified, so saved rows match the entity
         ' condition used when loading.
-        If Not bzt不指定主体 Then bty.set_GBRow("Zztid", gllei.gShezhi公设置.G_ZhuTi)
-        bty.set_GBRow("biaojiname", GbiaoJiname)
+        If Not bzt不指定主体 Then bty.GBRow("Zztid") = gllei.gShezhi公设置.G_ZhuTi
+        bty.GBRow("biaojiname") = GbiaoJiname
         ' The mnemonic is recomputed from the name on every save.
-        bty.set_GBRow("zhujima", gllei.ts.PY(TextBox2.Text))
-        bty.set_GBRow("Bianhao", TextBox1.Text)
-        bty.set_GBRow("Name", TextBox2.Text)
-        bty.set_GBRow("shuoming", TextBox3.Text)
+        bty.GBRow("zhujima") = gllei.ts.PY(TextBox2.Text)
+        bty.GBRow("Bianhao") = TextBox1.Text
+        bty.GBRow("Name") = TextBox2.Text
+        bty.GBRow("shuoming") = TextBox3.Text
 
         Dim bsss As String = bty.update("")
         If Not bsss = "" Then MsgBox(bsss, MsgBoxStyle.OkOnly + MsgBoxStyle.Information, "提示")
@@ -49,9 +49,9 @@ Public Class frmGG
     Private Sub ToolStripButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton2.Click
         If Not Me.TreeView1.SelectedNode Is Nothing Then
             Dim bss As String = bty.edit(CStr(Me.TreeView1.SelectedNode.Tag))
-            Me.TextBox1.Text = bty.get_GBRow("Bianhao").ToString
-            Me.TextBox2.Text = bty.get_GBRow("Name").ToString
-            Me.TextBox3.Text = bty.get_GBRow("shuoming").ToString
+            Me.TextBox1.Text = bty.GBRow("Bianhao").ToString
+            Me.TextBox2.Text = bty.GBRow("Name").ToString
+            Me.TextBox3.Text = bty.GBRow("shuoming").ToString
             ' Set after the fields are filled so the next Save updates this entry.
             blsjl = CStr(Me.TreeView1.SelectedNode.Tag)
             If Not bss = "" Then MsgBox(bss, MsgBoxStyle.OkOnly + MsgBoxStyle.Information, "提示")
