@@ -11,7 +11,7 @@ Public Class XiangMuWeiHuLei
     ''' </summary>
     Public Function GetBidForName(ByVal Name As String) As String
         If Name <> "" Then
-            Dim b = New TongYong.TongYongData("基本信息", , , , , sx.xiangmu会计年度)
+            Dim b = New TongYong.TongYongData("基本信息")
             b.Col = "zhangtao='" & gllei.gShezhi公设置.G_zhangTao & "' and  Zztid='" & gllei.gShezhi公设置.G_ZhuTi & "'"
             GetBidForName = b.GetBidForName名称(Name)
         Else
@@ -25,7 +25,7 @@ Public Class XiangMuWeiHuLei
 
     Sub New(ByVal xmID As String, ByVal Name As String)
 
-        bxm = New TongYong.TongYongData("项目明细维护", , , , , sx.xiangmu明细会计年度)
+        bxm = New TongYong.TongYongData("项目明细维护")
         ' Must be set before GetBidForName runs, since that reads gllei.
         gllei = New gl.gl(True)
 

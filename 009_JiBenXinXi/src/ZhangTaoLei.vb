@@ -308,7 +308,7 @@ Public Class ZhangTaoLei
             Try
                 ' An empty field leaves the default Date; a value that cannot convert to Date
                 ' lands in the catch, and the default Date is returned.
-                If mylei.R("帐套管理", Trim(name), "6") <> "" Then RiQi = mylei.R("帐套管理", Trim(name), "6")
+                If mylei.R("帐套管理", Trim(name), "shijian") <> "" Then RiQi = mylei.R("帐套管理", Trim(name), "shijian")
 
             Catch ex As Exception
                 MsgBox("您的系统时间设置可能存在问题，请不要将系统时间设为个性化显示(您电脑右下角时间显示不正常)！", MsgBoxStyle.Critical, "错误")
@@ -317,7 +317,7 @@ Public Class ZhangTaoLei
         Set(ByVal Value As Date)
             ' Only the year and month are kept, e.g. 2024-05-17 is stored as 2024-5-1. A Nothing
             ' date is not written.
-            If Value <> Nothing Then mylei.W("帐套管理", Trim(name), "6", Value.Year & "-" & Value.Month & "-1")
+            If Value <> Nothing Then mylei.W("帐套管理", Trim(name), "shijian", Value.Year & "-" & Value.Month & "-1")
         End Set
     End Property
 
