@@ -1,7 +1,7 @@
 Imports TongYong
 ''' <summary>
 ''' Sub-items of an account-set-level project (datatab module 账套级项目维护, table
-''' zidingyixiangmu, xiangmubid = zhangtaoxiangmu.bid), numbered by that project's rule.
+''' XiangMuMingXi, XiangMuName = zhangtaoxiangmu.bid), numbered by that project's rule.
 ''' </summary>
 Public Class zTzixingmu子项设置
     Dim bty As TongYongData
@@ -31,7 +31,7 @@ Public Class zTzixingmu子项设置
 
     Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox1.SelectedIndexChanged
         If XmBid() = "" Then Exit Sub
-        bty.Col(TongYongData.sx属性.[Where]) = "zhangtao='" & Replace(gllei.gShezhi公设置.G_zhangTao, "'", "''") & "' and xiangmubid='" & Replace(XmBid, "'", "''") & "'"
+        bty.Col(TongYongData.sx属性.[Where]) = "zhangtao='" & Replace(gllei.gShezhi公设置.G_zhangTao, "'", "''") & "' and XiangMuName='" & Replace(XmBid, "'", "''") & "'"
         bty.Col(TongYongData.sx属性.编号规则) = bxm.Rows(ComboBox1.SelectedIndex)("bianmaguize").ToString
         bty.showTree(TreeView1)
         ToolStripButton1_Click(sender, e)
@@ -47,12 +47,12 @@ Public Class zTzixingmu子项设置
     Private Sub ToolStripButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton2.Click
         If XmBid() = "" Then MsgBox("请先选择账套项目", MsgBoxStyle.Information, "提示") : Exit Sub
         If b_bh = "" Then bty.Add()
-        bty.GBRow("bianhao") = Trim(TextBox1.Text)
+        bty.GBRow("bh") = Trim(TextBox1.Text)
         bty.GBRow("name") = Trim(TextBox2.Text)
         bty.GBRow("beizhu") = TextBox3.Text
         bty.GBRow("zhujima") = gllei.ts.PY(Trim(TextBox2.Text))
         bty.GBRow("zhangtao") = gllei.gShezhi公设置.G_zhangTao
-        bty.GBRow("xiangmubid") = XmBid()
+        bty.GBRow("XiangMuName") = XmBid()
         Dim s As String = bty.update("")
         If s <> "" Then MsgBox(s, MsgBoxStyle.Information, "提示") : Exit Sub
         bty.showTree(TreeView1)
@@ -62,7 +62,7 @@ Public Class zTzixingmu子项设置
         If TreeView1.SelectedNode Is Nothing Then Exit Sub
         Dim s As String = bty.edit(CStr(TreeView1.SelectedNode.Tag))
         If s <> "" Then MsgBox(s, MsgBoxStyle.Information, "提示") : Exit Sub
-        TextBox1.Text = bty.GBRow("bianhao")
+        TextBox1.Text = bty.GBRow("bh")
         TextBox2.Text = bty.GBRow("name")
         TextBox3.Text = bty.GBRow("beizhu")
         b_bh = CStr(TreeView1.SelectedNode.Tag)

@@ -56,7 +56,7 @@ Public Class zhangtaoxiangmu
     ''' Deletes a project that has no sub-items.
     ''' </summary>
     Public Function Del项目(ByVal bid As String) As String
-        Dim zi As New SqlCommand("select count(*) from zidingyixiangmu where zhangtao=@zt and xiangmubid=@bid", gllei.GConn)
+        Dim zi As New SqlCommand("select count(*) from XiangMuMingXi where zhangtao=@zt and XiangMuName=@bid", gllei.GConn)
         zi.Parameters.AddWithValue("@zt", gllei.gShezhi公设置.G_zhangTao)
         zi.Parameters.AddWithValue("@bid", bid)
         Dim del As New SqlCommand("delete from zhangtaoxiangmu where zhangtao=@zt and bid=@bid", gllei.GConn)
