@@ -1,0 +1,166 @@
+Imports Xunit
+
+' 009_JiBenXinXi against the SQL Server stand-in: account set 001 (seed), user admin, entity zt1.
+Public Class JiBenXinXiTests
+    Implements IDisposable
+    Private ReadOnly db As New SqlStandIn()
+    Private ReadOnly gllei As gl.gl
+
+    Public Sub New()
+        gl.Module1.Conn.ConnectionString = db.ConnectionString
+        Call New JiBenXinXi.fuzhi数据库引用().Fuzhi赋值(db.ConnectionString)
+        gl.Module1.G_Shezhi.G_zhangTao = "001"
+        gl.Module1.G_Shezhi.G_yonghu = "admin"
+        gl.Module1.G_Shezhi.G_ZhuTi = "zt1"
+        gllei = New gl.gl(True)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        gl.Module1.Conn.Close()
+        db.Dispose()
+    End Sub
+
+    Private Function Scalar(sql As String) As String
+        Dim t As DataTable = gllei.GetDataTable(sql)
+        If t.Rows.Count = 0 Then Return Nothing
+        Return t.Rows(0)(0).ToString
+    End Function
+
+    <Fact>
+    Public Sub YongHuChecksAdminPassword()
+        gllei.W("用户账户", "admin", "zhi1", New TextSet.PassWordzh2().Pass加密("pw1", 2010))
+        Dim yh As New JiBenXinXi.YongHu("")
+        Assert.Equal("", yh.YangZheng验证("admin", "pw1"))
+        Assert.NotEqual("", yh.YangZheng验证("admin", "pw2"))
+        Assert.NotEqual("", yh.YangZheng验证("admin", ""))
+    End Sub
+
+    <Fact>
+    Public Sub ZhangTaoLeiListsSeedSetAndDate()
+        Dim zt As New JiBenXinXi.ZhangTaoLei
+        Dim lb As New ListBox
+        zt.ZangTaoTable(lb)
+        Assert.True(lb.Items.Contains("默认账套"))
+        Assert.Equal("001", zt.getBID固定号("默认账套"))
+        Assert.Equal(#1/1/2024#, zt.RiQi("001"))
+    End Sub
+
+    <Fact>
+    Public Sub MessageSentShownAndDeletedByReceiver()
+        Dim x As New JiBenXinXi.XiaoXi
+        Assert.Equal("", x.FaSong发送("u1", "标题一", "内容", 1, False))
+        Dim g As New FlexCell.Grid
+        x.show我的消息(g, "u1")
+        Assert.Equal("标题一", g.Cell(1, 2).Text)
+        Dim bid As String = g.Cell(1, 0).Tag
+        gl.Module1.G_Shezhi.G_yonghu = "u1"
+        Assert.Equal("", New JiBenXinXi.XiaoXi().del接收用户删除(bid))
+        Assert.Equal(0, x.GetMe发送给我的消息("u1").Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub OnlineRowShownAndStaleRowPurged()
+        Dim m As New JiBenXinXi.IPJianKong监控
+        Dim now As Date = #3/5/2024 10:00:00 AM#
+        m.R写在线("127.0.0.1", now, "1.1", "001", "默认账套", "admin", "", "管理员", "zt1", "主体", "pc1", "")
+        m.R写在线("127.0.0.2", now.AddSeconds(-700), "1.1", "001", "默认账套", "u1", "", "用户", "zt1", "主体", "pc2", "")
+        Dim t As DataTable = m.GetZaiXianTab看在线(now, 100000)
+        Assert.Equal(2, t.Rows.Count)
+        m.Delrow删除超时(now, 600)
+        t = m.GetZaiXianTab看在线(now, 100000)
+        Assert.Equal(1, t.Rows.Count)
+        Assert.Equal("127.0.0.1", t.Rows(0)("ip").ToString)
+    End Sub
+
+    <Fact>
+    Public Sub CodeRuleSavedOnlyWhenValid()
+        Dim f As New JiBenXinXi.Form编号规则定议
+        Assert.Equal("", f.Save规则("部门", "2,2,2"))
+        Assert.NotEqual("", f.Save规则("部门", "2,a"))
+        Assert.Equal("2,2,2", gllei.R("001", "", "编码规则", "部门", "zhi1"))
+    End Sub
+
+    <Fact>
+    Public Sub DepartmentAddEditDeleteUnderCodeRule()
+        gllei.W("001", "", "编码规则", "部门", "zhi1", "2,2")
+        Dim b As New JiBenXinXi.bumenlei("zt1")
+        Assert.Equal("", b.Add("01", "财务部", "", "0", "zt1"))
+        Assert.NotEqual("", b.Add("012", "错号", "", "0", "zt1"))
+        Dim bid As String = Scalar("select bid from ztdanwei where zhangtao='001' and zhuti='zt1' and bh='01'")
+        Assert.Equal("", b.edit(bid, "01", "财务科", "", "0", "zt1"))
+        Assert.Equal("财务科", b.Rrow(bid, "zt1")("Name").ToString)
+        Assert.Equal("", b.del(bid, "zt1", "财务科"))
+        Assert.Null(Scalar("select bid from ztdanwei where bid='" & bid & "'"))
+    End Sub
+
+    <Fact>
+    Public Sub EntityAddedAndNamed()
+        gllei.W("001", "", "编码规则", "核算主体", "zhi1", "2,2")
+        Dim z As New JiBenXinXi.zhuTilei核算主体类
+        Assert.Equal("", z.add("01", "总部", "单位", "张三", #1/1/2024#, "总部", "总部全称"))
+        Dim bid As String = Scalar("select name from ztedit where zhangtao='001' and lei='核算主体' and zhi8='01'")
+        Assert.Equal("总部", z.GetName(bid))
+        Assert.Equal("总部全称", z.GetAllName(bid))
+    End Sub
+
+    <Fact>
+    Public Sub ProjectCategoryRuleCheckedAndDetailsKept()
+        Dim x As New JiBenXinXi.XiangMu
+        Assert.Equal("", x.add("工程", "2,2", ""))
+        Assert.StartsWith("项目编号分级设置中出错", x.add("工程二", "2,x", ""))
+        Dim cat As String = Scalar("select Bid from XiangMuFenLei where XiangMuName='工程'")
+        Dim w As New JiBenXinXi.XiangMuWeiHuLei(cat, "")
+        w.bxm.Add()
+        w.bxm.GBRow("bh") = "01"
+        w.bxm.GBRow("name") = "一号楼"
+        w.bxm.GBRow("zhangtao") = "001"
+        w.bxm.GBRow("Zztid") = "zt1"
+        w.bxm.GBRow("XiangMuName") = cat
+        Assert.Equal("", w.bxm.update(""))
+        Assert.Equal("一号楼", Scalar("select name from XiangMuMingXi where XiangMuName='" & cat & "'"))
+    End Sub
+
+    <Fact>
+    Public Sub CustomerSavedThroughItsModule()
+        Dim t As New TongYong.TongYongData("客商设置")
+        t.Col(TongYong.TongYongData.sx属性.[Where]) = "zhangtao='001'"
+        t.Add()
+        t.GBRow("bianhao") = "01"
+        t.GBRow("name") = "甲公司"
+        t.GBRow("leixing") = "客户"
+        t.GBRow("zhangtao") = "001"
+        Assert.Equal("", t.update(""))
+        Assert.Equal("客户", Scalar("select leixing from keshang where zhangtao='001' and name='甲公司'"))
+    End Sub
+
+    <Fact>
+    Public Sub AccountSetProjectWithSubItemIsKept()
+        Dim p As New JiBenXinXi.zhangtaoxiangmu
+        Assert.Equal("", p.Save项目("", "工程项目", "2,2"))
+        Assert.NotEqual("", p.Save项目("", "工程项目", "2,2"))
+        Assert.NotEqual("", p.Save项目("", "其他", "2,x"))
+        Dim bid As String = p.GetTab().Rows(0)("bid").ToString
+        Dim t As New TongYong.TongYongData("账套级项目维护")
+        t.Col(TongYong.TongYongData.sx属性.[Where]) = "zhangtao='001' and XiangMuName='" & bid & "'"
+        t.Col(TongYong.TongYongData.sx属性.编号规则) = "2,2"
+        t.Add()
+        t.GBRow("bh") = "01"
+        t.GBRow("name") = "子项"
+        t.GBRow("zhangtao") = "001"
+        t.GBRow("XiangMuName") = bid
+        Assert.Equal("", t.update(""))
+        Assert.NotEqual("", p.Del项目(bid))
+    End Sub
+
+    <Fact>
+    Public Sub NoticeSavedIsReadByMainWindowQuery()
+        Dim f As New JiBenXinXi.Frm通知1
+        Dim tb As New TextBox With {.Text = "本月25日结账"}
+        f.Save通知("账套级", tb)
+        Dim t As DataTable = gllei.GetDataTable("select zhi6,zhi4,name from ztedit where Zhangtao='001' and name ='zt1' or Zhangtao='001' and name ='账套级'")
+        Assert.Equal("本月25日结账", t.Rows(0)("zhi6").ToString)
+        Dim back As New TextBox
+        f.Load通知("账套级", back)
+        Assert.Equal(tb.Font.Size, back.Font.Size)
+    End Sub
+End Class
