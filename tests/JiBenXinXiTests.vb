@@ -48,7 +48,7 @@ Public Class JiBenXinXiTests
     <Fact>
     Public Sub MessageSentShownAndDeletedByReceiver()
         Dim x As New JiBenXinXi.XiaoXi
-        Assert.Equal("", x.FaSong发送("u1", "标题一", "内容", 1, False))
+        Assert.Equal("", x.FaSong发送("u1", "标题一", "内容", 1, False) & "")
         Dim g As New FlexCell.Grid
         x.show我的消息(g, "u1")
         Assert.Equal("标题一", g.Cell(1, 2).Text)
