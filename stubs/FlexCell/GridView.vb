@@ -294,8 +294,9 @@ Partial Public Class Grid
 
 #Region "Mouse and keys"
     Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
-        Focus()
         EndEdit(True)
+        ActiveControl = Nothing
+        Focus()
         Dim r, c As Integer
         If Not HitTest(e.Location, r, c) Then MyBase.OnMouseDown(e) : Return
         SetMouseCell(r, c)
@@ -515,6 +516,7 @@ Partial Public Class Grid
         End Select
         editor.Font = CellFont(r, c)
         editor.Bounds = If(editor Is tb, New Rectangle(rc.X + 2, rc.Y + Math.Max(1, (rc.Height - tb.PreferredHeight) \ 2), rc.Width - 4, rc.Height - 2), rc)
+        If Not Controls.Contains(editor) Then Controls.Add(editor)
         editor.Visible = True
         editor.BringToFront()
         editor.Focus()
@@ -532,7 +534,9 @@ Partial Public Class Grid
         Else
             text = ed.Text
         End If
+        Dim hadFocus = ContainsFocus
         ed.Visible = False
+        Controls.Remove(ed)
         If commit AndAlso text <> Cell(editR, editC).Text Then
             Dim m = MaskAt(editR, editC)
             If m <> MaskEnum.None AndAlso ed Is tb Then text = New String(text.Where(Function(ch) MaskAllows(m, ch)).ToArray())
@@ -541,8 +545,15 @@ Partial Public Class Grid
             text = RaiseSetCellText(editR, editC, text)
             SetText(editR, editC, text, True)
         End If
-        If ContainsFocus Then Focus()
+        ' Focus comes back once the hidden editor has let it go (Mono moves it on afterwards).
+        If hadFocus AndAlso IsHandleCreated Then BeginInvoke(New Action(AddressOf FocusGrid))
         Invalidate()
+    End Sub
+
+    Private Sub FocusGrid()
+        If EditorVisible Then Return
+        ActiveControl = Nothing
+        Focus()
     End Sub
 
     Private Sub tb_KeyDown(sender As Object, e As KeyEventArgs) Handles tb.KeyDown
