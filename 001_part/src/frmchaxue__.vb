@@ -256,9 +256,9 @@ Public Class frmchaxue查询
 
         ' Any other text falls through and returns the enum's default zero value.
         If T = "汇总" Then
-            Return baobiao.ChaXun.fangfa汇总.jisuanLeiijisuan
+            Return baobiao.ChaXun.fangfa汇总.jh汇总汇总
         ElseIf T = "追加" Then
-            Return baobiao.ChaXun.fangfa汇总.zhuijia
+            Return baobiao.ChaXun.fangfa汇总.zj追加汇总
         End If
 
     End Function
@@ -342,7 +342,7 @@ Public Class frmchaxue查询
                 End If
                 ' Flags in the query row are numeric text. Val(...) <> 0 turns them into Booleans,
                 ' and empty text gives 0 and so False.
-                bCXLei.GetHuiZongTab汇总(bjlMRCX默认查询, bJLm录前模板bid, bbbb("fanwei").ToString, Me.GetFanLei(bbbb("lei").ToString), GridShow, Val(bbbb("gudingrow").ToString), bbbb("xiaojifanwei").ToString, baobiao.ChaXun.chaxue方法.向下, Val(bbbb("Xiaoji").ToString) <> 0, Val(bbbb("HeTonglei").ToString) <> 0, bbbb("morenxuanxiang").ToString, True, bbbb("KongHangFanWei").ToString, bxstr)
+                bCXLei.GetHuiZongTab汇总(bjlMRCX默认查询, bJLm录前模板bid, bbbb("fanwei").ToString, Me.GetFanLei(bbbb("lei").ToString), GridShow, Val(bbbb("gudingrow").ToString), bbbb("xiaojifanwei").ToString, baobiao.ChaXun.chaxue方法.z子表选择, Val(bbbb("Xiaoji").ToString) <> 0, Val(bbbb("HeTonglei").ToString) <> 0, bbbb("morenxuanxiang").ToString, True, bbbb("KongHangFanWei").ToString, bxstr)
                 If GridShow.Rows > 1 Then
                     Label1.Text = "查询方法：" & bbbb("lei").ToString
                     Label1提示 = "查询方法：" & bbbb("lei").ToString & " 　表名：" & bMobanRow("name").ToString & "　"
