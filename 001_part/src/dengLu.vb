@@ -54,13 +54,14 @@ Public Class dengLu
         Dim rstr As String
         rstr = yhlei.YangZheng验证(TextBox1.Text, TextBox2.Text)
         If rstr = "" Then
-            Me.Close()
             DengLuFiZhi()
             ' FormClosed ends the whole program while G_YiDengLu is False, so this flag decides
-            ' whether closing this window exits or goes on into the program.
+            ' whether closing this window exits or goes on into the program. It is set before
+            ' Close, which may raise FormClosed at once.
             G_YiDengLu = True '2007-2-8
 
             G_ShuaXinXX = True '2007-1-25
+            Me.Close()
         Else
             MsgBox(rstr, MsgBoxStyle.Information, "提示")
         End If
