@@ -1,0 +1,75 @@
+Imports System.IO
+Imports System.Reflection
+Imports Xunit
+
+Public Class StartTests
+    Private Shared Sub CallPrivate(ByVal o As Object, ByVal name As String)
+        o.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(o, Nothing)
+    End Sub
+
+    <Fact>
+    Public Sub StartReadsSettingsAndReachesTheDatabaseThroughTheConnectionDialog()
+        Dim dir = Path.Combine(Path.GetTempPath(), "start" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(dir)
+        Using db As New SqlStandIn()
+            gl.Module1.G_LuJing = dir
+            gl.Module1.Connstr = ""
+            Dim st As New 集团协同管控.START()
+            CallPrivate(st, "ReadFile")
+            ' A second start reads the default file it wrote: the user must come back as sa.
+            gl.Module1.Connstr = ""
+            CallPrivate(st, "ReadFile")
+            Assert.Equal("sa", gl.Module1.G_DataYongHu)
+            Assert.Contains("user id=sa;", gl.Module1.Connstr)
+
+            ' Nothing listens on the default server here: ConnCS shows frmConnSet until a
+            ' connection opens; the dialog is filled as a user would.
+            gl.Module1.Conn.Close()
+            gl.Module1.Conn.ConnectionString = db.ConnectionStringFor("JiTuanGuanKong", "sa", "").Replace("," & db.Port, ",1")
+            st.GetType().GetField("connset1", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(st, New 集团协同管控.frmConnSet())
+            Dim message As String = Nothing
+            Dim t As New Timer With {.Interval = 200}
+            AddHandler t.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms
+                                       Dim c = TryCast(f, 集团协同管控.frmConnSet)
+                                       If c IsNot Nothing AndAlso c.Visible Then
+                                           t.Stop()
+                                           message = c.Label5.Text
+                                           c.TextBox1.Text = "127.0.0.1," & db.Port
+                                           c.TextBox2.Text = "JiTuanGuanKong"
+                                           c.TextBox3.Text = "sa"
+                                           c.TextBox4.Text = ""
+                                           c.Button1.PerformClick()
+                                       End If
+                                   Next
+                               End Sub
+            t.Start()
+            CallPrivate(st, "ConnCS")
+            Assert.Equal("无法连接远程服务器，请检测网络连接！", message)
+            Assert.Contains("127.0.0.1," & db.Port, gl.Module1.Conn.ConnectionString)
+            Dim rw As New ReadAndWriteText.ReadAndWriteText
+            Assert.Equal("sa", New TextSet.PassWordzh2().Pass解密(rw.R(3, dir & "\edit.txt"), 2013))
+            st.Dispose()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LicenceCheckGivesTheFreeLevelForAMissingOrWrongRegistration()
+        Dim zhuce = GetType(集团协同管控.START).Assembly.GetType("集团协同管控.zhuce注册代码")
+        Assert.Equal(0, CInt(zhuce.GetMethod("GetBanBenHao返回版本号").Invoke(Nothing, New Object() {"", "", ""})))
+        Using db As New SqlStandIn()
+            gl.Module1.Conn.Close()
+            gl.Module1.Conn.ConnectionString = db.ConnectionString
+            Dim lei As New gl.gl(False)
+            For Each row In {False, True}
+                If row Then lei.W("系统设置", "20141109214432705547", "zhi1", "Q55916215") : lei.W("系统设置", "20141109214432705547", "zhi3", "ABCQ-RRX") : lei.W("系统设置", "20141109214432705547", "zhi6", "1,2,3")
+                lei.gShezhi公设置.G_GongGongOrKaifa = "1"
+                lei.gShezhi公设置.G_bb版本ForGongGong = 4
+                lei.SetG_Shezhi赋值设置()
+                zhuce.GetMethod("zhuce注册").Invoke(Nothing, Nothing)
+                lei.GetG_SheZhi得到设置()
+                Assert.Equal(0, CInt(lei.gShezhi公设置.G_bb版本ForGongGong))
+            Next
+        End Using
+    End Sub
+End Class
