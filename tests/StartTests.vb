@@ -7,6 +7,10 @@ Public Class StartTests
         o.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(o, Nothing)
     End Sub
 
+    Private Shared Function Ctl(ByVal f As Form, ByVal name As String) As Control
+        Return CType(f.GetType().GetProperty(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f), Control)
+    End Function
+
     <Fact>
     Public Sub StartReadsSettingsAndReachesTheDatabaseThroughTheConnectionDialog()
         Dim dir = Path.Combine(Path.GetTempPath(), "start" & Guid.NewGuid().ToString("N"))
@@ -34,12 +38,12 @@ Public Class StartTests
                                        Dim c = TryCast(f, 集团协同管控.frmConnSet)
                                        If c IsNot Nothing AndAlso c.Visible Then
                                            t.Stop()
-                                           message = c.Label5.Text
-                                           c.TextBox1.Text = "127.0.0.1," & db.Port
-                                           c.TextBox2.Text = "JiTuanGuanKong"
-                                           c.TextBox3.Text = "sa"
-                                           c.TextBox4.Text = ""
-                                           c.Button1.PerformClick()
+                                           message = Ctl(c, "Label5").Text
+                                           Ctl(c, "TextBox1").Text = "127.0.0.1," & db.Port
+                                           Ctl(c, "TextBox2").Text = "JiTuanGuanKong"
+                                           Ctl(c, "TextBox3").Text = "sa"
+                                           Ctl(c, "TextBox4").Text = ""
+                                           CType(Ctl(c, "Button1"), Button).PerformClick()
                                        End If
                                    Next
                                End Sub
