@@ -44,6 +44,7 @@ Public Class StartTests
                                            Ctl(c, "TextBox3").Text = "sa"
                                            Ctl(c, "TextBox4").Text = ""
                                            CType(Ctl(c, "Button1"), Button).PerformClick()
+                                           Exit For
                                        End If
                                    Next
                                End Sub
