@@ -106,6 +106,9 @@ CREATE TABLE [dbo].[mingling] (
 	[beishu] [nvarchar] (255) NULL ,
 	[quanxian] [nvarchar] (4000) NULL ,
 	[zhangtaoquanxian] [nvarchar] (4000) NULL ,
+	[zhujima] [nvarchar] (255) NULL ,
+	[moji] [nvarchar] (255) NULL ,
+	[Shijian] [datetime] NULL ,
 	[id] [bigint] IDENTITY (1, 1) NOT NULL PRIMARY KEY
 )
 GO
@@ -129,6 +132,12 @@ CREATE TABLE [dbo].[yonghu] (
 	[intzhi] [int] NULL ,
 	[zhujima] [nvarchar] (255) NULL ,
 	[beizhu] [nvarchar] (4000) NULL ,
+	[Pass] [nvarchar] (255) NULL ,
+	[gonghao] [nvarchar] (255) NULL ,
+	[zhiwu] [nvarchar] (255) NULL ,
+	[FengCun] [nvarchar] (255) NULL ,
+	[shifoucaozuo] [nvarchar] (255) NULL ,
+	[Zztid] [nvarchar] (255) NULL ,
 	[id] [bigint] IDENTITY (1, 1) NOT NULL PRIMARY KEY
 )
 GO
@@ -139,6 +148,10 @@ CREATE TABLE [dbo].[ToSetYongHu] (
 	[zhi1] [nvarchar] (4000) NULL ,
 	[zhi2] [nvarchar] (4000) NULL ,
 	[zhi3] [nvarchar] (4000) NULL ,
+	[XiangMuLei] [nvarchar] (255) NULL ,
+	[Nian] [nvarchar] (255) NULL ,
+	[intzhi] [int] NULL ,
+	[beizhu] [nvarchar] (4000) NULL ,
 	[id] [bigint] IDENTITY (1, 1) NOT NULL PRIMARY KEY
 )
 GO
@@ -174,6 +187,8 @@ CREATE TABLE [dbo].[BaoBiaoName] (
 	[ChuanJianTime] [datetime] NULL ,
 	[beizhu] [nvarchar] (4000) NULL ,
 	[filebid] [nvarchar] (255) NULL ,
+	[Shuoming] [nvarchar] (4000) NULL ,
+	[tingyong] [nvarchar] (255) NULL ,
 	[id] [bigint] IDENTITY (1, 1) NOT NULL PRIMARY KEY
 )
 GO
@@ -195,7 +210,9 @@ CREATE TABLE [dbo].[BaoBiaoZiBiao] (
 	[XiuGaiRenBid] [nvarchar] (255) NULL ,
 	[XiuGairenName] [nvarchar] (255) NULL ,
 	[ZhuangTai] [nvarchar] (255) NULL ,
-	[filebanben] [nvarchar] (255) NULL
+	[filebanben] [nvarchar] (255) NULL ,
+	[xitong] [nvarchar] (255) NULL ,
+	[ChuanJianTime] [datetime] NULL
 )
 GO
 
@@ -208,6 +225,27 @@ CREATE TABLE [dbo].[BaoBiaoChaXun] (
 	[zhi1] [nvarchar] (4000) NULL ,
 	[zhi2] [nvarchar] (4000) NULL ,
 	[zhi3] [nvarchar] (4000) NULL ,
+	[shuoming] [nvarchar] (4000) NULL ,
+	[fanwei] [nvarchar] (4000) NULL ,
+	[gudingrow] [nvarchar] (4000) NULL ,
+	[xiaojifanwei] [nvarchar] (4000) NULL ,
+	[Xiaoji] [nvarchar] (4000) NULL ,
+	[HeTonglei] [nvarchar] (4000) NULL ,
+	[KongHangFanWei] [nvarchar] (4000) NULL ,
+	[morenxuanxiang] [nvarchar] (4000) NULL ,
+	[id] [bigint] IDENTITY (1, 1) NOT NULL PRIMARY KEY
+)
+GO
+
+-- the folders of 我的报表 (Class树选): baobiao lists the template bids in the folder
+CREATE TABLE [dbo].[BaoBiaoWenJianJia] (
+	[bid] [nvarchar] (255) NULL ,
+	[zhangtao] [nvarchar] (255) NULL ,
+	[yonghu] [nvarchar] (255) NULL ,
+	[name] [nvarchar] (255) NULL ,
+	[shangjibid] [nvarchar] (255) NULL ,
+	[JianShu] [nvarchar] (4000) NULL ,
+	[baobiao] [nvarchar] (4000) NULL ,
 	[id] [bigint] IDENTITY (1, 1) NOT NULL PRIMARY KEY
 )
 GO
@@ -220,6 +258,17 @@ CREATE TABLE [dbo].[GGJiLu] (
 	[Name] [nvarchar] (255) NULL ,
 	[Guanlian1] [nvarchar] (4000) NULL ,
 	[Tag] [nvarchar] (4000) NULL ,
+	[bid] [nvarchar] (255) NULL ,
+	[Text] [nvarchar] (4000) NULL ,
+	[XingHao] [nvarchar] (255) NULL ,
+	[Beizhu] [nvarchar] (4000) NULL ,
+	[Guanlian2] [nvarchar] (4000) NULL ,
+	[meShijian] [nvarchar] (255) NULL ,
+	[shu] [nvarchar] (255) NULL ,
+	[JingE] [nvarchar] (255) NULL ,
+	[zhuti] [nvarchar] (255) NULL ,
+	[MoJi] [nvarchar] (255) NULL ,
+	[Shijian] [datetime] NULL ,
 	[id] [bigint] IDENTITY (1, 1) NOT NULL PRIMARY KEY
 )
 GO
@@ -231,6 +280,8 @@ CREATE TABLE [dbo].[JiBen_GG] (
 	[bid] [nvarchar] (255) NULL ,
 	[name] [nvarchar] (255) NULL ,
 	[bianhao] [nvarchar] (255) NULL ,
+	[shuoming] [nvarchar] (4000) NULL ,
+	[zhujima] [nvarchar] (255) NULL ,
 	[id] [bigint] IDENTITY (1, 1) NOT NULL PRIMARY KEY
 )
 GO
@@ -348,6 +399,9 @@ CREATE TABLE [dbo].[XiangMuFenLei] (
 	[Zztid] [nvarchar] (255) NULL ,
 	[XiangMuName] [nvarchar] (255) NULL ,
 	[zhi1] [nvarchar] (4000) NULL ,
+	[Zhi2] [nvarchar] (4000) NULL ,
+	[beizhu] [nvarchar] (4000) NULL ,
+	[shijian] [datetime] NULL ,
 	[id] [bigint] IDENTITY (1, 1) NOT NULL PRIMARY KEY
 )
 GO
@@ -368,6 +422,10 @@ CREATE TABLE [dbo].[Guize_Key] (
 	[guizi] [nvarchar] (4000) NULL ,
 	[filename] [nvarchar] (4000) NULL ,
 	[fileid] [nvarchar] (255) NULL ,
+	[Bid] [nvarchar] (255) NULL ,
+	[name2] [nvarchar] (255) NULL ,
+	[shuxing] [nvarchar] (4000) NULL ,
+	[texing] [nvarchar] (255) NULL ,
 	[id] [bigint] IDENTITY (1, 1) NOT NULL PRIMARY KEY
 )
 GO
@@ -403,6 +461,11 @@ CREATE TABLE [dbo].[ztdanwei] (
 	[zhi1] [nvarchar] (4000) NULL ,
 	[zhi2] [nvarchar] (4000) NULL ,
 	[zhi3] [nvarchar] (4000) NULL ,
+	[fengcui] [nvarchar] (255) NULL ,
+	[Beizhu] [nvarchar] (4000) NULL ,
+	[zhujima] [nvarchar] (255) NULL ,
+	[moji] [nvarchar] (255) NULL ,
+	[shijian] [datetime] NULL ,
 	[id] [bigint] IDENTITY (1, 1) NOT NULL PRIMARY KEY
 )
 GO
