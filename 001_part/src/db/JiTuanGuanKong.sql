@@ -520,7 +520,18 @@ GO
 
 CREATE TABLE [dbo].[keshang] (
 	[id] [bigint] IDENTITY (1, 1) NOT NULL PRIMARY KEY ,
-	[zhangtao] [nvarchar] (255) NULL
+	[zhangtao] [nvarchar] (255) NULL ,
+	[bid] [nvarchar] (255) NULL ,
+	[bianhao] [nvarchar] (255) NULL ,
+	[name] [nvarchar] (255) NULL ,
+	[leixing] [nvarchar] (255) NULL ,
+	[lianxiren] [nvarchar] (255) NULL ,
+	[dianhua] [nvarchar] (255) NULL ,
+	[dizhi] [nvarchar] (4000) NULL ,
+	[beizhu] [nvarchar] (4000) NULL ,
+	[zhujima] [nvarchar] (255) NULL ,
+	[moji] [nvarchar] (255) NULL ,
+	[shijian] [datetime] NULL
 )
 GO
 
