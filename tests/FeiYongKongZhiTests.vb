@@ -48,6 +48,10 @@ Public Class FeiYongKongZhiTests
         End Using
     End Sub
 
+    Private Shared Sub Save(frm As Object)
+        frm.GetType().GetMethod("ToolStripButton1_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, New Object() {Nothing, EventArgs.Empty})
+    End Sub
+
     <Fact>
     Public Sub BudgetRowsSavedAndLoadedBack_RepeatedPairRefused()
         Using db As New SqlStandIn(), boxes As New MsgBoxCloser()
@@ -69,7 +73,7 @@ Public Class FeiYongKongZhiTests
             Row(g, 2, "02", "差旅费", "200")
             Assert.Equal("财务部", g.Cell(1, Col(g, "单位名称")).Text)
             Assert.Equal("300.5", g.Cell(g.Rows - 1, Col(g, "预算金额")).Text)
-            frm.GetType().GetMethod("ToolStripButton1_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, New Object() {Nothing, EventArgs.Empty})
+            Save(frm)
             frm.Dispose()
 
             frm = New FeiYongKongZhi.Form1
@@ -90,6 +94,14 @@ Public Class FeiYongKongZhiTests
             Assert.Equal("", g.Cell(3, Col(g, "管理账户")).Text)
             Assert.Equal("", g.Cell(3, Col(g, "管理账户")).Tag)
             Assert.Equal(before + 1, boxes.Count)
+
+            ' Saving again replaces the year's rows (row 3 has no account and is left out).
+            Save(frm)
+            Dim t As New DataTable
+            Call New SqlDataAdapter("select * from FeiYongKongzhi_JiHuaAndShiyong order by shunxu", db.ConnectionString).Fill(t)
+            Assert.Equal(2, t.Rows.Count)
+            Assert.True(IsDBNull(t.Rows(0)("delCheck")))
+            Assert.Equal("d2", t.Rows(1)("danwei").ToString)
             frm.Dispose()
             gl.Conn.Close()
         End Using
