@@ -1,0 +1,71 @@
+' 011_shebei: the fixed-asset categories of Frm单据模板设置 (tree code 030102), through its own
+' button handlers, kept in the table the datatab rows 固定资产_分类 name.
+Imports System.Data.SqlClient
+Imports System.Reflection
+Imports Xunit
+
+Public Class ShebeiTests
+    Private Shared Function Ctl(frm As Object, name As String) As Object
+        Return frm.GetType().GetProperty(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(frm)
+    End Function
+    Private Shared Sub Click(frm As Object, handler As String)
+        frm.GetType().GetMethod(handler, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, New Object() {Nothing, EventArgs.Empty})
+    End Sub
+    Private Shared Function Rows(cs As String) As DataTable
+        Dim t As New DataTable
+        Call New SqlDataAdapter("select * from XiangMuMingXi where XiangMuName='固定资产分类' order by bh", cs).Fill(t)
+        Return t
+    End Function
+
+    Private Shared Function Open() As shebei.Frm单据模板设置
+        Dim frm As New shebei.Frm单据模板设置
+        frm.Show()
+        Return frm
+    End Function
+
+    <Fact>
+    Public Sub CategoryAddEditDelete()
+        Using db As New SqlStandIn()
+            gl.Conn.ConnectionString = db.ConnectionString
+            Dim s As New gl.gl.g设置
+            s.G_zhangTao = "001" : s.G_ZhuTi = "zt1" : s.G_nian = "2026" : s.G_yonghu = "admin"
+            gl.G_Shezhi = s
+            Dim frm = Open()
+            Try
+                ' 增加 then 保存
+                Click(frm, "Button1_Click")
+                CType(Ctl(frm, "TextBox1"), TextBox).Text = "01"
+                CType(Ctl(frm, "TextBox2"), TextBox).Text = "房屋"
+                CType(Ctl(frm, "TextBox3"), TextBox).Text = "办公楼"
+                Click(frm, "Button4_Click")
+                Dim t = Rows(db.ConnectionString)
+                Assert.Equal(1, t.Rows.Count)
+                Assert.Equal("房屋", t.Rows(0)("name").ToString)
+                Assert.Equal("001", t.Rows(0)("zhangtao").ToString)
+                Assert.Equal("zt1", t.Rows(0)("Zztid").ToString)
+
+                ' The tree is read when the window opens. 修改 loads the selected node; 保存 writes
+                ' the change to the same row.
+                frm.Dispose() : frm = Open()
+                Dim tv = CType(Ctl(frm, "TreeView1"), TreeView)
+                Assert.Equal(1, tv.Nodes.Count)
+                tv.SelectedNode = tv.Nodes(0)
+                Click(frm, "Button2_Click")
+                Assert.Equal("01", CType(Ctl(frm, "TextBox1"), TextBox).Text)
+                Assert.Equal("办公楼", CType(Ctl(frm, "TextBox3"), TextBox).Text)
+                CType(Ctl(frm, "TextBox2"), TextBox).Text = "房屋建筑物"
+                Click(frm, "Button4_Click")
+                t = Rows(db.ConnectionString)
+                Assert.Equal(1, t.Rows.Count)
+                Assert.Equal("房屋建筑物", t.Rows(0)("name").ToString)
+
+                ' 删除
+                Click(frm, "Button3_Click")
+                Assert.Equal(0, Rows(db.ConnectionString).Rows.Count)
+            Finally
+                frm.Dispose()
+                gl.Conn.Close()
+            End Try
+        End Using
+    End Sub
+End Class
