@@ -715,28 +715,6 @@ GO
 -- date before it.
 UPDATE edit SET shijian = '2024-01-01' WHERE Lei = '帐套管理' AND Name = '001'
 GO
--- Columns the 009 classes write through TongYong数据: bumenlei (ztdanwei), XiangMu (XiangMuFenLei),
--- and Frm客商 (keshang, datatab module 客商设置).
-ALTER TABLE ztdanwei ADD fengcui nvarchar(10) NULL
-ALTER TABLE ztdanwei ADD Beizhu nvarchar(4000) NULL
-ALTER TABLE ztdanwei ADD zhujima nvarchar(255) NULL
-ALTER TABLE ztdanwei ADD moji nvarchar(10) NULL
-ALTER TABLE ztdanwei ADD shijian datetime NULL
-ALTER TABLE XiangMuFenLei ADD Zhi2 nvarchar(4000) NULL
-ALTER TABLE XiangMuFenLei ADD beizhu nvarchar(4000) NULL
-ALTER TABLE XiangMuFenLei ADD shijian datetime NULL
-ALTER TABLE keshang ADD bid nvarchar(255) NULL
-ALTER TABLE keshang ADD bianhao nvarchar(255) NULL
-ALTER TABLE keshang ADD name nvarchar(255) NULL
-ALTER TABLE keshang ADD leixing nvarchar(255) NULL
-ALTER TABLE keshang ADD lianxiren nvarchar(255) NULL
-ALTER TABLE keshang ADD dianhua nvarchar(255) NULL
-ALTER TABLE keshang ADD dizhi nvarchar(4000) NULL
-ALTER TABLE keshang ADD beizhu nvarchar(4000) NULL
-ALTER TABLE keshang ADD zhujima nvarchar(255) NULL
-ALTER TABLE keshang ADD moji nvarchar(10) NULL
-ALTER TABLE keshang ADD shijian datetime NULL
-GO
 -- 客商设置: customers and suppliers of an account set (Frm客商, command 0205)
 INSERT INTO datatab (tabName, shuxing, zhi) VALUES (N'客商设置', N'表名', N'keshang'), (N'客商设置', N'Bid名称', N'bid'), (N'客商设置', N'编号列名', N'bianhao'), (N'客商设置', N'编号规则', N'2,2,2'), (N'客商设置', N'名称列', N'name'), (N'客商设置', N'名称列名称', N'客商名称'), (N'客商设置', N'本项目名称', N'客商设置'), (N'客商设置', N'不为空列名', N'zhangtao'), (N'客商设置', N'不为空列提示名', N'账套'), (N'客商设置', N'可为空列名', N'leixing,lianxiren,dianhua,dizhi,beizhu,zhujima'), (N'客商设置', N'末级标志列名', N'moji'), (N'客商设置', N'非末级可改', N'1'), (N'客商设置', N'最后修改时间列名', N'shijian'), (N'客商设置', N'ShowFrm数据列名称', N'bianhao,name,leixing'), (N'客商设置', N'ShowFrm文本列名称', N'编号,客商名称,类别'), (N'客商设置', N'ShowFrm筛选列', N'bianhao,name,zhujima'), (N'客商设置', N'Text非焦点显示列', N'name'), (N'客商设置', N'Text焦点显示列', N'bianhao'), (N'客商设置', N'ShowFrm窗口名称', N'客商选择'), (N'客商设置', N'特别数据列', N'zhangtao')
 GO
