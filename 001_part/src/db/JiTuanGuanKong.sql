@@ -106,6 +106,9 @@ CREATE TABLE [dbo].[mingling] (
 	[beishu] [nvarchar] (255) NULL ,
 	[quanxian] [nvarchar] (4000) NULL ,
 	[zhangtaoquanxian] [nvarchar] (4000) NULL ,
+	[zhujima] [nvarchar] (255) NULL ,
+	[moji] [nvarchar] (255) NULL ,
+	[Shijian] [datetime] NULL ,
 	[id] [bigint] IDENTITY (1, 1) NOT NULL PRIMARY KEY
 )
 GO
@@ -129,6 +132,12 @@ CREATE TABLE [dbo].[yonghu] (
 	[intzhi] [int] NULL ,
 	[zhujima] [nvarchar] (255) NULL ,
 	[beizhu] [nvarchar] (4000) NULL ,
+	[Pass] [nvarchar] (255) NULL ,
+	[gonghao] [nvarchar] (255) NULL ,
+	[zhiwu] [nvarchar] (255) NULL ,
+	[FengCun] [nvarchar] (255) NULL ,
+	[shifoucaozuo] [nvarchar] (255) NULL ,
+	[Zztid] [nvarchar] (255) NULL ,
 	[id] [bigint] IDENTITY (1, 1) NOT NULL PRIMARY KEY
 )
 GO
@@ -139,6 +148,10 @@ CREATE TABLE [dbo].[ToSetYongHu] (
 	[zhi1] [nvarchar] (4000) NULL ,
 	[zhi2] [nvarchar] (4000) NULL ,
 	[zhi3] [nvarchar] (4000) NULL ,
+	[XiangMuLei] [nvarchar] (255) NULL ,
+	[Nian] [nvarchar] (255) NULL ,
+	[intzhi] [int] NULL ,
+	[beizhu] [nvarchar] (4000) NULL ,
 	[id] [bigint] IDENTITY (1, 1) NOT NULL PRIMARY KEY
 )
 GO
@@ -174,6 +187,8 @@ CREATE TABLE [dbo].[BaoBiaoName] (
 	[ChuanJianTime] [datetime] NULL ,
 	[beizhu] [nvarchar] (4000) NULL ,
 	[filebid] [nvarchar] (255) NULL ,
+	[Shuoming] [nvarchar] (4000) NULL ,
+	[tingyong] [nvarchar] (255) NULL ,
 	[id] [bigint] IDENTITY (1, 1) NOT NULL PRIMARY KEY
 )
 GO
@@ -195,7 +210,9 @@ CREATE TABLE [dbo].[BaoBiaoZiBiao] (
 	[XiuGaiRenBid] [nvarchar] (255) NULL ,
 	[XiuGairenName] [nvarchar] (255) NULL ,
 	[ZhuangTai] [nvarchar] (255) NULL ,
-	[filebanben] [nvarchar] (255) NULL
+	[filebanben] [nvarchar] (255) NULL ,
+	[xitong] [nvarchar] (255) NULL ,
+	[ChuanJianTime] [datetime] NULL
 )
 GO
 
@@ -208,6 +225,27 @@ CREATE TABLE [dbo].[BaoBiaoChaXun] (
 	[zhi1] [nvarchar] (4000) NULL ,
 	[zhi2] [nvarchar] (4000) NULL ,
 	[zhi3] [nvarchar] (4000) NULL ,
+	[shuoming] [nvarchar] (4000) NULL ,
+	[fanwei] [nvarchar] (4000) NULL ,
+	[gudingrow] [nvarchar] (4000) NULL ,
+	[xiaojifanwei] [nvarchar] (4000) NULL ,
+	[Xiaoji] [nvarchar] (4000) NULL ,
+	[HeTonglei] [nvarchar] (4000) NULL ,
+	[KongHangFanWei] [nvarchar] (4000) NULL ,
+	[morenxuanxiang] [nvarchar] (4000) NULL ,
+	[id] [bigint] IDENTITY (1, 1) NOT NULL PRIMARY KEY
+)
+GO
+
+-- the folders of 我的报表 (Class树选): baobiao lists the template bids in the folder
+CREATE TABLE [dbo].[BaoBiaoWenJianJia] (
+	[bid] [nvarchar] (255) NULL ,
+	[zhangtao] [nvarchar] (255) NULL ,
+	[yonghu] [nvarchar] (255) NULL ,
+	[name] [nvarchar] (255) NULL ,
+	[shangjibid] [nvarchar] (255) NULL ,
+	[JianShu] [nvarchar] (4000) NULL ,
+	[baobiao] [nvarchar] (4000) NULL ,
 	[id] [bigint] IDENTITY (1, 1) NOT NULL PRIMARY KEY
 )
 GO
@@ -220,6 +258,17 @@ CREATE TABLE [dbo].[GGJiLu] (
 	[Name] [nvarchar] (255) NULL ,
 	[Guanlian1] [nvarchar] (4000) NULL ,
 	[Tag] [nvarchar] (4000) NULL ,
+	[bid] [nvarchar] (255) NULL ,
+	[Text] [nvarchar] (4000) NULL ,
+	[XingHao] [nvarchar] (255) NULL ,
+	[Beizhu] [nvarchar] (4000) NULL ,
+	[Guanlian2] [nvarchar] (4000) NULL ,
+	[meShijian] [nvarchar] (255) NULL ,
+	[shu] [nvarchar] (255) NULL ,
+	[JingE] [nvarchar] (255) NULL ,
+	[zhuti] [nvarchar] (255) NULL ,
+	[MoJi] [nvarchar] (255) NULL ,
+	[Shijian] [datetime] NULL ,
 	[id] [bigint] IDENTITY (1, 1) NOT NULL PRIMARY KEY
 )
 GO
@@ -231,6 +280,8 @@ CREATE TABLE [dbo].[JiBen_GG] (
 	[bid] [nvarchar] (255) NULL ,
 	[name] [nvarchar] (255) NULL ,
 	[bianhao] [nvarchar] (255) NULL ,
+	[shuoming] [nvarchar] (4000) NULL ,
+	[zhujima] [nvarchar] (255) NULL ,
 	[id] [bigint] IDENTITY (1, 1) NOT NULL PRIMARY KEY
 )
 GO
@@ -348,6 +399,9 @@ CREATE TABLE [dbo].[XiangMuFenLei] (
 	[Zztid] [nvarchar] (255) NULL ,
 	[XiangMuName] [nvarchar] (255) NULL ,
 	[zhi1] [nvarchar] (4000) NULL ,
+	[Zhi2] [nvarchar] (4000) NULL ,
+	[beizhu] [nvarchar] (4000) NULL ,
+	[shijian] [datetime] NULL ,
 	[id] [bigint] IDENTITY (1, 1) NOT NULL PRIMARY KEY
 )
 GO
@@ -368,6 +422,10 @@ CREATE TABLE [dbo].[Guize_Key] (
 	[guizi] [nvarchar] (4000) NULL ,
 	[filename] [nvarchar] (4000) NULL ,
 	[fileid] [nvarchar] (255) NULL ,
+	[Bid] [nvarchar] (255) NULL ,
+	[name2] [nvarchar] (255) NULL ,
+	[shuxing] [nvarchar] (4000) NULL ,
+	[texing] [nvarchar] (255) NULL ,
 	[id] [bigint] IDENTITY (1, 1) NOT NULL PRIMARY KEY
 )
 GO
@@ -403,6 +461,11 @@ CREATE TABLE [dbo].[ztdanwei] (
 	[zhi1] [nvarchar] (4000) NULL ,
 	[zhi2] [nvarchar] (4000) NULL ,
 	[zhi3] [nvarchar] (4000) NULL ,
+	[fengcui] [nvarchar] (255) NULL ,
+	[Beizhu] [nvarchar] (4000) NULL ,
+	[zhujima] [nvarchar] (255) NULL ,
+	[moji] [nvarchar] (255) NULL ,
+	[shijian] [datetime] NULL ,
 	[id] [bigint] IDENTITY (1, 1) NOT NULL PRIMARY KEY
 )
 GO
@@ -457,7 +520,18 @@ GO
 
 CREATE TABLE [dbo].[keshang] (
 	[id] [bigint] IDENTITY (1, 1) NOT NULL PRIMARY KEY ,
-	[zhangtao] [nvarchar] (255) NULL
+	[zhangtao] [nvarchar] (255) NULL ,
+	[bid] [nvarchar] (255) NULL ,
+	[bianhao] [nvarchar] (255) NULL ,
+	[name] [nvarchar] (255) NULL ,
+	[leixing] [nvarchar] (255) NULL ,
+	[lianxiren] [nvarchar] (255) NULL ,
+	[dianhua] [nvarchar] (255) NULL ,
+	[dizhi] [nvarchar] (4000) NULL ,
+	[beizhu] [nvarchar] (4000) NULL ,
+	[zhujima] [nvarchar] (255) NULL ,
+	[moji] [nvarchar] (255) NULL ,
+	[shijian] [datetime] NULL
 )
 GO
 
@@ -679,28 +753,6 @@ GO
 -- The start date of the seed account set: ZhangTaoLei.RiQi reads shijian, dengLu refuses a login
 -- date before it.
 UPDATE edit SET shijian = '2024-01-01' WHERE Lei = '帐套管理' AND Name = '001'
-GO
--- Columns the 009 classes write through TongYong数据: bumenlei (ztdanwei), XiangMu (XiangMuFenLei),
--- and Frm客商 (keshang, datatab module 客商设置).
-ALTER TABLE ztdanwei ADD fengcui nvarchar(10) NULL
-ALTER TABLE ztdanwei ADD Beizhu nvarchar(4000) NULL
-ALTER TABLE ztdanwei ADD zhujima nvarchar(255) NULL
-ALTER TABLE ztdanwei ADD moji nvarchar(10) NULL
-ALTER TABLE ztdanwei ADD shijian datetime NULL
-ALTER TABLE XiangMuFenLei ADD Zhi2 nvarchar(4000) NULL
-ALTER TABLE XiangMuFenLei ADD beizhu nvarchar(4000) NULL
-ALTER TABLE XiangMuFenLei ADD shijian datetime NULL
-ALTER TABLE keshang ADD bid nvarchar(255) NULL
-ALTER TABLE keshang ADD bianhao nvarchar(255) NULL
-ALTER TABLE keshang ADD name nvarchar(255) NULL
-ALTER TABLE keshang ADD leixing nvarchar(255) NULL
-ALTER TABLE keshang ADD lianxiren nvarchar(255) NULL
-ALTER TABLE keshang ADD dianhua nvarchar(255) NULL
-ALTER TABLE keshang ADD dizhi nvarchar(4000) NULL
-ALTER TABLE keshang ADD beizhu nvarchar(4000) NULL
-ALTER TABLE keshang ADD zhujima nvarchar(255) NULL
-ALTER TABLE keshang ADD moji nvarchar(10) NULL
-ALTER TABLE keshang ADD shijian datetime NULL
 GO
 -- 客商设置: customers and suppliers of an account set (Frm客商, command 0205)
 INSERT INTO datatab (tabName, shuxing, zhi) VALUES (N'客商设置', N'表名', N'keshang'), (N'客商设置', N'Bid名称', N'bid'), (N'客商设置', N'编号列名', N'bianhao'), (N'客商设置', N'编号规则', N'2,2,2'), (N'客商设置', N'名称列', N'name'), (N'客商设置', N'名称列名称', N'客商名称'), (N'客商设置', N'本项目名称', N'客商设置'), (N'客商设置', N'不为空列名', N'zhangtao'), (N'客商设置', N'不为空列提示名', N'账套'), (N'客商设置', N'可为空列名', N'leixing,lianxiren,dianhua,dizhi,beizhu,zhujima'), (N'客商设置', N'末级标志列名', N'moji'), (N'客商设置', N'非末级可改', N'1'), (N'客商设置', N'最后修改时间列名', N'shijian'), (N'客商设置', N'ShowFrm数据列名称', N'bianhao,name,leixing'), (N'客商设置', N'ShowFrm文本列名称', N'编号,客商名称,类别'), (N'客商设置', N'ShowFrm筛选列', N'bianhao,name,zhujima'), (N'客商设置', N'Text非焦点显示列', N'name'), (N'客商设置', N'Text焦点显示列', N'bianhao'), (N'客商设置', N'ShowFrm窗口名称', N'客商选择'), (N'客商设置', N'特别数据列', N'zhangtao')
