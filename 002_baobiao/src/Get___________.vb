@@ -8,6 +8,11 @@ Public Class Get返回设置的匹配保存规则
     Dim bxt As New TextSet.XMLfast类似("", "|<|>|#|;", "|#>>")
     Dim gllei As New gl.gl(True)
      
+    ''' <summary>A table number for a new template: the subject rule, else the random default.</summary>
+    Public Function 获取一个表名号() As String
+        Return 主体匹配()
+    End Function
+
     Public Function 主体匹配() As String
         Dim i主体匹配 As String = ""
 
