@@ -1,4 +1,3 @@
-Imports System.Data.SqlClient
 ''' <summary>
 ''' The folder tree of 我的报表. Folders are rows of BaoBiaoWenJianJia (one user's, per account set);
 ''' a folder bid ends in "f", and its baobiao column lists the template bids put in it. The tree's
@@ -8,37 +7,12 @@ Public Class Class树选
     Private gllei As New gl.gl(True)
     Private bMoBan As New MoBanAndZiBiao
 
-    Private Function Tab(ByVal sql As String, ByVal ParamArray v() As String) As DataTable
-        Dim t As New DataTable
-        Dim da As New SqlDataAdapter(Cmd(sql, v))
-        da.Fill(t)
-        Return t
-    End Function
-
-    Private Function Cmd(ByVal sql As String, ByVal v() As String) As SqlCommand
-        Dim c As New SqlCommand(sql, Conn)
-        For i As Integer = 0 To v.Length - 1
-            c.Parameters.AddWithValue("@p" & i, If(v(i), ""))
-        Next
-        Return c
-    End Function
-
-    Private Function Exec(ByVal sql As String, ByVal ParamArray v() As String) As Integer
-        Dim c As SqlCommand = Cmd(sql, v)
-        If Conn.State <> ConnectionState.Open Then Conn.Open()
-        Try
-            Return c.ExecuteNonQuery()
-        Finally
-            Conn.Close()
-        End Try
-    End Function
-
     Private Function Folders(ByVal yonghu As String) As DataTable
-        Return Tab("select bid,name,shangjibid,JianShu,baobiao from BaoBiaoWenJianJia where zhangtao=@p0 and yonghu=@p1 order by id", gllei.gShezhi公设置.G_zhangTao, yonghu)
+        Return SqlTab("select bid,name,shangjibid,JianShu,baobiao from BaoBiaoWenJianJia where zhangtao=@p0 and yonghu=@p1 order by id", gllei.gShezhi公设置.G_zhangTao, yonghu)
     End Function
 
     Public Function GetRRowForBid(ByVal bid As String) As DataRow
-        Dim t As DataTable = Tab("select * from BaoBiaoWenJianJia where bid=@p0", bid)
+        Dim t As DataTable = SqlTab("select * from BaoBiaoWenJianJia where bid=@p0", bid)
         If t.Rows.Count = 0 Then Return Nothing
         Return t.Rows(0)
     End Function
@@ -78,7 +52,7 @@ Public Class Class树选
         If Trim(name) = "" Then Return "文件夹名称不可以为空"
         If shangji <> "" And Not shangji.EndsWith("f") Then Return "只可以在文件夹中新建文件夹"
         Dim bid As String = Format(Now, "yyyyMMddHHmmssfff") & CInt(Rnd() * 999).ToString("000") & "f"
-        Exec("insert into BaoBiaoWenJianJia (bid,zhangtao,yonghu,name,shangjibid,JianShu,baobiao) values (@p0,@p1,@p2,@p3,@p4,@p5,'')", bid, gllei.gShezhi公设置.G_zhangTao, gllei.gShezhi公设置.G_yonghu, name, shangji, JianShu)
+        SqlExec("insert into BaoBiaoWenJianJia (bid,zhangtao,yonghu,name,shangjibid,JianShu,baobiao) values (@p0,@p1,@p2,@p3,@p4,@p5,'')", bid, gllei.gShezhi公设置.G_zhangTao, gllei.gShezhi公设置.G_yonghu, name, shangji, JianShu)
         If tree IsNot Nothing Then
             Dim n As New TreeNode(name, 0, 0) With {.Name = bid}
             Dim p() As TreeNode = tree.Nodes.Find(shangji, True)
@@ -92,9 +66,9 @@ Public Class Class树选
         If GetRRowForBid(bid) Is Nothing Then Return "要修改的文件夹已不存在"
         If shangji = bid Then Return "文件夹不可以放入自身"
         If gaiJianShu Then
-            Exec("update BaoBiaoWenJianJia set name=@p1,shangjibid=@p2,JianShu=@p3 where bid=@p0", bid, name, shangji, JianShu)
+            SqlExec("update BaoBiaoWenJianJia set name=@p1,shangjibid=@p2,JianShu=@p3 where bid=@p0", bid, name, shangji, JianShu)
         Else
-            Exec("update BaoBiaoWenJianJia set name=@p1,shangjibid=@p2 where bid=@p0", bid, name, shangji)
+            SqlExec("update BaoBiaoWenJianJia set name=@p1,shangjibid=@p2 where bid=@p0", bid, name, shangji)
         End If
         Return ""
     End Function
@@ -109,7 +83,7 @@ Public Class Class树选
             Dim l As New List(Of String)(r("baobiao").ToString.Split(New Char() {","c}, StringSplitOptions.RemoveEmptyEntries))
             Dim had As Boolean = l.Remove(mobanbid)
             If r("bid").ToString = wenjian Then l.Add(mobanbid) : had = True
-            If had Then Exec("update BaoBiaoWenJianJia set baobiao=@p1 where bid=@p0", r("bid").ToString, String.Join(",", l))
+            If had Then SqlExec("update BaoBiaoWenJianJia set baobiao=@p1 where bid=@p0", r("bid").ToString, String.Join(",", l))
         Next
         Return ""
     End Function
@@ -117,8 +91,8 @@ Public Class Class树选
     ''' <summary>Deletes a folder; its sub-folders and templates go to the root.</summary>
     Public Function Delfile文件夹(ByVal bid As String) As String
         If GetRRowForBid(bid) Is Nothing Then Return "要删除的文件夹已不存在"
-        Exec("update BaoBiaoWenJianJia set shangjibid='' where shangjibid=@p0", bid)
-        Exec("delete from BaoBiaoWenJianJia where bid=@p0", bid)
+        SqlExec("update BaoBiaoWenJianJia set shangjibid='' where shangjibid=@p0", bid)
+        SqlExec("delete from BaoBiaoWenJianJia where bid=@p0", bid)
         Return ""
     End Function
 

@@ -26,6 +26,31 @@ Public Module Module1
     ''' The data table of a template: TabSet gives a template the bid plus its table number
     ''' (bty.update(no)) and shows the number as Mid(bid, 21), so the table is BaoBiaoShuJu + that.
     ''' </summary>
+    ''' <summary>Runs a select with its values as parameters @p0, @p1 ... on Conn.</summary>
+    Friend Function SqlTab(ByVal sql As String, ByVal ParamArray v() As String) As DataTable
+        Dim t As New DataTable
+        Call New SqlDataAdapter(SqlCmd(sql, v)).Fill(t)
+        Return t
+    End Function
+
+    Friend Function SqlExec(ByVal sql As String, ByVal ParamArray v() As String) As Integer
+        Dim c As SqlCommand = SqlCmd(sql, v)
+        If Conn.State <> ConnectionState.Open Then Conn.Open()
+        Try
+            Return c.ExecuteNonQuery()
+        Finally
+            Conn.Close()
+        End Try
+    End Function
+
+    Private Function SqlCmd(ByVal sql As String, ByVal v() As String) As SqlCommand
+        Dim c As New SqlCommand(sql, Conn)
+        For i As Integer = 0 To v.Length - 1
+            c.Parameters.AddWithValue("@p" & i, If(v(i), ""))
+        Next
+        Return c
+    End Function
+
     Public Function GetBaoBiaoShuJuName(ByVal mobanbid As String) As String
         Return "BaoBiaoShuJu" & Trim(Mid(mobanbid, 21))
     End Function
