@@ -20,8 +20,8 @@ Public Class FormCX查询预制条件
         bXiangMuname = "查询预制条件-" & gllei.gShezhi公设置.G_yonghu
         Grid1.ExtendLastCol = True
         bSave = New JiBenXinXi.JianDanset简单设置(bXiangMuname, gllei.gShezhi公设置.G_zhangTao)
-        bSave.bty.set_Col(TongYong.TongYongData.sx属性.Name, "Name,Guanlian1")
-        bSave.bty.set_Col(TongYong.TongYongData.sx属性.名称, "名称,关键项目")
+        bSave.bty.Col(TongYong.TongYongData.sx属性.Name) = "Name,Guanlian1"
+        bSave.bty.Col(TongYong.TongYongData.sx属性.名称) = "名称,关键项目"
         bSave.bty.showGrid(Grid1)
         ' Without report-administrator rights only personal categories can be used.
         If byhlei.qx权限单个("账套报表管理员") = False Then
@@ -53,7 +53,7 @@ Public Class FormCX查询预制条件
                 Grid2.Cols = 5
                 Grid2.Rows = 1
                 bgset.setGeShi("选择,名称,排序,显示时的文本", "", Grid2, True)
-                bgset.set_Celltype("选择", Grid2, FlexCell.CellTypeEnum.CheckBox)
+                bgset.Celltype("选择", Grid2) = FlexCell.CellTypeEnum.CheckBox
                 ' Names here are generated, so they stay read-only.
                 Grid2.Column(2).Locked = True
                 Select Case Text
@@ -92,26 +92,26 @@ Public Class FormCX查询预制条件
                     Dim Table1 As New DataTable
                     ' This flag picks the name-only layout (5 columns) over the code-plus-name
                     ' layout (6 columns).
-                    If SelectKongJian1.bSelLei.Gty.get_Col(10) = "1" Then
+                    If SelectKongJian1.bSelLei.Gty.Col(10) = "1" Then
                         bgset.setGeShi("选择,名称,排序,显示时的文本", "", Grid2, True)
                         Table1 = SelectKongJian1.bSelLei.Gty.GetAllTab
                         Grid2.Cols = 5
 
                         bgset.ColLocked("名称", Grid2, False)
                     Else
-                        Table1 = SelectKongJian1.bSelLei.Gty.GetAllTab(, SelectKongJian1.bSelLei.Gty.get_Col(3))
+                        Table1 = SelectKongJian1.bSelLei.Gty.GetAllTab(, SelectKongJian1.bSelLei.Gty.Col(3))
                         bgset.setGeShi("选择,编号,名称,排序,显示时的文本", "", Grid2, True)
                         bgset.ColLocked("编号,名称", Grid2, False)
                         Grid2.Cols = 6
                     End If
-                    bgset.set_Celltype("选择", Grid2, FlexCell.CellTypeEnum.CheckBox)
+                    bgset.Celltype("选择", Grid2) = FlexCell.CellTypeEnum.CheckBox
                     If Table1.Rows.Count > 0 Then
                         ' The extra row is the header.
                         Grid2.Rows = Table1.Rows.Count + 1
-                        If SelectKongJian1.bSelLei.Gty.get_Col(10) = "1" Then
-                            bgset.DataToGridcol(Table1, "名称", SelectKongJian1.bSelLei.Gty.get_Col(5), Grid2, 0, 1, SelectKongJian1.bSelLei.Gty.get_Col(2), 0)
+                        If SelectKongJian1.bSelLei.Gty.Col(10) = "1" Then
+                            bgset.DataToGridcol(Table1, "名称", SelectKongJian1.bSelLei.Gty.Col(5), Grid2, 0, 1, SelectKongJian1.bSelLei.Gty.Col(2), 0)
                         Else
-                            bgset.DataToGridcol(Table1, "名称,编号", SelectKongJian1.bSelLei.Gty.get_Col(5) & "," & SelectKongJian1.bSelLei.Gty.get_Col(3), Grid2, 0, 1, SelectKongJian1.bSelLei.Gty.get_Col(2), 0)
+                            bgset.DataToGridcol(Table1, "名称,编号", SelectKongJian1.bSelLei.Gty.Col(5) & "," & SelectKongJian1.bSelLei.Gty.Col(3), Grid2, 0, 1, SelectKongJian1.bSelLei.Gty.Col(2), 0)
                         End If
                     Else
                         Grid2.Rows = 1
@@ -220,7 +220,7 @@ Public Class FormCX查询预制条件
         If bXiTongChang Then Exit Sub
         ' The category can only change while adding. An open record belongs to the current
         ' category.
-        If bSave.dq当前模式 = bSave.Ms当前模式.增加 Then
+        If bSave.dq当前模式 = bSave.Ms当前模式.增加模式 Then
             '重新设置分类
             If RadioButton1.Checked Then
                 bXiangMuname = "查询预制条件-" & gllei.gShezhi公设置.G_zhangTao
@@ -229,8 +229,8 @@ Public Class FormCX查询预制条件
             End If
             ' bSave is WithEvents, so assigning a new instance moves the Add增加时 handler to it.
             bSave = New JiBenXinXi.JianDanset简单设置(bXiangMuname, gllei.gShezhi公设置.G_zhangTao)
-            bSave.bty.set_Col(TongYong.TongYongData.sx属性.Name, "Name,Guanlian1")
-            bSave.bty.set_Col(TongYong.TongYongData.sx属性.名称, "名称,关键项目")
+            bSave.bty.Col(TongYong.TongYongData.sx属性.Name) = "Name,Guanlian1"
+            bSave.bty.Col(TongYong.TongYongData.sx属性.名称) = "名称,关键项目"
             bSave.bty.showGrid(Grid1)
         Else
             MsgBox("修改模式中，不可以进行分类切换")
@@ -261,13 +261,13 @@ Public Class FormCX查询预制条件
                         Exit Sub
                     End If
                     ' The stored conditions only map onto the grid when the same item is loaded.
-                    If TextandButton1.Text <> bSave.GetZhi(bSave.Lie数据列.关联1) Then
-                        MsgBox("项目不匹配！要修改的关键项目名称为：" & bSave.GetZhi(bSave.Lie数据列.关联1), MsgBoxStyle.Information, "提示")
+                    If TextandButton1.Text <> bSave.GetZhi(bSave.Lie数据列.Guanlian1) Then
+                        MsgBox("项目不匹配！要修改的关键项目名称为：" & bSave.GetZhi(bSave.Lie数据列.Guanlian1), MsgBoxStyle.Information, "提示")
                         bSave.Add()
                         Exit Sub
                     End If
                     TextBox1.Text = bSave.GetZhi(bSave.Lie数据列.Name)
-                    GridToText(Grid2) = bSave.GetZhi(bSave.Lie数据列.内容)
+                    GridToText(Grid2) = bSave.GetZhi(bSave.Lie数据列.Tag)
                     Label5.Text = "修改"
                 Else
                     MsgBox("没有可以修改的内容")
@@ -281,7 +281,7 @@ Public Class FormCX查询预制条件
 
     Private Sub ToolStripButton3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton3.Click
         '删除 参照toolstripButton2_Click
-        If bSave.dq当前模式 = bSave.Ms当前模式.修改 Then
+        If bSave.dq当前模式 = bSave.Ms当前模式.修改模式 Then
             MsgBox("修改时，不可以进行删除操作", MsgBoxStyle.Information, "提示")
             Exit Sub
         End If

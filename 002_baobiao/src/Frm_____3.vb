@@ -60,7 +60,7 @@ Public Class Frm存储表设置3
 
             Dim drx As DataRow
 
-            drx = s.Show(Grid1.Cell(e.Row, e.Col).Text, JiBenXinXi.SelectGet.Get方法.普通)
+            drx = s.Show(Grid1.Cell(e.Row, e.Col).Text, JiBenXinXi.SelectGet.Get方法.show)
             If Not drx Is Nothing Then
 
                 Grid1.Cell(e.Row, 1).Text = drx(s.Gty.Col(TongYong.TongYongData.sx属性.名称)).ToString

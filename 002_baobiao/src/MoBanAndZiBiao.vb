@@ -686,7 +686,7 @@ Public Class MoBanAndZiBiao
             Dim yvyvTab As New DataTable
             ' One row per name of Newjia. 系统 holds NowSet's pairs for that name, 用户 holds the
             ' caller's pairs, and 值 holds the pairs that are kept.
-            yvyvTab = gllei.GetNewDateTableStrOrDouble新表("列名,系统,用户,值")
+            yvyvTab = gllei.GetNewDateTableStrOrDouble新表("列名,系统,用户,值", "")
             Dim toocound As Integer = gllei.ts.ZuShu(Newjia)
             For iii As Integer = 1 To toocound
                 Dim bbbg As String = gllei.ts.QuShu(Newjia, iii)
@@ -1345,7 +1345,7 @@ Public Class MoBanAndZiBiao
         '   1&2 |3&4 |3&4 |3&4 |3&4 |3&4 |3&4 
 
         Dim mobandata As New DataTable
-        mobandata = gllei.GetNewDateTableStrOrDouble新表("表名,版本")
+        mobandata = gllei.GetNewDateTableStrOrDouble新表("表名,版本", "")
         ' The record file is read before this check, but nothing is written for a Nothing row.
         If bJLMoBanRow Is Nothing Then Exit Sub
 
@@ -2354,7 +2354,7 @@ Public Class MoBanAndZiBiao
     ''' </summary>
     Public Function GetTJtoTab条件变表(ByVal TiaoJianText As String) As DataTable
         Dim tab As DataTable
-        tab = gllei.GetNewDateTableStrOrDouble新表("条件,值")
+        tab = gllei.GetNewDateTableStrOrDouble新表("条件,值", "")
         ' 样例：年度=2008; 月=12 
         If TiaoJianText = "" Then
             Return tab

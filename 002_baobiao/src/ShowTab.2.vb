@@ -25,8 +25,7 @@ Partial Public Class ShowTab
         Dim sss As gl.shuju数据控制
 
 
-        Dim zRow As DataRow = Me.Getzibiaorow
-
+        Dim zRow As DataRow = bxmoban.Getzibiaorow(gbtabNamebid, bJLTiaoJian)
         If Not zRow Is Nothing Then
             If Not zRow("endsave").ToString = Me.endsave Then
                 MsgBox("数据已被其它人修改，不可以保存，可以将数据复制于电子表格中，再进行刷新数据。", MsgBoxStyle.Information, "提示")
@@ -282,7 +281,7 @@ Partial Public Class ShowTab
             End If
         End If
     End Sub
-    Private Sub Grid1_CellChange(ByVal Sender As Object, ByVal e As FlexCell.Grid.CellChangeEventArgs)
+    Private Sub Grid1_CellChange(ByVal Sender As Object, ByVal e As FlexCell.Grid.CellChangeEventArgs) Handles Grid1.CellChange
         GridCellChange(e.Row, e.Col)
 
     End Sub
@@ -426,7 +425,7 @@ Partial Public Class ShowTab
         End If
 
     End Function
-    Private Sub Grid1_CellChanging(ByVal Sender As Object, ByVal e As FlexCell.Grid.CellChangingEventArgs)
+    Private Sub Grid1_CellChanging(ByVal Sender As Object, ByVal e As FlexCell.Grid.CellChangingEventArgs) Handles Grid1.CellChanging
         If Not bMoShi模式为浏览 Then
             If bJLNow自动取名 Then Exit Sub
 
@@ -462,13 +461,13 @@ Partial Public Class ShowTab
     End Sub
 
 
-    Private Sub Grid1_Click(ByVal Sender As Object, ByVal e As System.EventArgs)
+    Private Sub Grid1_Click(ByVal Sender As Object, ByVal e As System.EventArgs) Handles Grid1.Click
         If Me.bMoShi模式为浏览 Then
             Me.Grid3.Visible = False
         End If
     End Sub
 
-    Private Sub Grid1_DoubleClick(ByVal Sender As Object, ByVal e As System.EventArgs)
+    Private Sub Grid1_DoubleClick(ByVal Sender As Object, ByVal e As System.EventArgs) Handles Grid1.DoubleClick
         If Me.Grid1.EditorVisible Then
             If Not bMoShi模式为浏览 Then
                 If Not Me.Grid1.Cell(Grid1.Selection.FirstRow, Grid1.Selection.FirstCol).Locked Then
@@ -491,7 +490,7 @@ Partial Public Class ShowTab
             Exit Sub
         End If
     End Sub
-    Private Sub Grid1_HyperLinkClick(ByVal Sender As Object, ByVal e As FlexCell.Grid.HyperLinkClickEventArgs)
+    Private Sub Grid1_HyperLinkClick(ByVal Sender As Object, ByVal e As FlexCell.Grid.HyperLinkClickEventArgs) Handles Grid1.HyperLinkClick
         e.Changed = True
         e.URL = ""
         If Not bMoShi模式为浏览 Then

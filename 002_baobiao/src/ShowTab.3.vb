@@ -76,7 +76,7 @@ Partial Public Class ShowTab
             Label3.Text = "状态：" & ziBRW("ZhuangTai").ToString
             Me.Text = ziBRW("name").ToString & " (浏览模式)"
             If change改历史 = True Then
-                Me(bx记录当前名称, 前进or退.前) = mobanBid & "|" & TiaoJian
+                Me.lishi浏览历史(bx记录当前名称, 前进or退.前) = mobanBid & "|" & TiaoJian
             End If
             Grid1.Refresh()
             Grid1.AutoRedraw = True
@@ -108,7 +108,7 @@ Partial Public Class ShowTab
             Me.Text = hangR("bianhao").ToString & " " & hangR("name").ToString & " (浏览模式)"
             grid锁定(Grid1)
             If change改历史 = True Then
-                Me(bx记录当前名称, 前进or退.前) = mobanBid & "|" & TiaoJian
+                Me.lishi浏览历史(bx记录当前名称, 前进or退.前) = mobanBid & "|" & TiaoJian
             End If
 
             Grid1.Refresh()
@@ -125,9 +125,9 @@ Partial Public Class ShowTab
     Private Sub 选择指定的单元格(ByVal 选择单元格 As String, ByVal 别名 As String)
         If 选择单元格 <> "" Then
             Dim c As Integer, r As Integer
-            If jiance单元格名称检测(选择单元格) = True Then '检测不是别名
-                c = getRC(选择单元格, 1)
-                r = getRC(选择单元格, 2)
+            If bb.jiance单元格名称检测(选择单元格) = True Then '检测不是别名
+                c = bb.getRC(选择单元格, 1)
+                r = bb.getRC(选择单元格, 2)
                 If c < Grid1.Rows And r < Grid1.Cols Then
                     Grid1.Range(c, r, c, r).SelectCells()
                     Timer1次数 = 0
@@ -150,7 +150,7 @@ Partial Public Class ShowTab
     End Sub
 #End Region
 #Region "浏览模式主窗体事件"
-    Private Sub Grid1_KeyDown(ByVal Sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub Grid1_KeyDown(ByVal Sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Grid1.KeyDown
         If bMoShi模式为浏览 = False Then
             Select Case e.KeyCode
                 Case Keys.Delete
@@ -286,10 +286,10 @@ Partial Public Class ShowTab
                 Dim dq As New MoBanAndZiBiao
                 For j As Integer = 1 To gllei.ts.ZuShu(bName)
                     Dim fw As New MoBanAndZiBiao.fanwei
-                    fw.row1 = Getfanweizhi范围号(gllei.ts.QuShu(bName, j), yonghubaobiao.Selecton.row1)
-                    fw.row2 = Getfanweizhi范围号(gllei.ts.QuShu(bName, j), yonghubaobiao.Selecton.row2)
-                    fw.col1 = Getfanweizhi范围号(gllei.ts.QuShu(bName, j), yonghubaobiao.Selecton.col1)
-                    fw.col2 = Getfanweizhi范围号(gllei.ts.QuShu(bName, j), yonghubaobiao.Selecton.col2)
+                    fw.row1 = bb.Getfanweizhi范围号(gllei.ts.QuShu(bName, j), yonghubaobiao.Selecton.row1)
+                    fw.row2 = bb.Getfanweizhi范围号(gllei.ts.QuShu(bName, j), yonghubaobiao.Selecton.row2)
+                    fw.col1 = bb.Getfanweizhi范围号(gllei.ts.QuShu(bName, j), yonghubaobiao.Selecton.col1)
+                    fw.col2 = bb.Getfanweizhi范围号(gllei.ts.QuShu(bName, j), yonghubaobiao.Selecton.col2)
                     For i As Integer = 0 To dtR.Rows.Count - 1
                         If Val(dtR.Rows(i)("row").ToString) >= fw.row1 And Val(dtR.Rows(i)("row").ToString) <= fw.row2 Then
                             If Val(dtR.Rows(i)("col").ToString) >= fw.col1 And Val(dtR.Rows(i)("col").ToString) <= fw.col2 Then
@@ -312,10 +312,10 @@ Partial Public Class ShowTab
                 Dim dq As New MoBanAndZiBiao
                 For j As Integer = 1 To gllei.ts.ZuShu(bName)
                     Dim fw As New MoBanAndZiBiao.fanwei
-                    fw.row1 = Getfanweizhi范围号(gllei.ts.QuShu(bName, j), yonghubaobiao.Selecton.row1)
-                    fw.row2 = Getfanweizhi范围号(gllei.ts.QuShu(bName, j), yonghubaobiao.Selecton.row2)
-                    fw.col1 = Getfanweizhi范围号(gllei.ts.QuShu(bName, j), yonghubaobiao.Selecton.col1)
-                    fw.col2 = Getfanweizhi范围号(gllei.ts.QuShu(bName, j), yonghubaobiao.Selecton.col2)
+                    fw.row1 = bb.Getfanweizhi范围号(gllei.ts.QuShu(bName, j), yonghubaobiao.Selecton.row1)
+                    fw.row2 = bb.Getfanweizhi范围号(gllei.ts.QuShu(bName, j), yonghubaobiao.Selecton.row2)
+                    fw.col1 = bb.Getfanweizhi范围号(gllei.ts.QuShu(bName, j), yonghubaobiao.Selecton.col1)
+                    fw.col2 = bb.Getfanweizhi范围号(gllei.ts.QuShu(bName, j), yonghubaobiao.Selecton.col2)
                     For i As Integer = 0 To dt子.Rows.Count - 1
                         If Val(dt子.Rows(i)("row").ToString) >= fw.row1 And Val(dt子.Rows(i)("row").ToString) <= fw.row2 Then
                             If Val(dt子.Rows(i)("col").ToString) >= fw.col1 And Val(dt子.Rows(i)("col").ToString) <= fw.col2 Then
@@ -355,14 +355,14 @@ Partial Public Class ShowTab
 #End Region
 
 #Region "窗体事件_浏览"
-    Private Sub 刷新ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub 刷新ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles 刷新ToolStripMenuItem.Click
         New2(gbtabNamebid, bJLTiaoJian, "")
         open()
         Me.UseWaitCursor = False
 
     End Sub
 
-    Private Sub 保存为格式ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub 保存为格式ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles 保存为格式ToolStripMenuItem.Click
         Dim boo As Boolean
 
         If bxmoban.qx可以修改本模板格式(bJLMoBanRow) = True Then
@@ -441,7 +441,7 @@ Partial Public Class ShowTab
         End If
     End Sub
 
-    Private Sub 删除行ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub 删除行ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles 删除行ToolStripMenuItem.Click
         If MsgBox("删除""行""操作，同时会对子表中的行数据进行删除，而且将不可以恢复，是否继续？", MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.YesNo, "提示") = MsgBoxResult.No Then
             Exit Sub
         End If
@@ -453,7 +453,7 @@ Partial Public Class ShowTab
                 Dim c1 As Integer = Grid1.Selection.FirstCol
                 Dim c2 As Integer = Grid1.Selection.LastCol
                 Dim di As Integer = r2 - r1 + 1
-                grid表格操作改公式(grid操作.删除行, Grid1)
+                bb.grid表格操作改公式(yonghubaobiao.grid操作.删除行, Grid1)
                 Grid记录别名.Range(Grid1.Selection.FirstRow, Grid1.Selection.FirstCol, Grid1.Selection.LastRow, Grid1.Selection.LastCol).SelectCells()
                 bJLWeiR = 0
                 Grid1.Selection.DeleteByRow()
@@ -465,7 +465,7 @@ Partial Public Class ShowTab
 
                 gllei.SQLdel("delete  " & ZiBiaoName & "   where baobiaoBid='" & Replace(gbtabNamebid, "'", "''") & "' and  row >=" & Str(r1) & " and   row <=" & Str(r2))
                 gllei.UpDatadata("update  " & ZiBiaoName & "  set row= row - " & Str(di) & " where baobiaoBid='" & Replace(gbtabNamebid, "'", "''") & "' and row >" & Str(r1))
-                sj计算表格(Grid1, True, yonghubaobiao.GetTabCell取值的方法.d单格)
+                bb.sj计算表格(Grid1, True, yonghubaobiao.GetTabCell取值的方法.d单格)
                 保存为格式ToolStripMenuItem_Click(sender, e)
             End If
         End If

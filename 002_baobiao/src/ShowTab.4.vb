@@ -37,7 +37,7 @@ Partial Public Class ShowTab
     Friend WithEvents 删除本表中数据ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents 格式修改模式ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
 
-    Private Sub 插入行ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 插入行ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 插入行ToolStripMenuItem.Click
         If Grid1.Selection.FirstRow <= 0 Then Exit Sub
 
         If Me.格式修改模式ToolStripMenuItem1.Text = "格式修改模式" Then Exit Sub
@@ -88,7 +88,7 @@ Partial Public Class ShowTab
 
     End Sub
 
-    Private Sub ToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem1.Click
         Dim fr As Form1 = New Form1
         fr.Gtab表里开 = True
         fr.ShowDialog()
@@ -158,7 +158,7 @@ Partial Public Class ShowTab
 
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         GridCellChange(Grid1.Selection.FirstRow, Grid1.Selection.FirstCol)
 
 
@@ -205,11 +205,11 @@ Partial Public Class ShowTab
     End Sub
 
 
-    Private Sub Grid1_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Grid1_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles Grid1.LostFocus
         bys取消标亮()
     End Sub
 
-    Private Sub Grid1_MouseDown(ByVal Sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub Grid1_MouseDown(ByVal Sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Grid1.MouseDown
         On Error Resume Next '选择单元格
         If e.Button = MouseButtons.Right Then
             ' Right-clicks on the header row or column are ignored.
@@ -254,7 +254,7 @@ Partial Public Class ShowTab
 
     End Sub
 
-    Private Sub Grid1_RowColChange(ByVal Sender As Object, ByVal e As FlexCell.Grid.RowColChangeEventArgs)
+    Private Sub Grid1_RowColChange(ByVal Sender As Object, ByVal e As FlexCell.Grid.RowColChangeEventArgs) Handles Grid1.RowColChange
         bys取消标亮()
 
         ' Set just before the formula cell is reselected. This swallows the one RowColChange that
@@ -342,7 +342,7 @@ Partial Public Class ShowTab
 
     End Sub
 
-    Private Sub 插入列ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 插入列ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 插入列ToolStripMenuItem.Click
         If Grid1.Selection.FirstCol <= 0 Then Exit Sub
 
         If Me.格式修改模式ToolStripMenuItem1.Text = "格式修改模式" Then Exit Sub
@@ -385,7 +385,7 @@ Partial Public Class ShowTab
 
     End Sub
 
-    Private Sub 删除列ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 删除列ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 删除列ToolStripMenuItem.Click
         If MsgBox("删除""列""操作，同时会对子表中的行数据进行删除，而且将不可以恢复，是否继续？", MsgBoxStyle.YesNo + MsgBoxStyle.Exclamation, "提示") = MsgBoxResult.No Then
             Exit Sub
         End If
@@ -550,7 +550,7 @@ Partial Public Class ShowTab
 
     End Sub
 
-    Private Sub 向下ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 向下ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 向下ToolStripMenuItem.Click
         Dim rw As Integer
         Dim c As Integer
 
@@ -592,7 +592,7 @@ Partial Public Class ShowTab
         Me.UseWaitCursor = False
     End Sub
 
-    Private Sub 向右ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 向右ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 向右ToolStripMenuItem.Click
         Dim rw As Integer
         Dim c As Integer
 

@@ -53,7 +53,7 @@ Partial Public Class ShowTab
     ''' <summary>
     ''' If the template has no name, the dialog opens with empty text.
     ''' </summary>
-    Private Sub 属性ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 属性ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 属性ToolStripMenuItem.Click
         Dim mfom As New viewshuxing
         Dim sn As String
 
@@ -75,7 +75,7 @@ Partial Public Class ShowTab
 
             sn = sn & "最后修改人:" & byhlei.GetNameforBid(ds.row("editEndRen")) & gllei.ts.H回车
             sn = sn & gllei.ts.H回车 & gllei.ts.H回车 & "--------------------以下是子表信息" & gllei.ts.H回车 & gllei.ts.H回车
-            Dim drow As DataRow = Getzibiaorow()
+            Dim drow As DataRow = bxmoban.Getzibiaorow(gbtabNamebid, bJLTiaoJian)
             If drow Is Nothing Then
                 sn = sn & "子表已被删除!"
             Else
@@ -261,7 +261,7 @@ Partial Public Class ShowTab
 
     End Sub
 
-    Private Sub 只打开格式文件ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 只打开格式文件ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 只打开格式文件ToolStripMenuItem.Click
         If MsgBox("请确定已保存当前数据后，再进行该操作，是否继续？", MsgBoxStyle.Information + MsgBoxStyle.YesNo, "提示") = MsgBoxResult.Yes Then
             ' Re-running New2 refreshes the cached .flx before it is opened. Opening it replaces
             ' the grid with the bare template, which is why the user must confirm first.
@@ -327,7 +327,7 @@ Partial Public Class ShowTab
         End If
     End Sub
 
-    Private Sub ToolStripButton6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripButton6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton6.Click
 
         If Grid1.Cell(Grid1.Selection.FirstRow, Grid1.Selection.FirstCol).Tag = "" Then
             Exit Sub

@@ -14,7 +14,7 @@ Partial Public Class ShowTab
 
     End Sub
 
-    Private Sub Label2_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Label2_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label2.DoubleClick
         ' The detail list exists only after a recalculation has recorded unfinished reports. An
         ' empty list means there is nothing to show.
         If bb.zhuangtai记录状态没完成表 <> "" Then
@@ -37,19 +37,19 @@ Partial Public Class ShowTab
 
     End Sub
 
-    Private Sub NoneToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub NoneToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NoneToolStripMenuItem.Click
         Me.Grid1.Selection.Mask = FlexCell.MaskEnum.None
     End Sub
 
-    Private Sub Letter字母与数字ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Letter字母与数字ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Letter字母与数字ToolStripMenuItem.Click
         Me.Grid1.Selection.Mask = FlexCell.MaskEnum.Letter
     End Sub
 
-    Private Sub Digital只数字ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Digital只数字ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Digital只数字ToolStripMenuItem.Click
         Me.Grid1.Selection.Mask = FlexCell.MaskEnum.Digital
     End Sub
 
-    Private Sub Numeric数ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Numeric数ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Numeric数ToolStripMenuItem.Click
         Me.Grid1.Selection.Mask = FlexCell.MaskEnum.Numeric
     End Sub
 
@@ -63,7 +63,7 @@ Partial Public Class ShowTab
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub ToolStripMenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripMenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem3.Click
         ' Selections starting at header column 0 are ignored. If FirstCol is after LastCol, the
         ' two are swapped so a right-to-left selection still covers every column. The other
         ' decimal handlers follow the same rule.
@@ -89,7 +89,7 @@ Partial Public Class ShowTab
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub ToolStripMenuItem4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripMenuItem4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem4.Click
         If Me.Grid1.Selection.FirstCol > 0 Then
             Dim iFirstRow As Integer, iFirstCol As Integer
             Dim iLastRow As Integer, iLastCol As Integer
@@ -112,7 +112,7 @@ Partial Public Class ShowTab
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub ToolStripMenuItem5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripMenuItem5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem5.Click
         If Me.Grid1.Selection.FirstCol > 0 Then
             Dim iFirstRow As Integer, iFirstCol As Integer
             Dim iLastRow As Integer, iLastCol As Integer
@@ -135,7 +135,7 @@ Partial Public Class ShowTab
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub ToolStripMenuItem6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripMenuItem6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem6.Click
         If Me.Grid1.Selection.FirstCol > 0 Then
             Dim iFirstRow As Integer, iFirstCol As Integer
             Dim iLastRow As Integer, iLastCol As Integer
@@ -159,7 +159,7 @@ Partial Public Class ShowTab
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub ToolStripMenuItem7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripMenuItem7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem7.Click
         If Me.Grid1.Selection.FirstCol > 0 Then
             Dim iFirstRow As Integer, iFirstCol As Integer
             Dim iLastRow As Integer, iLastCol As Integer
@@ -182,7 +182,7 @@ Partial Public Class ShowTab
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub ToolStripMenuItem8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripMenuItem8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem8.Click
         If Me.Grid1.Selection.FirstCol > 0 Then
             Dim iFirstRow As Integer, iFirstCol As Integer
             Dim iLastRow As Integer, iLastCol As Integer
@@ -199,32 +199,32 @@ Partial Public Class ShowTab
         End If
     End Sub
 
-    Private Sub 右ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 右ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 右ToolStripMenuItem.Click
         Me.Grid1.Selection.Alignment = FlexCell.AlignmentEnum.RightCenter
     End Sub
 
-    Private Sub 靠左ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 靠左ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 靠左ToolStripMenuItem.Click
         Me.Grid1.Selection.Alignment = FlexCell.AlignmentEnum.LeftCenter
     End Sub
 
 
-    Private Sub 居中ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 居中ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 居中ToolStripMenuItem.Click
         Me.Grid1.Selection.Alignment = FlexCell.AlignmentEnum.CenterCenter
     End Sub
 
-    Private Sub 输出到ExcelToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 输出到ExcelToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 输出到ExcelToolStripMenuItem.Click
         If Me.Grid1.ExportToExcel("", False, False) Then
             MsgBox("输出成功。", MsgBoxStyle.Exclamation)
         End If
     End Sub
 
-    Private Sub 输出到htmlToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 输出到htmlToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 输出到htmlToolStripMenuItem.Click
         If Me.Grid1.ExportToHTML("") Then
             MsgBox("输出成功。", MsgBoxStyle.Exclamation)
         End If
     End Sub
 
-    Private Sub 输出到PDFToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 输出到PDFToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 输出到PDFToolStripMenuItem.Click
         Me.Grid1.PageSetup.DocumentName = "Sample Document"
         If Me.Grid1.ExportToPDF("") Then
             MsgBox("输出成功。", MsgBoxStyle.Exclamation)
@@ -238,7 +238,7 @@ Partial Public Class ShowTab
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub 页面设置ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 页面设置ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 页面设置ToolStripMenuItem.Click
         Try
             ' Page setup changes the template's print format, so it requires template edit
             ' permission.
@@ -257,7 +257,7 @@ Partial Public Class ShowTab
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub 打印预览ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 打印预览ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 打印预览ToolStripMenuItem.Click
         Try
             Me.Grid1.PrintPreview()
         Catch ex As Exception
@@ -270,7 +270,7 @@ Partial Public Class ShowTab
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub 打印ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 打印ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 打印ToolStripMenuItem.Click
         Try
             Me.Grid1.Print()
         Catch ex As Exception
@@ -283,7 +283,7 @@ Partial Public Class ShowTab
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub 退出ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 退出ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 退出ToolStripMenuItem.Click
 
         Me.Close()
 
@@ -293,7 +293,7 @@ Partial Public Class ShowTab
     ''' <summary>
     ''' Merged cells are centred right after merging.
     ''' </summary>
-    Private Sub 合并单元格ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 合并单元格ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 合并单元格ToolStripMenuItem.Click
         Try
             Me.Grid1.Selection.Merge()
             Me.Grid1.Selection.Alignment = FlexCell.AlignmentEnum.CenterCenter
@@ -302,7 +302,7 @@ Partial Public Class ShowTab
         End Try
     End Sub
 
-    Private Sub 取消合并ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 取消合并ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 取消合并ToolStripMenuItem.Click
         Try
             Me.Grid1.Selection.MergeCells = False
         Catch ex As Exception
@@ -311,7 +311,7 @@ Partial Public Class ShowTab
 
     End Sub
 
-    Private Sub 选择的内容ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 选择的内容ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 选择的内容ToolStripMenuItem.Click
         If Me.Grid1.Locked = True Then Exit Sub
         Me.Label1.Text = "正在清除"
         Application.DoEvents()
@@ -357,12 +357,12 @@ Partial Public Class ShowTab
         Me.Label1.Text = "就绪"
     End Sub
 
-    Private Sub 格式ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 格式ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 格式ToolStripMenuItem.Click
         Me.Grid1.Selection.ClearFormat()
     End Sub
 
 
-    Private Sub 设置行数ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 设置行数ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 设置行数ToolStripMenuItem.Click
         Dim sR As String
         Dim iValue As Integer
         sR = InputBox("请输入行数（范围1~10,000,000）：", , Me.Grid1.Rows)
@@ -377,7 +377,7 @@ Partial Public Class ShowTab
 
     End Sub
 
-    Private Sub 设置列数ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 设置列数ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 设置列数ToolStripMenuItem.Click
         Dim sC As String
         Dim iValue As Integer
         sC = InputBox("请输入列数（范围1~10,000,000）：", , Me.Grid1.Cols)
@@ -391,11 +391,11 @@ Partial Public Class ShowTab
         Me.Grid1.Cols = iValue
     End Sub
 
-    Private Sub 剪切ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 剪切ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 剪切ToolStripMenuItem.Click
         Me.Grid1.Selection.CutData()
     End Sub
 
-    Private Sub 复制ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 复制ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 复制ToolStripMenuItem.Click
 
         ' The grid copy fills the clipboard. The table built below keeps each cell's Tag in place
         ' of its shown Text, so formulas can be pasted back. It is built only when at least one
@@ -560,7 +560,7 @@ Partial Public Class ShowTab
 
         Exit Sub
     End Sub
-    Private Sub 粘贴ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 粘贴ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 粘贴ToolStripMenuItem.Click
         Application.DoEvents()
         Me.Label1.Text = "正在粘贴.."
         Application.DoEvents()
@@ -582,7 +582,7 @@ Partial Public Class ShowTab
         Me.Label1.Text = "就绪"
     End Sub
 
-    Private Sub 刷新ToolStripMenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 刷新ToolStripMenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 刷新ToolStripMenuItem2.Click
         ' The remembered cell position is reset before the same report and tiaoJian are reloaded.
         Me.bJLWeiR = 0
         Me.bJLWeic = 0
@@ -595,7 +595,7 @@ Partial Public Class ShowTab
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub 标记我的工作完成ToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 标记我的工作完成ToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 标记我的工作完成ToolStripMenuItem1.Click
         ' Marking requires write permission and no unsaved edits. Otherwise the stored status
         ' could refer to data that was never saved.
         If bxmoban.qx是否只读(Me.bJLMoBanRow) = False Then
@@ -608,13 +608,13 @@ Partial Public Class ShowTab
             Dim vb As New gl.shuju数据控制
             vb.Begin("BaoBiaoZiBiao ", "bid='" & Me.bZiBiaoRow("bid").ToString & "'")
             If vb.re.Tables("b").Rows.Count > 0 Then
-                vb.set_row("endsave", endsave)
-                vb.set_row("endEditTime", gllei.GetTime)
-                vb.set_row("XiuGaiRenBid", gllei.gShezhi公设置.G_yonghu)
-                vb.set_row("XiuGairenName", gllei.gShezhi公设置.G_YongHuName)
-                vb.set_row("shifougengxin", "")
-                vb.set_row("XiaShuBiaoGengXin", "")
-                vb.set_row("ZhuangTai", "已完成")
+                vb.row("endsave") = endsave
+                vb.row("endEditTime") = gllei.GetTime
+                vb.row("XiuGaiRenBid") = gllei.gShezhi公设置.G_yonghu
+                vb.row("XiuGairenName") = gllei.gShezhi公设置.G_YongHuName
+                vb.row("shifougengxin") = ""
+                vb.row("XiaShuBiaoGengXin") = ""
+                vb.row("ZhuangTai") = "已完成"
 
                 vb.update()
             End If
@@ -643,7 +643,7 @@ Partial Public Class ShowTab
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub 取消标记工作完成ToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 取消标记工作完成ToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 取消标记工作完成ToolStripMenuItem1.Click
         ' Unmarking needs its own permission, separate from the read-only check used when marking.
         If bxmoban.qx取消已完成标记权(Me.bJLMoBanRow) = False Then
             MsgBox("你没有取消完成标记的权力！", MsgBoxStyle.Information, "提示")
@@ -654,13 +654,13 @@ Partial Public Class ShowTab
         Dim vb As New gl.shuju数据控制
         vb.Begin("BaoBiaoZiBiao ", "bid='" & Me.bZiBiaoRow("bid").ToString & "'")
         If vb.re.Tables("b").Rows.Count > 0 Then
-            vb.set_row("endsave", endsave)
-            vb.set_row("endEditTime", gllei.GetTime)
-            vb.set_row("XiuGaiRenBid", gllei.gShezhi公设置.G_yonghu)
-            vb.set_row("XiuGairenName", gllei.gShezhi公设置.G_YongHuName)
-            vb.set_row("shifougengxin", "")
-            vb.set_row("XiaShuBiaoGengXin", "")
-            vb.set_row("ZhuangTai", "未完成")
+            vb.row("endsave") = endsave
+            vb.row("endEditTime") = gllei.GetTime
+            vb.row("XiuGaiRenBid") = gllei.gShezhi公设置.G_yonghu
+            vb.row("XiuGairenName") = gllei.gShezhi公设置.G_YongHuName
+            vb.row("shifougengxin") = ""
+            vb.row("XiaShuBiaoGengXin") = ""
+            vb.row("ZhuangTai") = "未完成"
 
             vb.update()
             ' The status label changes only when the ZiBiao row exists. The data table update
@@ -677,7 +677,7 @@ Partial Public Class ShowTab
     End Sub
 
 
-    Private Sub 公式重算ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 公式重算ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 公式重算ToolStripMenuItem.Click
         ' This reads the cached ZiBiao row, which the mark and unmark handlers reload after
         ' changing the status.
         If Me.bZiBiaoRow("ZhuangTai").ToString <> "已完成" Then
@@ -711,7 +711,7 @@ Partial Public Class ShowTab
     ''' Only unlocked cells, the ones that can be edited, are coloured. Row and column 0 are
     ''' skipped. Cancelling the dialog leaves the grid unchanged.
     ''' </summary>
-    Private Sub 标记可修改的单元格ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 标记可修改的单元格ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 标记可修改的单元格ToolStripMenuItem.Click
         Dim dlog As New System.Windows.Forms.ColorDialog()
         '打开选择颜色对话框设置背景颜色 
         Dim selectedColor As Color = Nothing

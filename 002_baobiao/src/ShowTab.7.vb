@@ -57,7 +57,7 @@ Partial Public Class ShowTab
                 ' Each formula cell is checked starting from itself. Every cell that loops back is
                 ' marked in place.
                 If bb.JianCi死循环(bb.bGStab.Rows(ii).Item("cell").ToString, bb.bGStab.Rows(ii).Item("gs").ToString, bb.bGStab.Rows(ii).Item("cell").ToString, "") = True Then
-                    bb.write单格数据(Grid1, bb.bGStab.Rows(ii).Item("cell").ToString) = "#死循环"
+                    bb.SetGridCell(Grid1, bb.bGStab.Rows(ii).Item("cell").ToString) = "#死循环"
                     bg1 = True
                 End If
             Next ii
@@ -225,8 +225,8 @@ Partial Public Class ShowTab
                         Dim ph, pl As Integer
                         ' The value part holds "row|col". Val turns a missing or non-numeric part
                         ' into 0.
-                        ph = Val(gllei.ts.GetGangText树杠(dt.Rows(ii).Item("value").ToString, TextSet.TextSet.Gang树杠前后.前))
-                        pl = Val(gllei.ts.GetGangText树杠(dt.Rows(ii).Item("value").ToString, TextSet.TextSet.Gang树杠前后.后))
+                        ph = Val(gllei.ts.GetGangText树杠(dt.Rows(ii).Item("value").ToString, TextSet.TextSet.Gang树杠前后.树杠前))
+                        pl = Val(gllei.ts.GetGangText树杠(dt.Rows(ii).Item("value").ToString, TextSet.TextSet.Gang树杠前后.树杠后))
                         ' Positions of 0 or beyond the alias grid are skipped, so stale entries
                         ' from a larger template are ignored.
                         If ph > 0 And pl > 0 And ph < Grid记录别名.Rows And pl < Grid记录别名.Cols Then
@@ -316,7 +316,7 @@ Partial Public Class ShowTab
     End Sub
 
 
-    Private Sub Grid1_SelChange(ByVal Sender As Object, ByVal e As FlexCell.Grid.SelChangeEventArgs)
+    Private Sub Grid1_SelChange(ByVal Sender As Object, ByVal e As FlexCell.Grid.SelChangeEventArgs) Handles Grid1.SelChange
 
 
         bys取消标亮()
@@ -370,7 +370,7 @@ Partial Public Class ShowTab
 
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         ' In browse mode nothing happens, and otherwise only an unlocked data cell passes on to
         ' ToolStripButton5.
         If bMoShi模式为浏览 = False Then

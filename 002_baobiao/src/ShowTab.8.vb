@@ -280,7 +280,7 @@ Partial Public Class ShowTab
     Private Sub 附件管理ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles 附件管理ToolStripMenuItem.Click
         Dim dtb As DataRow
         Dim boolok, bxfujian As Boolean
-        dtb = Getzibiaorow()
+        dtb = bxmoban.Getzibiaorow(gbtabNamebid, bJLTiaoJian)
         boolok = False
         If Not (dtb Is Nothing) Then
             ' endsave holds the version read when the sub-table was loaded. If it differs, someone
@@ -580,15 +580,15 @@ Partial Public Class ShowTab
     End Sub
 
 
-    Private Sub 查看VToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub 查看VToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles 查看VToolStripMenuItem.Click
         bys取消标亮()
     End Sub
 
-    Private Sub 设置ToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub 设置ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles 设置ToolStripMenuItem.Click
         bys取消标亮()
     End Sub
 
-    Private Sub 编辑ToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub 编辑ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles 编辑ToolStripMenuItem.Click
         bys取消标亮()
     End Sub
 

@@ -12,9 +12,9 @@ Partial Public Class ShowTab
     ''' notify, then reload. A completed table is refused before any prompt. When Getzibiaorow
     ''' returns Nothing, the click does nothing.
     ''' </summary>
-    Private Sub 删除本表中数据ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 删除本表中数据ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 删除本表中数据ToolStripMenuItem.Click
         Dim bJLShuJuRow As DataRow
-        bJLShuJuRow = Getzibiaorow()
+        bJLShuJuRow = bxmoban.Getzibiaorow(gbtabNamebid, bJLTiaoJian)
         If Not bJLShuJuRow Is Nothing Then
 
             If bJLShuJuRow("zhuangtai") = "已完成" Then
@@ -54,7 +54,7 @@ Partial Public Class ShowTab
     ''' enters layout editing. A completed table is refused before the template permission is
     ''' checked.
     ''' </summary>
-    Private Sub 格式修改模式ToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 格式修改模式ToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 格式修改模式ToolStripMenuItem1.Click
         If bZiBiaoRow.Item("ZhuangTai") = "已完成" Then
             MsgBox("本表已标记为""已完成""，不可以进行修改", vbInformation, "提示")
             Exit Sub
@@ -160,7 +160,7 @@ Partial Public Class ShowTab
 
 
     '字体
-    Private Sub 字体ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 字体ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 字体ToolStripMenuItem.Click
         ' The dialog starts from the active cell's font, but the chosen font is applied to the
         ' whole selection.
         Dim sfdFontDialog As New FontDialog
@@ -172,32 +172,32 @@ Partial Public Class ShowTab
         End If
         sfdFontDialog.Dispose()
     End Sub
-    Private Sub 无边框ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 无边框ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 无边框ToolStripMenuItem.Click
         ' This clears every edge of the selection, including the inside lines and diagonals.
         Me.Grid1.Selection.Borders(EdgeEnum.All) = LineStyleEnum.none
     End Sub
 
-    Private Sub 左边框ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 左边框ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 左边框ToolStripMenuItem.Click
         Me.Grid1.Selection.Borders(EdgeEnum.Left) = LineStyleEnum.single
     End Sub
 
-    Private Sub 右边框ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 右边框ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 右边框ToolStripMenuItem.Click
         Me.Grid1.Selection.Borders(EdgeEnum.Right) = LineStyleEnum.single
     End Sub
 
-    Private Sub 上边框ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 上边框ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 上边框ToolStripMenuItem.Click
         Me.Grid1.Selection.Borders(EdgeEnum.Top) = LineStyleEnum.single
     End Sub
 
-    Private Sub 下边框ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 下边框ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 下边框ToolStripMenuItem.Click
         Me.Grid1.Selection.Borders(EdgeEnum.Bottom) = LineStyleEnum.single
     End Sub
 
-    Private Sub 正斜线ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 正斜线ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 正斜线ToolStripMenuItem.Click
         Me.Grid1.Selection.Borders(EdgeEnum.DiagUp) = LineStyleEnum.single
     End Sub
 
-    Private Sub 反斜线ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 反斜线ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 反斜线ToolStripMenuItem.Click
         Me.Grid1.Selection.Borders(EdgeEnum.DiagDown) = LineStyleEnum.single
     End Sub
 
@@ -409,7 +409,7 @@ Partial Public Class ShowTab
             Me.字体ToolStripMenuItemClickToolStripMenuItem.Visible = False
             Me.PictureBox1.Visible = False
             Me.退出浏览模式ToolStripMenuItem.Visible = True
-            bgset.Suao锁单元格(SetGrid.SetGrid.s锁定方式.锁定, Me.Grid1)
+            bgset.Suao锁单元格(SetGrid.SetGrid.s锁定方式.sd锁定, Me.Grid1)
 
             If Not bchaxun Is Nothing Then
                 If bchaxun.Visible Then
@@ -520,7 +520,7 @@ Partial Public Class ShowTab
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
         ' An empty string means there is no entry in that direction, so the current report stays
         ' open.
-        Dim hs As String = Me.bx记录当前名称(ShowTab.前进or退.退)
+        Dim hs As String = Me.lishi浏览历史(bx记录当前名称, ShowTab.前进or退.退)
         If hs = "" Then Exit Sub
         Dim 上一个表Bid As String = gllei.ts.GetGangText树杠(hs, TextSet.TextSet.Gang树杠前后.树杠前)
         Dim 上一个表条件 As String = gllei.ts.GetGangText树杠(hs, TextSet.TextSet.Gang树杠前后.树杠后)
@@ -528,7 +528,7 @@ Partial Public Class ShowTab
     End Sub
 
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
-        Dim hs As String = Me.bx记录当前名称(ShowTab.前进or退.前)
+        Dim hs As String = Me.lishi浏览历史(bx记录当前名称, ShowTab.前进or退.前)
         If hs = "" Then Exit Sub
         Dim 上一个表Bid As String = gllei.ts.GetGangText树杠(hs, TextSet.TextSet.Gang树杠前后.树杠前)
         Dim 上一个表条件 As String = gllei.ts.GetGangText树杠(hs, TextSet.TextSet.Gang树杠前后.树杠后)

@@ -67,7 +67,7 @@ Public Class TiaoJian条件选择For分汇总
         Dim ru As String
         ' Per-user saved items are read from the quanxian XML under the current user's key and
         ' merged into the condition string.
-        ru = bXML.get_SetOrGet属性(gllei.gShezhi公设置.G_yonghu, "默认保存项", True)
+        ru = bXML.SetOrGet属性(gllei.gShezhi公设置.G_yonghu, "默认保存项", True)
         If ru <> "" Then TiaojianStr = gllei.ts.AddTextto串1中增加串2(TiaojianStr, ru)
 
         Dim ChengzuxuanzheStr As String = ""
@@ -134,7 +134,7 @@ Public Class TiaoJian条件选择For分汇总
 
 
         ' Rows 1 and 2 of the last column are merged into a single checkbox.
-        bgset.set_Rang合并(Grid1, 1, Num + 1, 2, Num + 1, "条件叠加")
+        bgset.Rang合并(Grid1, 1, Num + 1, 2, Num + 1) = "条件叠加"
         Grid1.Column(Num + 1).CellType = FlexCell.CellTypeEnum.CheckBox
 
         Grid1.DisplayFocusRect = False
@@ -853,7 +853,7 @@ ByVal e As System.Windows.Forms.KeyEventArgs) Handles Grid1.KeyDown
         bXML.GText = brow("quanxian").ToString
 
         Dim ru As String
-        ru = bXML.get_SetOrGet属性(gllei.gShezhi公设置.G_yonghu, "默认保存项", True)
+        ru = bXML.SetOrGet属性(gllei.gShezhi公设置.G_yonghu, "默认保存项", True)
         If ru <> "" Then tiaojianStr = gllei.ts.AddTextto串1中增加串2(tiaojianStr, ru)
         Dim C As Integer
         For C = 1 To Grid1.Cols - 2

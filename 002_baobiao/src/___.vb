@@ -552,8 +552,8 @@ Public Class select选择表
                 ' separator and the column after it, and sx holds the alias name.
                 If t1.Rows(i)("bid") = "单元格别名" Then
                     Dim tx1, tx2, tx3, tx4 As Integer
-                    tx1 = Val(gllei.ts.GetGangText树杠(t1.Rows(i)("value").ToString, TextSet.TextSet.Gang树杠前后.前))
-                    tx2 = Val(gllei.ts.GetGangText树杠(t1.Rows(i)("value").ToString, TextSet.TextSet.Gang树杠前后.后))
+                    tx1 = Val(gllei.ts.GetGangText树杠(t1.Rows(i)("value").ToString, TextSet.TextSet.Gang树杠前后.树杠前))
+                    tx2 = Val(gllei.ts.GetGangText树杠(t1.Rows(i)("value").ToString, TextSet.TextSet.Gang树杠前后.树杠后))
                     ' Out-of-range or non-numeric positions (Val gives 0) are not written into the
                     ' copy grid.
                     If tx1 > 0 And tx2 > 0 And tx1 < Grid记录别名.Rows And tx2 < Grid记录别名.Cols Then

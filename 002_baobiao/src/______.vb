@@ -66,13 +66,13 @@ Public Class Form领导查询设置
             ' Edit returns "" on success, so the fields are loaded only then.
             If stall <> "" Then MsgBox(stall) : Exit Sub
             ToolStripLabel1.Text = "状态：修改"
-            TextBox4.Text = bsetlie.GetZhi(JianDanset简单设置.Lie数据列.编号)
-            TextBox1.Text = bsetlie.GetZhi(JianDanset简单设置.Lie数据列.名称)
-            TextBox2.Text = bsetlie.GetZhi(JianDanset简单设置.Lie数据列.说明)
-            TextandButton1.Tag = bsetlie.GetZhi(JianDanset简单设置.Lie数据列.连接的那个表)
+            TextBox4.Text = bsetlie.GetZhi(JianDanset简单设置.Lie数据列.bianhao)
+            TextBox1.Text = bsetlie.GetZhi(JianDanset简单设置.Lie数据列.name)
+            TextBox2.Text = bsetlie.GetZhi(JianDanset简单设置.Lie数据列.Text)
+            TextandButton1.Tag = bsetlie.GetZhi(JianDanset简单设置.Lie数据列.Beizhu)
             TextandButton1.Text = bMoBanLei.GetMoBanName(TextandButton1.Tag)
 
-            ShowTabChaXun(TextandButton1.Tag, bsetlie.GetZhi(JianDanset简单设置.Lie数据列.默认查询))
+            ShowTabChaXun(TextandButton1.Tag, bsetlie.GetZhi(JianDanset简单设置.Lie数据列.Guanlian1))
 
         End If
 

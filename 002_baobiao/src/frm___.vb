@@ -95,8 +95,8 @@ Public Class frm管理权
             Case 0  '可操作体系
                 Dim Sel As New SelectGet("公共标记设置", "账套报表体系名称")
                 ' Quotes are doubled so the account set name stays a valid SQL literal.
-                Sel.Gty.Col(属性_where) = "zhangtao='" & Replace(gllei.gShezhi公设置.G_zhangTao, "'", "''") & "'"
-                Dim dr As DataRow = Sel.Show(Grid2.Cell(e.Row, e.Col).Text, SelectGet.Get方法.文本)
+                Sel.Gty.Col(TongYong.TongYongData.sx属性.[Where]) = "zhangtao='" & Replace(gllei.gShezhi公设置.G_zhangTao, "'", "''") & "'"
+                Dim dr As DataRow = Sel.Show(Grid2.Cell(e.Row, e.Col).Text, SelectGet.Get方法.show)
                 If Not dr Is Nothing Then
                     If dr.Item("name").ToString <> "" Then
                         If bgset.FindTextCongFu重复(Grid2, e.Row, e.Col, dr.Item("name").ToString) = 0 Then
@@ -110,8 +110,8 @@ Public Class frm管理权
                 ' that system's Tag.
                 If Not Grid2.Cell(e.Row, 1).Tag = "" Then
                     Dim Sel As New SelectGet("报表系统表名设置", "")
-                    Sel.Gty.Col(属性_where) = "zhangtao='" & Replace(gllei.gShezhi公设置.G_zhangTao, "'", "''") & "' and xitong='" & Replace(Grid2.Cell(e.Row, 1).Tag, "'", "''") & "'"
-                    Dim dr As DataRow = Sel.Show(Grid2.Cell(e.Row, e.Col).Text, SelectGet.Get方法.文本)
+                    Sel.Gty.Col(TongYong.TongYongData.sx属性.[Where]) = "zhangtao='" & Replace(gllei.gShezhi公设置.G_zhangTao, "'", "''") & "' and xitong='" & Replace(Grid2.Cell(e.Row, 1).Tag, "'", "''") & "'"
+                    Dim dr As DataRow = Sel.Show(Grid2.Cell(e.Row, e.Col).Text, SelectGet.Get方法.show)
                     If Not dr Is Nothing Then
                         If dr.Item("bianhao").ToString <> "" Then
                             ' Levels accumulate comma separated: picking A and then B gives "A,B".

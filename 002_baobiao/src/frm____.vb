@@ -1260,7 +1260,7 @@ Public Class frm我的报表
 
   Private Sub GridShow_SelChange(ByVal Sender As Object, ByVal e As FlexCell.Grid.SelChangeEventArgs) Handles GridShow.SelChange
     Try
-      ToolStripLabel1.Text = bHZTStext & "  " & bgset.GetSel合计或计数(GridShow, SetGrid.SetGrid.fh计算返回.合计)
+      ToolStripLabel1.Text = bHZTStext & "  " & bgset.GetSel合计或计数(GridShow, SetGrid.SetGrid.fh计算返回.hj合计)
     Catch ex As Exception
       ' Shown when the selection cannot be totalled.
       ToolStripLabel1.Text = bHZTStext & "  " & "数值无效或太大"

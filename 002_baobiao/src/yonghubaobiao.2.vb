@@ -179,7 +179,7 @@ Partial Public Class yonghubaobiao
     End Function
     Public Sub SetGrid计算单格(ByVal G As FlexCell.Grid, ByVal R As Integer, ByVal C As Integer, ByVal zhi As String)
         If R > 0 And C > 0 Then
-            Dim name As String = getCellStr(R, C).ToLower
+            Dim name As String = GetExc格式名称(R, C).ToLower
             ' An empty value removes the formula and still recalculates the cells that depend on
             ' this one.
             If zhi = "" Then
@@ -207,7 +207,7 @@ Partial Public Class yonghubaobiao
                 add增加新公式(zhi, name)
 
                 ' The value is computed right away, then changes spread from this cell.
-                Me.JSgs单个公式(G, name) = JSgs计算一个单独文本公式(zhi, G)
+                Me.SetGridCell(G, name) = JSgs计算一个单独文本公式(zhi, G)
                 set一个单元改变计算(G, name, name)
 
             Else
@@ -268,7 +268,7 @@ Partial Public Class yonghubaobiao
                     If tab.Rows.Count > i Then
 
 
-                        Me.JSgs单个公式(g, cell) = JSgs计算一个单独文本公式(gs, g)
+                        Me.SetGridCell(g, cell) = JSgs计算一个单独文本公式(gs, g)
                         If tab.Rows(i).Item("cell").ToString = cell Then
                             tab.Rows(i).Delete()
                         Else
@@ -277,7 +277,7 @@ Partial Public Class yonghubaobiao
                     End If
                 Else
                     If tab.Rows.Count > i Then
-                        Me.JSgs单个公式(g, tab.Rows(i).Item("cell").ToString) = JSgs计算一个单独文本公式(tab.Rows(i).Item("gs").ToString, g)
+                        Me.SetGridCell(g, tab.Rows(i).Item("cell").ToString) = JSgs计算一个单独文本公式(tab.Rows(i).Item("gs").ToString, g)
                         tab.Rows(i).Delete()
                     End If
                 End If

@@ -316,7 +316,7 @@ Partial Public Class yonghubaobiao
                         If bGetTabCell计算方式 = GetTabCell取值的方法.getsql Then
                             Return Gettabcell全表计算(T, g, True)
                         Else
-                            Return Gettabcell全表计算(T, g)
+                            Return Gettabcell全表计算(T, g, False)
                         End If
                     Else
 
