@@ -1,0 +1,208 @@
+' 002_baobiao (the report module) through its own classes, against the SQL Server stand-in.
+Imports System.Data.SqlClient
+Imports Xunit
+
+Public Class BaoBiaoTests
+    Implements IDisposable
+
+    Private ReadOnly db As New SqlStandIn()
+    ' A template bid of 20 characters has no table number: its data is in BaoBiaoShuJu.
+    Private Const MoBanBid As String = "MB202401010000000001"
+
+    Public Sub New()
+        gl.Module1.Conn = New SqlConnection(db.ConnectionString)
+        Call New baobiao.fuzhi().Fuzhi赋值(gl.Module1.Conn)
+        gl.Module1.G_Shezhi.G_zhangTao = "001"
+        gl.Module1.G_Shezhi.G_yonghu = "admin"
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        gl.Module1.Conn.Close()
+        db.Dispose()
+    End Sub
+
+    Private Function Exec(sql As String, ParamArray v() As String) As Integer
+        Using c As New SqlConnection(db.ConnectionString)
+            c.Open()
+            Dim cmd As New SqlCommand(sql, c)
+            For i = 0 To v.Length - 1
+                cmd.Parameters.AddWithValue("@p" & i, v(i))
+            Next
+            Return cmd.ExecuteNonQuery()
+        End Using
+    End Function
+
+    ' The template (shared with user u2 as given by quanxian) and two sub-tables, 年=2023 and 年=2024,
+    ' whose cell B2 holds 5 and 7.
+    Private Sub TemplateWithTwoSubTables(Optional quanxian As String = "admin|#>>打开权限只读|#>>0")
+        Exec("insert into BaoBiaoName (bid,Zhangtao,bianhao,name,xitong,quanxian,tiaoJianxiangmu,shijian) values (@p0,'001','0101','月报','',@p1,'年',getdate())", MoBanBid, quanxian)
+        For Each z In {New String() {"ZB1", "年=2023;", "5"}, New String() {"ZB2", "年=2024;", "7"}}
+            Exec("insert into BaoBiaoZiBiao (bid,zhangtao,mobanbid,name,savewhere,ZhuangTai,endEditTime) values (@p0,'001',@p1,@p2,@p3,'未完成',getdate())", z(0), MoBanBid, "月报" & z(1), z(1))
+            Exec("insert into BaoBiaoShuJu (baobiaoBid,row,col,tiaoJian,text) values (@p0,2,2,@p1,@p2)", MoBanBid, z(1), z(2))
+        Next
+    End Sub
+    Private Shared Function Sheet(rows As Integer, cols As Integer) As FlexCell.Grid
+        Dim g As New FlexCell.Grid
+        g.Rows = rows
+        g.Cols = cols
+        Return g
+    End Function
+
+    ' Answers the next message box (a confirmation) with Yes.
+    Private Shared Sub AnswerYes()
+        Dim t As New Timer With {.Interval = 300}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms
+                                   If f.GetType().Name = "MessageBoxForm" Then
+                                       t.Stop()
+                                       f.DialogResult = DialogResult.Yes
+                                       Exit For
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+    End Sub
+
+    Private Shared Function GridOf(f As Control) As FlexCell.Grid
+        Return f.Controls.OfType(Of FlexCell.Grid)().First()
+    End Function
+
+    ' Job 6: the formula engine computes a sheet (sum, round, if, a cell reference).
+    <Fact>
+    Public Sub FormulasOfASheetAreComputed()
+        Dim g = Sheet(5, 4)
+        g.Cell(1, 1).Text = "2"
+        g.Cell(2, 1).Text = "3.456"
+        For Each f In {New Object() {1, 2, "=sum(A1:A2)"}, New Object() {2, 2, "=round(A2,1)"}, New Object() {3, 2, "=if(A1>1,10,20)"}, New Object() {4, 2, "=A1*B1"}}
+            g.Cell(f(0), f(1)).Tag = f(2)
+        Next
+        Dim bb As New baobiao.yonghubaobiao("", "", "", False)
+        bb.sj计算表格(g)
+        Assert.Equal(5.456, Val(g.Cell(1, 2).Text), 3)
+        Assert.Equal(3.5, Val(g.Cell(2, 2).Text), 3)
+        Assert.Equal("10", g.Cell(3, 2).Text)
+        Assert.Equal(10.912, Val(g.Cell(4, 2).Text), 3)
+    End Sub
+
+    ' A formula that refers to itself through another cell is marked, not computed.
+    <Fact>
+    Public Sub CircularFormulaIsMarked()
+        Dim g = Sheet(3, 3)
+        Dim bb As New baobiao.yonghubaobiao("", "", "", False)
+        bb.sj计算表格(g)
+        bb.SetGrid计算单格(g, 1, 1, "=B1+1")
+        bb.SetGrid计算单格(g, 1, 2, "=A1+1")
+        Assert.Equal("#死循环", g.Cell(1, 2).Text)
+    End Sub
+
+    ' Frmfind: find and replace in a grid; locked cells are left alone.
+    <Fact>
+    Public Sub FindAndReplaceInGrid()
+        Dim g = Sheet(3, 3)
+        g.Cell(1, 1).Text = "二〇二四年"
+        g.Cell(2, 2).Text = "二〇二四年计划"
+        g.Cell(2, 1).Text = "二〇二四"
+        g.Cell(2, 1).Locked = True
+        Dim f As New baobiao.Frmfind(g)
+        Assert.True(f.Find查找下一个("计划"))
+        Assert.Equal(2, g.Selection.FirstRow)
+        Assert.Equal(2, f.Replace全部替换("二〇二四", "2024"))
+        Assert.Equal("2024年计划", g.Cell(2, 2).Text)
+        Assert.Equal("二〇二四", g.Cell(2, 1).Text)
+        Assert.False(f.Find查找下一个("2025"))
+    End Sub
+
+    ' frm选择范围: the selected block comes back in A1 form.
+    <Fact>
+    Public Sub RangePickGivesA1Range()
+        Dim f As New baobiao.frm选择范围
+        Dim g = GridOf(f)
+        g.Rows = 10
+        g.Cols = 6
+        g.Range(2, 2, 4, 3).SelectCells()
+        Assert.Equal("B2:C4", f.FanWei范围())
+        g.Range(5, 1, 5, 1).SelectCells()
+        Assert.Equal("A5", f.FanWei范围())
+    End Sub
+
+    ' frm默认项目选择: one row per storage key, filled values come back as 项&值.
+    <Fact>
+    Public Sub DefaultItemsListKeysAndReturnFilledOnes()
+        Dim f As New baobiao.frm默认项目选择
+        f.gTiaoJian = "年,月,项目&材料,项目&人工"
+        f.LoadShow()
+        Dim g = GridOf(f)
+        Assert.Equal(4, g.Rows)
+        Assert.Equal("项目", g.Cell(3, 1).Text)
+        g.Cell(1, 2).Text = "2024"
+        g.Cell(3, 2).Text = "材料"
+        f.Show()
+        f.Controls.OfType(Of Button)().First().PerformClick()
+        Assert.True(f.GSelectYes)
+        Assert.Equal("年&2024,项目&材料", f.gYes)
+    End Sub
+
+    ' Job 3: Class树选 puts a template into a new folder of 我的报表 and reads the tree back.
+    <Fact>
+    Public Sub TemplateGoesIntoAFolder()
+        TemplateWithTwoSubTables()
+        Dim tree As New TreeView
+        Dim fl As New baobiao.Class树选
+        Assert.Equal("", fl.NewAdd("财务报表", "", "每月", "", tree))
+        Dim folder As String = tree.Nodes(0).Name
+        Assert.EndsWith("f", folder)
+        Assert.Equal("", fl.Editadd增加或减少报表到文件(folder, MoBanBid))
+        fl.Show我的报表(tree, Nothing, "admin")
+        Assert.Equal(1, tree.Nodes.Count)
+        Assert.Equal(MoBanBid, tree.Nodes(0).Nodes(0).Name)
+        Assert.Equal("每月", fl.GetRRowForBid(folder)("JianShu").ToString)
+        ' Deleting the folder brings the template back to the root.
+        Assert.Equal("", fl.Delfile文件夹(folder))
+        fl.Show我的报表(tree, Nothing, "admin")
+        Assert.Equal(MoBanBid, tree.Nodes(0).Name)
+    End Sub
+
+    ' Job 7: a user marked read-only may not save formulas; one allowed to change the format may.
+    <Fact>
+    Public Sub PermissionRefusesUserWithoutTheRight()
+        TemplateWithTwoSubTables("u2|#>>打开权限只读|#>>1|<|>|#|;u3|#>>可以修改本模板格式|#>>1")
+        For Each u In {"u2", "u3"}
+            gl.Module1.G_Shezhi.G_yonghu = u
+            Dim mb As New baobiao.MoBanAndZiBiao
+            Dim row As DataRow = mb.GetMoBanRow(MoBanBid)
+            mb.bxt.GText = row("quanxian").ToString
+            Assert.Equal(u = "u2", mb.qx是否只读(row))
+            Assert.Equal(u = "u3", mb.qx保存公式权(row))
+        Next
+    End Sub
+
+    ' Job 4: deleting a sub-table removes its row and its saved cells, the other one stays.
+    <Fact>
+    Public Sub DeletingSubTableRemovesItsData()
+        TemplateWithTwoSubTables()
+        Dim g As New FlexCell.Grid
+        Dim mb As New baobiao.MoBanAndZiBiao
+        AnswerYes()
+        Assert.Equal("", mb.del子表("ZB1", g))
+        Dim t As New DataTable
+        Call New SqlDataAdapter("select tiaoJian from BaoBiaoShuJu", db.ConnectionString).Fill(t)
+        Assert.Equal(1, t.Rows.Count)
+        Assert.Equal("年=2024;", t.Rows(0)(0).ToString)
+        Dim z As New DataTable
+        Call New SqlDataAdapter("select bid from BaoBiaoZiBiao", db.ConnectionString).Fill(z)
+        Assert.Equal("ZB2", z.Rows(0)(0).ToString)
+    End Sub
+
+    ' Form透视查询: one cell across the sub-tables the user sees, with the total.
+    <Fact>
+    Public Sub PivotListsACellOfEverySubTable()
+        TemplateWithTwoSubTables()
+        Dim mb As New baobiao.MoBanAndZiBiao
+        Dim f As New baobiao.Form透视查询(mb.GetMoBanRow(MoBanBid), "B2", "")
+        f.ShowGe显示("B2")
+        Dim g = GridOf(f)
+        Assert.Equal(4, g.Rows)
+        Assert.Equal("12", g.Cell(3, 2).Text)
+        Assert.Contains("月报年=2024;", {g.Cell(1, 1).Text, g.Cell(2, 1).Text})
+    End Sub
+End Class
