@@ -147,6 +147,7 @@ Partial Public Class Grid
 
 #Region "Painting"
     Protected Overrides Sub OnPaint(e As PaintEventArgs)
+        If scrollDirty Then scrollDirty = False : UpdateScroll()
         Dim g = e.Graphics
         g.Clear(BackColorBkg)
         LayoutLines()
@@ -218,6 +219,7 @@ Partial Public Class Grid
             g.DrawImage(img, inner.X, inner.Y + (inner.Height - s) \ 2, s * img.Width \ Math.Max(1, img.Height), s)
             inner.X += s + 2 : inner.Width -= s + 2
         End If
+        Dim align = ShownAlign(r, c)
         Select Case If(isFixed, CellTypeEnum.Label, CellTypeAt(r, c))
             Case CellTypeEnum.CheckBox
                 Dim isOn = text = "1" OrElse String.Equals(text, "True", StringComparison.OrdinalIgnoreCase)
@@ -231,6 +233,7 @@ Partial Public Class Grid
                 text = ""
             Case CellTypeEnum.Button
                 ControlPaint.DrawButton(g, Rectangle.Inflate(rc, -1, -1), ButtonState.Normal)
+                If d Is Nothing OrElse Not d.Alignment.HasValue Then align = AlignmentEnum.CenterCenter
             Case CellTypeEnum.CellTypeHyperLink
                 fore = Color.Blue : font = New Font(font, font.Style Or FontStyle.Underline)
             Case CellTypeEnum.ComboBox, CellTypeEnum.PopList, CellTypeEnum.Calendar
@@ -241,7 +244,7 @@ Partial Public Class Grid
                 End If
         End Select
         If text <> "" Then
-            Using sf = MakeFormat(If(isFixed AndAlso (d Is Nothing OrElse Not d.Alignment.HasValue), AlignmentEnum.CenterCenter, CellAlign(r, c)), text, d)
+            Using sf = MakeFormat(align, text, d)
                 Using b As New SolidBrush(fore)
                     g.DrawString(text, font, b, inner, sf)
                 End Using
@@ -261,6 +264,12 @@ Partial Public Class Grid
             If d.Comment <> "" Then g.FillPolygon(Brushes.Red, {New Point(rc.Right - 6, rc.Top), New Point(rc.Right - 1, rc.Top), New Point(rc.Right - 1, rc.Top + 5)})
         End If
     End Sub
+
+    ' Fixed cells centre their text unless given an alignment of their own.
+    Friend Function ShownAlign(r As Integer, c As Integer) As AlignmentEnum
+        Dim d = Data(r, c, False)
+        Return If((r < FixedRows OrElse c < FixedCols) AndAlso (d Is Nothing OrElse Not d.Alignment.HasValue), AlignmentEnum.CenterCenter, CellAlign(r, c))
+    End Function
 
     Friend Shared Function MakeFormat(a As AlignmentEnum, text As String, d As CellData) As StringFormat
         Dim sf As New StringFormat
@@ -285,8 +294,9 @@ Partial Public Class Grid
 
 #Region "Mouse and keys"
     Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
-        Focus()
         EndEdit(True)
+        ActiveControl = Nothing
+        Focus()
         Dim r, c As Integer
         If Not HitTest(e.Location, r, c) Then MyBase.OnMouseDown(e) : Return
         SetMouseCell(r, c)
@@ -506,6 +516,7 @@ Partial Public Class Grid
         End Select
         editor.Font = CellFont(r, c)
         editor.Bounds = If(editor Is tb, New Rectangle(rc.X + 2, rc.Y + Math.Max(1, (rc.Height - tb.PreferredHeight) \ 2), rc.Width - 4, rc.Height - 2), rc)
+        If Not Controls.Contains(editor) Then Controls.Add(editor)
         editor.Visible = True
         editor.BringToFront()
         editor.Focus()
@@ -523,7 +534,9 @@ Partial Public Class Grid
         Else
             text = ed.Text
         End If
+        Dim hadFocus = ContainsFocus
         ed.Visible = False
+        Controls.Remove(ed)
         If commit AndAlso text <> Cell(editR, editC).Text Then
             Dim m = MaskAt(editR, editC)
             If m <> MaskEnum.None AndAlso ed Is tb Then text = New String(text.Where(Function(ch) MaskAllows(m, ch)).ToArray())
@@ -532,8 +545,15 @@ Partial Public Class Grid
             text = RaiseSetCellText(editR, editC, text)
             SetText(editR, editC, text, True)
         End If
-        If ContainsFocus Then Focus()
+        ' Focus comes back once the hidden editor has let it go (Mono moves it on afterwards).
+        If hadFocus AndAlso IsHandleCreated Then BeginInvoke(New Action(AddressOf FocusGrid))
         Invalidate()
+    End Sub
+
+    Private Sub FocusGrid()
+        If EditorVisible Then Return
+        ActiveControl = Nothing
+        Focus()
     End Sub
 
     Private Sub tb_KeyDown(sender As Object, e As KeyEventArgs) Handles tb.KeyDown
@@ -549,6 +569,7 @@ Partial Public Class Grid
         If Not Char.IsControl(e.KeyChar) AndAlso Not MaskAllows(MaskAt(editR, editC), e.KeyChar) Then e.Handled = True
     End Sub
     Private Sub editor_Leave(sender As Object, e As EventArgs) Handles tb.Leave, dtp.Leave, cb.Leave
+        If sender IsNot editor OrElse sender Is cb AndAlso cb.DroppedDown Then Return
         EndEdit(True)
     End Sub
     Private Sub cb_SelectionChangeCommitted(sender As Object, e As EventArgs) Handles cb.SelectionChangeCommitted
@@ -559,7 +580,7 @@ Partial Public Class Grid
     End Sub
     Private Sub cb_KeyDown(sender As Object, e As KeyEventArgs) Handles cb.KeyDown, dtp.KeyDown
         If e.KeyCode = Keys.Escape Then EndEdit(False) : e.Handled = True
-        If e.KeyCode = Keys.Enter Then EndEdit(True) : e.Handled = True
+        If e.KeyCode = Keys.Enter AndAlso Not (sender Is cb AndAlso cb.DroppedDown) Then EndEdit(True) : e.Handled = True
     End Sub
     Private Sub dtp_CloseUp(sender As Object, e As EventArgs) Handles dtp.CloseUp
         EndEdit(True)

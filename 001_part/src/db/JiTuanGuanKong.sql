@@ -106,6 +106,9 @@ CREATE TABLE [dbo].[mingling] (
 	[beishu] [nvarchar] (255) NULL ,
 	[quanxian] [nvarchar] (4000) NULL ,
 	[zhangtaoquanxian] [nvarchar] (4000) NULL ,
+	[zhujima] [nvarchar] (255) NULL ,
+	[moji] [nvarchar] (255) NULL ,
+	[Shijian] [datetime] NULL ,
 	[id] [bigint] IDENTITY (1, 1) NOT NULL PRIMARY KEY
 )
 GO
@@ -129,6 +132,12 @@ CREATE TABLE [dbo].[yonghu] (
 	[intzhi] [int] NULL ,
 	[zhujima] [nvarchar] (255) NULL ,
 	[beizhu] [nvarchar] (4000) NULL ,
+	[Pass] [nvarchar] (255) NULL ,
+	[gonghao] [nvarchar] (255) NULL ,
+	[zhiwu] [nvarchar] (255) NULL ,
+	[FengCun] [nvarchar] (255) NULL ,
+	[shifoucaozuo] [nvarchar] (255) NULL ,
+	[Zztid] [nvarchar] (255) NULL ,
 	[id] [bigint] IDENTITY (1, 1) NOT NULL PRIMARY KEY
 )
 GO
@@ -139,6 +148,10 @@ CREATE TABLE [dbo].[ToSetYongHu] (
 	[zhi1] [nvarchar] (4000) NULL ,
 	[zhi2] [nvarchar] (4000) NULL ,
 	[zhi3] [nvarchar] (4000) NULL ,
+	[XiangMuLei] [nvarchar] (255) NULL ,
+	[Nian] [nvarchar] (255) NULL ,
+	[intzhi] [int] NULL ,
+	[beizhu] [nvarchar] (4000) NULL ,
 	[id] [bigint] IDENTITY (1, 1) NOT NULL PRIMARY KEY
 )
 GO
@@ -174,6 +187,8 @@ CREATE TABLE [dbo].[BaoBiaoName] (
 	[ChuanJianTime] [datetime] NULL ,
 	[beizhu] [nvarchar] (4000) NULL ,
 	[filebid] [nvarchar] (255) NULL ,
+	[Shuoming] [nvarchar] (4000) NULL ,
+	[tingyong] [nvarchar] (255) NULL ,
 	[id] [bigint] IDENTITY (1, 1) NOT NULL PRIMARY KEY
 )
 GO
@@ -195,7 +210,9 @@ CREATE TABLE [dbo].[BaoBiaoZiBiao] (
 	[XiuGaiRenBid] [nvarchar] (255) NULL ,
 	[XiuGairenName] [nvarchar] (255) NULL ,
 	[ZhuangTai] [nvarchar] (255) NULL ,
-	[filebanben] [nvarchar] (255) NULL
+	[filebanben] [nvarchar] (255) NULL ,
+	[xitong] [nvarchar] (255) NULL ,
+	[ChuanJianTime] [datetime] NULL
 )
 GO
 
@@ -208,6 +225,27 @@ CREATE TABLE [dbo].[BaoBiaoChaXun] (
 	[zhi1] [nvarchar] (4000) NULL ,
 	[zhi2] [nvarchar] (4000) NULL ,
 	[zhi3] [nvarchar] (4000) NULL ,
+	[shuoming] [nvarchar] (4000) NULL ,
+	[fanwei] [nvarchar] (4000) NULL ,
+	[gudingrow] [nvarchar] (4000) NULL ,
+	[xiaojifanwei] [nvarchar] (4000) NULL ,
+	[Xiaoji] [nvarchar] (4000) NULL ,
+	[HeTonglei] [nvarchar] (4000) NULL ,
+	[KongHangFanWei] [nvarchar] (4000) NULL ,
+	[morenxuanxiang] [nvarchar] (4000) NULL ,
+	[id] [bigint] IDENTITY (1, 1) NOT NULL PRIMARY KEY
+)
+GO
+
+-- the folders of 我的报表 (Class树选): baobiao lists the template bids in the folder
+CREATE TABLE [dbo].[BaoBiaoWenJianJia] (
+	[bid] [nvarchar] (255) NULL ,
+	[zhangtao] [nvarchar] (255) NULL ,
+	[yonghu] [nvarchar] (255) NULL ,
+	[name] [nvarchar] (255) NULL ,
+	[shangjibid] [nvarchar] (255) NULL ,
+	[JianShu] [nvarchar] (4000) NULL ,
+	[baobiao] [nvarchar] (4000) NULL ,
 	[id] [bigint] IDENTITY (1, 1) NOT NULL PRIMARY KEY
 )
 GO
@@ -220,6 +258,17 @@ CREATE TABLE [dbo].[GGJiLu] (
 	[Name] [nvarchar] (255) NULL ,
 	[Guanlian1] [nvarchar] (4000) NULL ,
 	[Tag] [nvarchar] (4000) NULL ,
+	[bid] [nvarchar] (255) NULL ,
+	[Text] [nvarchar] (4000) NULL ,
+	[XingHao] [nvarchar] (255) NULL ,
+	[Beizhu] [nvarchar] (4000) NULL ,
+	[Guanlian2] [nvarchar] (4000) NULL ,
+	[meShijian] [nvarchar] (255) NULL ,
+	[shu] [nvarchar] (255) NULL ,
+	[JingE] [nvarchar] (255) NULL ,
+	[zhuti] [nvarchar] (255) NULL ,
+	[MoJi] [nvarchar] (255) NULL ,
+	[Shijian] [datetime] NULL ,
 	[id] [bigint] IDENTITY (1, 1) NOT NULL PRIMARY KEY
 )
 GO
@@ -231,6 +280,8 @@ CREATE TABLE [dbo].[JiBen_GG] (
 	[bid] [nvarchar] (255) NULL ,
 	[name] [nvarchar] (255) NULL ,
 	[bianhao] [nvarchar] (255) NULL ,
+	[shuoming] [nvarchar] (4000) NULL ,
+	[zhujima] [nvarchar] (255) NULL ,
 	[id] [bigint] IDENTITY (1, 1) NOT NULL PRIMARY KEY
 )
 GO
@@ -348,6 +399,9 @@ CREATE TABLE [dbo].[XiangMuFenLei] (
 	[Zztid] [nvarchar] (255) NULL ,
 	[XiangMuName] [nvarchar] (255) NULL ,
 	[zhi1] [nvarchar] (4000) NULL ,
+	[Zhi2] [nvarchar] (4000) NULL ,
+	[beizhu] [nvarchar] (4000) NULL ,
+	[shijian] [datetime] NULL ,
 	[id] [bigint] IDENTITY (1, 1) NOT NULL PRIMARY KEY
 )
 GO
@@ -368,6 +422,10 @@ CREATE TABLE [dbo].[Guize_Key] (
 	[guizi] [nvarchar] (4000) NULL ,
 	[filename] [nvarchar] (4000) NULL ,
 	[fileid] [nvarchar] (255) NULL ,
+	[Bid] [nvarchar] (255) NULL ,
+	[name2] [nvarchar] (255) NULL ,
+	[shuxing] [nvarchar] (4000) NULL ,
+	[texing] [nvarchar] (255) NULL ,
 	[id] [bigint] IDENTITY (1, 1) NOT NULL PRIMARY KEY
 )
 GO
@@ -379,29 +437,7 @@ CREATE TABLE [dbo].[FeiYongKongzhi_JiHuaAndShiyong] (
 	[nian] [nvarchar] (255) NULL ,
 	[yue] [nvarchar] (255) NULL ,
 	[delCheck] [nvarchar] (255) NULL ,
-	[shunxu] [nvarchar] (255) NULL ,
-	[Bid] [nvarchar] (255) NULL ,
-	[Bh] [nvarchar] (255) NULL ,
-	[Bianhao] [nvarchar] (255) NULL ,
-	[name] [nvarchar] (255) NULL ,
-	[danwei] [nvarchar] (255) NULL ,
-	[jihuajine] [float] NULL ,
-	[zhanghu] [nvarchar] (255) NULL ,
-	[riqi] [datetime] NULL ,
-	[zhidanren] [nvarchar] (255) NULL ,
-	[beizhu] [nvarchar] (4000) NULL ,
-	[id] [bigint] IDENTITY (1, 1) NOT NULL PRIMARY KEY
-)
-GO
-
-CREATE TABLE [dbo].[JiHuaAndShiyong_DanWei] (
-	[zhangtao] [nvarchar] (255) NULL ,
-	[zztid] [nvarchar] (255) NULL ,
-	[Leixing] [nvarchar] (255) NULL ,
-	[nian] [nvarchar] (255) NULL ,
-	[yue] [nvarchar] (255) NULL ,
-	[delCheck] [nvarchar] (255) NULL ,
-	[shunxu] [nvarchar] (255) NULL ,
+	[shunxu] [int] NULL ,
 	[Bid] [nvarchar] (255) NULL ,
 	[Bh] [nvarchar] (255) NULL ,
 	[Bianhao] [nvarchar] (255) NULL ,
@@ -425,6 +461,11 @@ CREATE TABLE [dbo].[ztdanwei] (
 	[zhi1] [nvarchar] (4000) NULL ,
 	[zhi2] [nvarchar] (4000) NULL ,
 	[zhi3] [nvarchar] (4000) NULL ,
+	[fengcui] [nvarchar] (255) NULL ,
+	[Beizhu] [nvarchar] (4000) NULL ,
+	[zhujima] [nvarchar] (255) NULL ,
+	[moji] [nvarchar] (255) NULL ,
+	[shijian] [datetime] NULL ,
 	[id] [bigint] IDENTITY (1, 1) NOT NULL PRIMARY KEY
 )
 GO
@@ -479,7 +520,18 @@ GO
 
 CREATE TABLE [dbo].[keshang] (
 	[id] [bigint] IDENTITY (1, 1) NOT NULL PRIMARY KEY ,
-	[zhangtao] [nvarchar] (255) NULL
+	[zhangtao] [nvarchar] (255) NULL ,
+	[bid] [nvarchar] (255) NULL ,
+	[bianhao] [nvarchar] (255) NULL ,
+	[name] [nvarchar] (255) NULL ,
+	[leixing] [nvarchar] (255) NULL ,
+	[lianxiren] [nvarchar] (255) NULL ,
+	[dianhua] [nvarchar] (255) NULL ,
+	[dizhi] [nvarchar] (4000) NULL ,
+	[beizhu] [nvarchar] (4000) NULL ,
+	[zhujima] [nvarchar] (255) NULL ,
+	[moji] [nvarchar] (255) NULL ,
+	[shijian] [datetime] NULL
 )
 GO
 
@@ -602,4 +654,67 @@ INSERT INTO edit (Lei, Name, zhi1) VALUES ('自动更新程序', '最新号', ''
 -- The version START sets (G_BanBen = "1.1"); dengLu shows zhi2 when they differ.
 INSERT INTO edit (Lei, Name, zhi1, zhi2) VALUES ('版本信息', '最新版本', '1.1', '')
 INSERT INTO edit (Lei, Name, zhi5) VALUES ('系统设置', '网络报表中数据保存规则', '')
+GO
+
+-- section: datatab
+-- The settings rows of TongYongData (013), one set per module name the code opens: tabName, shuxing = the
+-- setting (names as in TongYongData.GetSXName), zhi = its value. Callers set the where conditions themselves.
+-- Tables the settings name that nothing else creates:
+CREATE TABLE [dbo].[XiangMuMingXi] ( [zhangtao] [nvarchar] (255) NULL , [Zztid] [nvarchar] (255) NULL , [XiangMuName] [nvarchar] (255) NULL ,
+	[bid] [nvarchar] (255) NULL , [bh] [nvarchar] (255) NULL , [name] [nvarchar] (255) NULL , [zhi1] [nvarchar] (4000) NULL , [Zhi2] [nvarchar] (4000) NULL ,
+	[Zhi3] [nvarchar] (4000) NULL , [beizhu] [nvarchar] (4000) NULL , [zhujima] [nvarchar] (255) NULL , [moji] [nvarchar] (10) NULL , [shijian] [datetime] NULL ,
+	[id] [bigint] IDENTITY (1, 1) NOT NULL PRIMARY KEY )
+CREATE TABLE [dbo].[ZiJinJiHua] ( [zhangtao] [nvarchar] (255) NULL , [Zztid] [nvarchar] (255) NULL , [bid] [nvarchar] (255) NULL , [bianhao] [nvarchar] (255) NULL ,
+	[Name] [nvarchar] (255) NULL , [xinghao] [nvarchar] (255) NULL , [jiliang] [nvarchar] (255) NULL , [Name2] [nvarchar] (255) NULL , [Beizhu] [nvarchar] (4000) NULL ,
+	[id] [bigint] IDENTITY (1, 1) NOT NULL PRIMARY KEY )
+CREATE TABLE [dbo].[MoBanDuiYing] ( [Zhangtao] [nvarchar] (255) NULL , [Zhuti] [nvarchar] (255) NULL , [bid] [nvarchar] (255) NULL , [Bianhao] [nvarchar] (255) NULL ,
+	[filename] [nvarchar] (255) NULL , [guizi] [nvarchar] (255) NULL , [filename2] [nvarchar] (255) NULL , [fileid] [nvarchar] (255) NULL ,
+	[id] [bigint] IDENTITY (1, 1) NOT NULL PRIMARY KEY )
+GO
+-- 账套管理: account sets: edit rows of lei 帐套管理, id in Name (ZhangTaoLei)
+INSERT INTO datatab (tabName, shuxing, zhi) VALUES (N'账套管理', N'表名', N'edit'), (N'账套管理', N'where', N'lei=''帐套管理'''), (N'账套管理', N'Bid名称', N'Name'), (N'账套管理', N'名称列', N'zhi1'), (N'账套管理', N'名称列名称', N'账套名称'), (N'账套管理', N'本项目名称', N'账套管理'), (N'账套管理', N'不为空列名', N'Lei'), (N'账套管理', N'不为空列提示名', N'类别'), (N'账套管理', N'可以没有编号', N'1'), (N'账套管理', N'可为空列名', N'zhi4,zhi5,shijian'), (N'账套管理', N'ShowFrm数据列名称', N'zhi1,zhi5'), (N'账套管理', N'ShowFrm文本列名称', N'账套名称,单位名称'), (N'账套管理', N'ShowFrm筛选列', N'zhi1,zhi5'), (N'账套管理', N'ShowFrm窗口名称', N'账套选择')
+-- 核算主体: accounting entities: ztedit rows of lei 核算主体 (as zhuTilei核算主体类)
+INSERT INTO datatab (tabName, shuxing, zhi) VALUES (N'核算主体', N'表名', N'ztedit'), (N'核算主体', N'where', N'lei=''核算主体'''), (N'核算主体', N'Bid名称', N'name'), (N'核算主体', N'编号列名', N'zhi8'), (N'核算主体', N'名称列', N'zhi1'), (N'核算主体', N'名称列名称', N'主体名称'), (N'核算主体', N'本项目名称', N'主体设置'), (N'核算主体', N'不为空列名', N'Zhi7,shijian,zhangtao,lei,zhi3'), (N'核算主体', N'不为空列提示名', N'主管人,启用日期,账套,核算主体标志lei列,类型'), (N'核算主体', N'可为空列名', N'Zhi2,zhujima,zhi4,zhi6'), (N'核算主体', N'数值名称', N'zhi5'), (N'核算主体', N'末级标志列名', N'zhi9'), (N'核算主体', N'非末级可改', N'1'), (N'核算主体', N'最后修改时间列名', N'kaishishijian'), (N'核算主体', N'ShowFrm数据列名称', N'Zhi8,Zhi1,Zhi3,Zhi4,zhi9'), (N'核算主体', N'ShowFrm文本列名称', N'编号,主体名称,主体类型,主体全称,末级标志'), (N'核算主体', N'ShowFrm筛选列', N'Zhi8,Zhi1,Zhi3,zhujima'), (N'核算主体', N'Text非焦点显示列', N'Zhi1'), (N'核算主体', N'Text焦点显示列', N'Zhi8'), (N'核算主体', N'ShowFrm窗口名称', N'主体选择'), (N'核算主体', N'特别数据列', N'zhangtao')
+-- 部门设置: departments per entity (bumenlei)
+INSERT INTO datatab (tabName, shuxing, zhi) VALUES (N'部门设置', N'表名', N'ztdanwei'), (N'部门设置', N'Bid名称', N'bid'), (N'部门设置', N'编号列名', N'bh'), (N'部门设置', N'名称列', N'name'), (N'部门设置', N'名称列名称', N'部门名称'), (N'部门设置', N'本项目名称', N'部门设置'), (N'部门设置', N'不为空列名', N'Zhangtao,zhuti'), (N'部门设置', N'不为空列提示名', N'账套,核算主体'), (N'部门设置', N'可为空列名', N'fengcui,Beizhu,zhujima'), (N'部门设置', N'末级标志列名', N'moji'), (N'部门设置', N'非末级可改', N'1'), (N'部门设置', N'最后修改时间列名', N'shijian'), (N'部门设置', N'ShowFrm数据列名称', N'bh,name'), (N'部门设置', N'ShowFrm文本列名称', N'编号,部门名称'), (N'部门设置', N'ShowFrm筛选列', N'bh,name,zhujima'), (N'部门设置', N'Text非焦点显示列', N'name'), (N'部门设置', N'Text焦点显示列', N'bh'), (N'部门设置', N'ShowFrm窗口名称', N'部门选择'), (N'部门设置', N'特别数据列', N'Zhangtao,zhuti')
+-- 系统用户管理: users (frm用户设置)
+INSERT INTO datatab (tabName, shuxing, zhi) VALUES (N'系统用户管理', N'表名', N'yonghu'), (N'系统用户管理', N'Bid名称', N'Bid'), (N'系统用户管理', N'编号列名', N'Nameid'), (N'系统用户管理', N'名称列', N'name'), (N'系统用户管理', N'名称列名称', N'用户名'), (N'系统用户管理', N'本项目名称', N'用户'), (N'系统用户管理', N'不为空列名', N'zhangtao'), (N'系统用户管理', N'不为空列提示名', N'账套'), (N'系统用户管理', N'可为空列名', N'zhuti,Danwei,Pass,Quanxian,beizhu,gonghao,zhiwu,FengCun,shifoucaozuo,zhujima'), (N'系统用户管理', N'ShowFrm数据列名称', N'Nameid,name'), (N'系统用户管理', N'ShowFrm文本列名称', N'用户ID,用户名'), (N'系统用户管理', N'ShowFrm筛选列', N'Nameid,name,zhujima'), (N'系统用户管理', N'Text非焦点显示列', N'name'), (N'系统用户管理', N'Text焦点显示列', N'Nameid'), (N'系统用户管理', N'ShowFrm窗口名称', N'用户选择'), (N'系统用户管理', N'特别数据列', N'zhangtao')
+-- 公共标记设置: labelled item lists under a tag, biaojiname (frmGG, SelectGet)
+INSERT INTO datatab (tabName, shuxing, zhi) VALUES (N'公共标记设置', N'表名', N'JiBen_GG'), (N'公共标记设置', N'Bid名称', N'bid'), (N'公共标记设置', N'编号列名', N'bianhao'), (N'公共标记设置', N'名称列', N'name'), (N'公共标记设置', N'名称列名称', N'名称'), (N'公共标记设置', N'本项目名称', N'公共标记设置'), (N'公共标记设置', N'不为空列名', N'Zhangtao,biaojiname'), (N'公共标记设置', N'不为空列提示名', N'账套,标记名'), (N'公共标记设置', N'可以没有编号', N'1'), (N'公共标记设置', N'可为空列名', N'Zztid,shuoming,zhujima'), (N'公共标记设置', N'ShowFrm数据列名称', N'bianhao,name,shuoming'), (N'公共标记设置', N'ShowFrm文本列名称', N'编号,名称,说明'), (N'公共标记设置', N'ShowFrm筛选列', N'bianhao,name,zhujima'), (N'公共标记设置', N'Text非焦点显示列', N'name'), (N'公共标记设置', N'Text焦点显示列', N'bianhao'), (N'公共标记设置', N'特别数据列', N'Zhangtao,Zztid,biaojiname')
+-- 资金计划设置: fund-plan items (Frm资金计划)
+INSERT INTO datatab (tabName, shuxing, zhi) VALUES (N'资金计划设置', N'表名', N'ZiJinJiHua'), (N'资金计划设置', N'Bid名称', N'bid'), (N'资金计划设置', N'编号列名', N'bianhao'), (N'资金计划设置', N'名称列', N'Name'), (N'资金计划设置', N'名称列名称', N'名称'), (N'资金计划设置', N'本项目名称', N'资金计划'), (N'资金计划设置', N'不为空列名', N'zhangtao,Zztid'), (N'资金计划设置', N'不为空列提示名', N'账套,核算主体'), (N'资金计划设置', N'可为空列名', N'xinghao,jiliang,Name2,Beizhu'), (N'资金计划设置', N'ShowFrm数据列名称', N'bianhao,Name,xinghao,jiliang'), (N'资金计划设置', N'ShowFrm文本列名称', N'编号,名称,型号,计量单位'), (N'资金计划设置', N'ShowFrm筛选列', N'bianhao,Name,Name2'), (N'资金计划设置', N'W文本_SetGrid', N'编号,名称,型号,计量单位,别名,备注'), (N'资金计划设置', N'S数据库_SetGrid', N'bianhao,Name,xinghao,jiliang,Name2,Beizhu'), (N'资金计划设置', N'特别数据列', N'zhangtao,Zztid')
+-- 基本信息: project categories (XiangMu, XiangMuWeiHuLei)
+INSERT INTO datatab (tabName, shuxing, zhi) VALUES (N'基本信息', N'表名', N'XiangMuFenLei'), (N'基本信息', N'Bid名称', N'Bid'), (N'基本信息', N'名称列', N'XiangMuName'), (N'基本信息', N'名称列名称', N'项目类别名称'), (N'基本信息', N'本项目名称', N'项目分类设置'), (N'基本信息', N'不为空列名', N'zhangtao,Zztid'), (N'基本信息', N'不为空列提示名', N'账套,主体bid'), (N'基本信息', N'可以没有编号', N'1'), (N'基本信息', N'可为空列名', N'zhi1,Zhi2,beizhu'), (N'基本信息', N'最后修改时间列名', N'shijian'), (N'基本信息', N'ShowFrm数据列名称', N'XiangMuName,zhi1,beizhu'), (N'基本信息', N'ShowFrm文本列名称', N'项目名称,编码规则,说明'), (N'基本信息', N'ShowFrm筛选列', N'XiangMuName'), (N'基本信息', N'特别数据列', N'zhangtao,Zztid')
+-- 项目明细维护: the items of one project category, XiangMuName = the category
+INSERT INTO datatab (tabName, shuxing, zhi) VALUES (N'项目明细维护', N'表名', N'XiangMuMingXi'), (N'项目明细维护', N'Bid名称', N'bid'), (N'项目明细维护', N'编号列名', N'bh'), (N'项目明细维护', N'名称列', N'name'), (N'项目明细维护', N'名称列名称', N'名称'), (N'项目明细维护', N'本项目名称', N'项目明细维护'), (N'项目明细维护', N'不为空列名', N'zhangtao,Zztid,XiangMuName'), (N'项目明细维护', N'不为空列提示名', N'账套,核算主体,项目'), (N'项目明细维护', N'可为空列名', N'zhi1,Zhi2,Zhi3,beizhu,zhujima'), (N'项目明细维护', N'末级标志列名', N'moji'), (N'项目明细维护', N'非末级可改', N'1'), (N'项目明细维护', N'最后修改时间列名', N'shijian'), (N'项目明细维护', N'ShowFrm数据列名称', N'bh,name,beizhu'), (N'项目明细维护', N'ShowFrm文本列名称', N'编号,名称,说明'), (N'项目明细维护', N'ShowFrm筛选列', N'bh,name,zhujima'), (N'项目明细维护', N'Text非焦点显示列', N'name'), (N'项目明细维护', N'Text焦点显示列', N'bh'), (N'项目明细维护', N'特别数据列', N'zhangtao,Zztid,XiangMuName')
+-- 账套级项目维护: account-set level items, XiangMuName = the zhangtaoxiangmu bid
+INSERT INTO datatab (tabName, shuxing, zhi) VALUES (N'账套级项目维护', N'表名', N'XiangMuMingXi'), (N'账套级项目维护', N'Bid名称', N'bid'), (N'账套级项目维护', N'编号列名', N'bh'), (N'账套级项目维护', N'名称列', N'name'), (N'账套级项目维护', N'名称列名称', N'名称'), (N'账套级项目维护', N'本项目名称', N'账套级项目维护'), (N'账套级项目维护', N'不为空列名', N'zhangtao,XiangMuName'), (N'账套级项目维护', N'不为空列提示名', N'账套,项目'), (N'账套级项目维护', N'可为空列名', N'Zztid,zhi1,Zhi2,Zhi3,beizhu,zhujima'), (N'账套级项目维护', N'末级标志列名', N'moji'), (N'账套级项目维护', N'非末级可改', N'1'), (N'账套级项目维护', N'最后修改时间列名', N'shijian'), (N'账套级项目维护', N'ShowFrm数据列名称', N'bh,name,beizhu'), (N'账套级项目维护', N'ShowFrm文本列名称', N'编号,名称,说明'), (N'账套级项目维护', N'ShowFrm筛选列', N'bh,name,zhujima'), (N'账套级项目维护', N'Text非焦点显示列', N'name'), (N'账套级项目维护', N'Text焦点显示列', N'bh'), (N'账套级项目维护', N'特别数据列', N'zhangtao,XiangMuName')
+-- 固定资产_分类: fixed-asset classes (011), items of XiangMuName 固定资产分类
+INSERT INTO datatab (tabName, shuxing, zhi) VALUES (N'固定资产_分类', N'表名', N'XiangMuMingXi'), (N'固定资产_分类', N'Bid名称', N'bid'), (N'固定资产_分类', N'编号列名', N'bh'), (N'固定资产_分类', N'编号规则', N'2,2,2,2'), (N'固定资产_分类', N'名称列', N'name'), (N'固定资产_分类', N'名称列名称', N'分类名称'), (N'固定资产_分类', N'本项目名称', N'固定资产分类'), (N'固定资产_分类', N'不为空列名', N'zhangtao,Zztid,XiangMuName'), (N'固定资产_分类', N'不为空列提示名', N'账套,核算主体,项目'), (N'固定资产_分类', N'可为空列名', N'zhi1,Zhi2,Zhi3,beizhu'), (N'固定资产_分类', N'末级标志列名', N'moji'), (N'固定资产_分类', N'非末级可改', N'1'), (N'固定资产_分类', N'ShowFrm数据列名称', N'bh,name'), (N'固定资产_分类', N'ShowFrm文本列名称', N'编号,分类名称'), (N'固定资产_分类', N'ShowFrm筛选列', N'bh,name,zhi1'), (N'固定资产_分类', N'特别数据列', N'zhangtao,Zztid,XiangMuName')
+-- 固定资产卡片字段设置: fields of the fixed-asset card (011), items of XiangMuName 固定资产卡片字段设置
+INSERT INTO datatab (tabName, shuxing, zhi) VALUES (N'固定资产卡片字段设置', N'表名', N'XiangMuMingXi'), (N'固定资产卡片字段设置', N'Bid名称', N'bid'), (N'固定资产卡片字段设置', N'编号列名', N'bh'), (N'固定资产卡片字段设置', N'名称列', N'name'), (N'固定资产卡片字段设置', N'名称列名称', N'字段名称'), (N'固定资产卡片字段设置', N'本项目名称', N'固定资产卡片字段设置'), (N'固定资产卡片字段设置', N'不为空列名', N'zhangtao,Zztid,XiangMuName'), (N'固定资产卡片字段设置', N'不为空列提示名', N'账套,核算主体,项目'), (N'固定资产卡片字段设置', N'可以没有编号', N'1'), (N'固定资产卡片字段设置', N'可为空列名', N'zhi1,Zhi2,Zhi3,beizhu'), (N'固定资产卡片字段设置', N'ShowFrm数据列名称', N'bh,name,Zhi1'), (N'固定资产卡片字段设置', N'ShowFrm文本列名称', N'编号,字段名称,类型'), (N'固定资产卡片字段设置', N'W文本_SetGrid', N'编号,字段名称,类型,说明'), (N'固定资产卡片字段设置', N'S数据库_SetGrid', N'bh,name,Zhi1,beizhu')
+-- 报表系统表名设置: reports of a report system, xitong (TabSet, Form1, ShowTab)
+INSERT INTO datatab (tabName, shuxing, zhi) VALUES (N'报表系统表名设置', N'表名', N'BaoBiaoName'), (N'报表系统表名设置', N'Bid名称', N'bid'), (N'报表系统表名设置', N'编号列名', N'bianhao'), (N'报表系统表名设置', N'名称列', N'name'), (N'报表系统表名设置', N'名称列名称', N'报表名称'), (N'报表系统表名设置', N'本项目名称', N'报表'), (N'报表系统表名设置', N'不为空列名', N'Zhangtao,xitong'), (N'报表系统表名设置', N'不为空列提示名', N'账套,报表体系'), (N'报表系统表名设置', N'可以没有编号', N'1'), (N'报表系统表名设置', N'可为空列名', N'mobanname,Shuoming,tingyong,savefanwei,tiaoJianxiangmu,Chuangjianren,chuangjianshijian,quanxian,filebid,filebanben'), (N'报表系统表名设置', N'最后修改时间列名', N'editdate'), (N'报表系统表名设置', N'ShowFrm数据列名称', N'bianhao,name'), (N'报表系统表名设置', N'ShowFrm文本列名称', N'编号,报表名称'), (N'报表系统表名设置', N'ShowFrm筛选列', N'bianhao,name'), (N'报表系统表名设置', N'特别数据列', N'Zhangtao,xitong')
+-- 报表系统子数据表: sub-tables of a report template, mobanbid (MoBanAndZiBiao)
+INSERT INTO datatab (tabName, shuxing, zhi) VALUES (N'报表系统子数据表', N'表名', N'BaoBiaoZiBiao'), (N'报表系统子数据表', N'Bid名称', N'bid'), (N'报表系统子数据表', N'名称列', N'name'), (N'报表系统子数据表', N'名称列名称', N'子表名称'), (N'报表系统子数据表', N'本项目名称', N'报表子表'), (N'报表系统子数据表', N'不为空列名', N'zhangtao,mobanbid'), (N'报表系统子数据表', N'不为空列提示名', N'账套,模板'), (N'报表系统子数据表', N'可以没有编号', N'1'), (N'报表系统子数据表', N'可为空列名', N'savewhere,xitong,ZhuangTai,XiuGaiRenBid,XiuGairenName,endEditTime,ChuanJianTime,filebanben'), (N'报表系统子数据表', N'ShowFrm数据列名称', N'name'), (N'报表系统子数据表', N'ShowFrm文本列名称', N'子表名称')
+-- 报表查询: saved queries of a template (ChaXun)
+INSERT INTO datatab (tabName, shuxing, zhi) VALUES (N'报表查询', N'表名', N'BaoBiaoChaXun'), (N'报表查询', N'Bid名称', N'bid'), (N'报表查询', N'名称列', N'name'), (N'报表查询', N'名称列名称', N'查询名称'), (N'报表查询', N'本项目名称', N'报表查询'), (N'报表查询', N'不为空列名', N'zhangtao,mobanbid'), (N'报表查询', N'不为空列提示名', N'账套,模板'), (N'报表查询', N'可以没有编号', N'1'), (N'报表查询', N'可为空列名', N'lei,shuoming,fanwei,gudingrow,xiaojifanwei,Xiaoji,HeTonglei,KongHangFanWei,morenxuanxiang'), (N'报表查询', N'ShowFrm数据列名称', N'name,lei,shuoming'), (N'报表查询', N'ShowFrm文本列名称', N'查询名称,分类,说明'), (N'报表查询', N'W文本_SetGrid', N'查询名称,分类,说明'), (N'报表查询', N'S数据库_SetGrid', N'name,lei,shuoming')
+-- 存储规则关键字表: keywords of a storage rule, guizename (Frmgj关键字定义, clas属性读写)
+INSERT INTO datatab (tabName, shuxing, zhi) VALUES (N'存储规则关键字表', N'表名', N'Guize_Key'), (N'存储规则关键字表', N'Bid名称', N'Bid'), (N'存储规则关键字表', N'编号列名', N'Bianhao'), (N'存储规则关键字表', N'名称列', N'name'), (N'存储规则关键字表', N'名称列名称', N'关键字'), (N'存储规则关键字表', N'本项目名称', N'关键字定义'), (N'存储规则关键字表', N'不为空列名', N'guizename'), (N'存储规则关键字表', N'不为空列提示名', N'规则名称'), (N'存储规则关键字表', N'可以没有编号', N'1'), (N'存储规则关键字表', N'可为空列名', N'name2,shuxing,texing'), (N'存储规则关键字表', N'W文本_SetGrid', N'关键字,别名,类型'), (N'存储规则关键字表', N'S数据库_SetGrid', N'name,name2,texing')
+-- 保存模板对应关系表: templates and their storage rule, guizi, and style file (frm对应表, Cla模板规则设定)
+INSERT INTO datatab (tabName, shuxing, zhi) VALUES (N'保存模板对应关系表', N'表名', N'MoBanDuiYing'), (N'保存模板对应关系表', N'Bid名称', N'bid'), (N'保存模板对应关系表', N'编号列名', N'Bianhao'), (N'保存模板对应关系表', N'名称列', N'filename'), (N'保存模板对应关系表', N'名称列名称', N'模板名称'), (N'保存模板对应关系表', N'本项目名称', N'模板'), (N'保存模板对应关系表', N'不为空列名', N'guizi'), (N'保存模板对应关系表', N'不为空列提示名', N'存储规则'), (N'保存模板对应关系表', N'可为空列名', N'Zhangtao,Zhuti,filename2,fileid'), (N'保存模板对应关系表', N'ShowFrm数据列名称', N'Bianhao,filename,guizi'), (N'保存模板对应关系表', N'ShowFrm文本列名称', N'编号,模板名称,存储规则'), (N'保存模板对应关系表', N'ShowFrm筛选列', N'Bianhao,filename')
+-- section: 004/011
+-- 004 FeiYongKongZhi.Form1 loads the budget rows with the unit's code and name (dwbh, dwname) from
+-- this view: FeiYongKongzhi_JiHuaAndShiyong.danwei holds the department's bid (ztdanwei, 部门设置).
+CREATE VIEW JiHuaAndShiyong_DanWei AS
+SELECT f.*, d.bh AS dwbh, d.name AS dwname FROM FeiYongKongzhi_JiHuaAndShiyong f LEFT JOIN ztdanwei d ON d.bid = f.danwei
+GO
+
+-- section: 009
+-- The start date of the seed account set: ZhangTaoLei.RiQi reads shijian, dengLu refuses a login
+-- date before it.
+UPDATE edit SET shijian = '2024-01-01' WHERE Lei = '帐套管理' AND Name = '001'
+GO
+-- 客商设置: customers and suppliers of an account set (Frm客商, command 0205)
+INSERT INTO datatab (tabName, shuxing, zhi) VALUES (N'客商设置', N'表名', N'keshang'), (N'客商设置', N'Bid名称', N'bid'), (N'客商设置', N'编号列名', N'bianhao'), (N'客商设置', N'编号规则', N'2,2,2'), (N'客商设置', N'名称列', N'name'), (N'客商设置', N'名称列名称', N'客商名称'), (N'客商设置', N'本项目名称', N'客商设置'), (N'客商设置', N'不为空列名', N'zhangtao'), (N'客商设置', N'不为空列提示名', N'账套'), (N'客商设置', N'可为空列名', N'leixing,lianxiren,dianhua,dizhi,beizhu,zhujima'), (N'客商设置', N'末级标志列名', N'moji'), (N'客商设置', N'非末级可改', N'1'), (N'客商设置', N'最后修改时间列名', N'shijian'), (N'客商设置', N'ShowFrm数据列名称', N'bianhao,name,leixing'), (N'客商设置', N'ShowFrm文本列名称', N'编号,客商名称,类别'), (N'客商设置', N'ShowFrm筛选列', N'bianhao,name,zhujima'), (N'客商设置', N'Text非焦点显示列', N'name'), (N'客商设置', N'Text焦点显示列', N'bianhao'), (N'客商设置', N'ShowFrm窗口名称', N'客商选择'), (N'客商设置', N'特别数据列', N'zhangtao')
 GO
