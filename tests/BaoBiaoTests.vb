@@ -32,10 +32,16 @@ Public Class BaoBiaoTests
         End Using
     End Function
 
-    ' The template (shared with user u2 as given by quanxian) and two sub-tables, 年=2023 and 年=2024,
-    ' whose cell B2 holds 5 and 7.
+    ' The template (shared as quanxian says) and two sub-tables, 年=2023 and 年=2024, whose cell B2
+    ' holds 5 and 7. Its file, a 5x4 sheet with B4 = B2*2, is in the file store as TabSet puts it.
     Private Sub TemplateWithTwoSubTables(Optional quanxian As String = "admin|#>>打开权限只读|#>>0")
-        Exec("insert into BaoBiaoName (bid,Zhangtao,bianhao,name,xitong,quanxian,tiaoJianxiangmu,shijian) values (@p0,'001','0101','月报','',@p1,'年',getdate())", MoBanBid, quanxian)
+        Dim flx As String = IO.Path.Combine(db.DataDir, "moban.flx")
+        Dim g As New FlexCell.Grid With {.Rows = 5, .Cols = 4}
+        g.Cell(4, 2).Tag = "=B2*2"
+        g.SaveFile(flx)
+        Dim fs As New gl.easyFileSave
+        Assert.Equal("", fs.saveAddOrEditFile(flx, "", "", "001", "", True))
+        Exec("insert into BaoBiaoName (bid,Zhangtao,bianhao,name,xitong,quanxian,tiaoJianxiangmu,shijian,filebid,filebanben) values (@p0,'001','0101','月报','',@p1,'年',getdate(),@p2,@p3)", MoBanBid, quanxian, fs.Gbid刚保存的文件bid号, Guid.NewGuid().ToString("N"))
         For Each z In {New String() {"ZB1", "年=2023;", "5"}, New String() {"ZB2", "年=2024;", "7"}}
             Exec("insert into BaoBiaoZiBiao (bid,zhangtao,mobanbid,name,savewhere,ZhuangTai,endEditTime) values (@p0,'001',@p1,@p2,@p3,'未完成',getdate())", z(0), MoBanBid, "月报" & z(1), z(1))
             Exec("insert into BaoBiaoShuJu (baobiaoBid,row,col,tiaoJian,text) values (@p0,2,2,@p1,@p2)", MoBanBid, z(1), z(2))
@@ -204,5 +210,41 @@ Public Class BaoBiaoTests
         Assert.Equal(4, g.Rows)
         Assert.Equal("12", g.Cell(3, 2).Text)
         Assert.Contains("月报年=2024;", {g.Cell(1, 1).Text, g.Cell(2, 1).Text})
+    End Sub
+
+    ' Job 5: a sheet opened on a sub-table shows its data and computed formulas; a value typed and
+    ' saved comes back when the sub-table is opened again.
+    <Fact>
+    Public Sub SheetSavedThenOpenedGivesBackItsCells()
+        TemplateWithTwoSubTables()
+        Dim st As New baobiao.ShowTab(MoBanBid, "年=2024;")
+        st.gts退出时提示 = False
+        st.Show()
+        Dim g = st.Controls.OfType(Of FlexCell.Grid)().First(Function(x) x.Name = "Grid1")
+        Assert.Equal("7", g.Cell(2, 2).Text)
+        Assert.Equal("14", g.Cell(4, 2).Text)
+        ' Typing in a cell: the formula bar follows the editor, then the cell changes.
+        st.Controls("TextBox1").Text = "已核对"
+        g.Cell(3, 3).Text = "已核对"
+        CType(st.Controls("ToolStrip1"), ToolStrip).Items("ToolStripButton7").PerformClick()
+        st.Close()
+        Dim st2 As New baobiao.ShowTab(MoBanBid, "年=2024;")
+        st2.gts退出时提示 = False
+        st2.Show()
+        Dim g2 = st2.Controls.OfType(Of FlexCell.Grid)().First(Function(x) x.Name = "Grid1")
+        Assert.Equal("已核对", g2.Cell(3, 3).Text)
+        Assert.Equal("7", g2.Cell(2, 2).Text)
+        st2.Close()
+    End Sub
+
+    ' Job 8: ChaXun's 汇总 over two chosen sub-tables adds their values into the template.
+    <Fact>
+    Public Sub SummaryAddsTheSubTables()
+        TemplateWithTwoSubTables()
+        Dim g As New FlexCell.Grid
+        Dim cx As New baobiao.ChaXun
+        cx.GetHuiZongTab汇总("", MoBanBid, "B2:B2", baobiao.ChaXun.fangfa汇总.jh汇总汇总, g, 1, "", baobiao.ChaXun.chaxue方法.z子表选择, True, True, "", False, "", "ZB1,ZB2")
+        Assert.Equal(12, Val(g.Cell(2, 2).Text))
+        Assert.Equal(24, Val(g.Cell(4, 2).Text))
     End Sub
 End Class
