@@ -247,4 +247,73 @@ Public Class BaoBiaoTests
         Assert.Equal(12, Val(g.Cell(2, 2).Text))
         Assert.Equal(24, Val(g.Cell(4, 2).Text))
     End Sub
+
+    ' Jobs 3/16: the condition filter of a template; choosing 年 2024 lists only that sub-table
+    ' (for a user the template is shared with; admin always sees all).
+    <Fact>
+    Public Sub ConditionFilterListsMatchingSubTables()
+        TemplateWithTwoSubTables("u2|#>>打开权限只读|#>>0")
+        gl.Module1.G_Shezhi.G_yonghu = "u2"
+        Dim mb As New baobiao.MoBanAndZiBiao
+        Dim tj As New baobiao.TiaoJianGrid条件筛选
+        Dim lst As New FlexCell.Grid
+        Dim n As Integer = 0
+        AddHandler tj.ShuaXing, Sub(sender, e)
+                                    n += 1
+                                    mb.showgrid(MoBanBid, lst, False, 0, sender.GetTiaoJian条件串())
+                                End Sub
+        tj.BandDing(mb.GetMoBanRow(MoBanBid))
+        Assert.Equal(1, n)
+        Dim g = GridOf(tj)
+        g.Cell(2, 1).Text = "2024"
+        Assert.True(n > 1)
+        Assert.Contains("年&2024", tj.ToTiaoJian条件串)
+        Assert.Equal(2, lst.Rows)
+        Assert.Equal("月报年=2024;", lst.Cell(1, 1).Text)
+    End Sub
+
+    Private Function Cell(sql As String) As String
+        Dim t As New DataTable
+        Call New SqlDataAdapter(sql, db.ConnectionString).Fill(t)
+        Return t.Rows(0)(0).ToString
+    End Function
+
+    ' MoBan模板说明: the notes typed are written to the template.
+    <Fact>
+    Public Sub TemplateNotesAreSaved()
+        TemplateWithTwoSubTables()
+        Dim f As New baobiao.MoBan模板说明 With {.Tag = MoBanBid}
+        f.Show()
+        f.Controls.OfType(Of TextBox)().First().Text = "每月5日前填报"
+        AnswerYes()
+        CType(f.Controls.OfType(Of ToolStrip)().First(), ToolStrip).Items(0).PerformClick()
+        Assert.Equal("每月5日前填报", Cell("select Shuoming from BaoBiaoName"))
+    End Sub
+
+    ' frm有效范围指定: the range picked on the template becomes its savefanwei.
+    <Fact>
+    Public Sub ValidRangeIsSaved()
+        TemplateWithTwoSubTables()
+        Dim f As New baobiao.frm有效范围指定(MoBanBid)
+        f.Show()
+        GridOf(f).Range(2, 2, 3, 3).SelectCells()
+        f.Controls.OfType(Of Button)().First(Function(b) b.Text = "加入选择的范围").PerformClick()
+        AnswerYes()
+        f.Controls.OfType(Of Button)().First(Function(b) b.Text = "保存").PerformClick()
+        Assert.Equal("B2:C3", Cell("select savefanwei from BaoBiaoName"))
+    End Sub
+
+    ' form查询选择: a query defined in the form is stored through ChaXun and listed.
+    <Fact>
+    Public Sub QueryIsDefinedAndListed()
+        TemplateWithTwoSubTables()
+        Dim f As New baobiao.form查询选择(MoBanBid)
+        f.Show()
+        Dim tb = f.Controls.OfType(Of TextBox)().ToList()
+        tb(0).Text = "年度汇总"
+        tb(1).Text = "B2:B4"
+        f.Controls.OfType(Of Button)().First(Function(b) b.Text = "新增").PerformClick()
+        Assert.Equal("B2:B4", Cell("select fanwei from BaoBiaoChaXun where name='年度汇总'"))
+        Assert.Equal("年度汇总", GridOf(f).Cell(1, 1).Text)
+    End Sub
 End Class
