@@ -75,6 +75,9 @@ Public Class StartTests
                 lei.GetG_SheZhi得到设置()
                 Assert.Equal(0, CInt(lei.gShezhi公设置.G_bb版本ForGongGong))
             Next
+            ' The public-edition flag is process-wide: other tests run with the program's default.
+            lei.gShezhi公设置.G_GongGongOrKaifa = ""
+            lei.SetG_Shezhi赋值设置()
         End Using
     End Sub
 End Class
