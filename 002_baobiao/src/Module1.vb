@@ -5,7 +5,8 @@ Imports System.Data.SqlClient
 ''' template, the copy buffer of ShowTab and the last pick of select选择表.
 ''' </summary>
 Public Module Module1
-    Public Conn As SqlConnection
+    ' Friend: 001 KongZhi imports baobiao, and a public Conn here would hide gl.Module1.Conn it hands over.
+    Friend Conn As SqlConnection
 
     ''' <summary>选择表时用户上次看的是报表体系还是我的报表</summary>
     Public Enum yx用户的选择

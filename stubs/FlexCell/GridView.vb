@@ -509,10 +509,10 @@ Partial Public Class Grid
             Case Else
                 If tb Is Nothing Then tb = New TextBox With {.Visible = False, .BorderStyle = System.Windows.Forms.BorderStyle.None} : Controls.Add(tb)
                 tb.MaxLength = If(ColData(c).MaxLength > 0, ColData(c).MaxLength, 32767)
+                editor = tb
                 tb.Text = If(initial, text)
                 tb.SelectionStart = tb.Text.Length
                 If initial Is Nothing Then tb.SelectAll()
-                editor = tb
         End Select
         editor.Font = CellFont(r, c)
         editor.Bounds = If(editor Is tb, New Rectangle(rc.X + 2, rc.Y + Math.Max(1, (rc.Height - tb.PreferredHeight) \ 2), rc.Width - 4, rc.Height - 2), rc)
@@ -565,6 +565,15 @@ Partial Public Class Grid
                 e.Handled = True : e.SuppressKeyPress = True
         End Select
     End Sub
+    ' While the text box edits a cell, each change raises CellChanging and Cell.Text reads the editor.
+    Private Sub tb_TextChanged(sender As Object, e As EventArgs) Handles tb.TextChanged
+        If editor Is tb Then RaiseCellChanging(editR, editC)
+    End Sub
+    Friend Function EditingText(r As Integer, c As Integer, ByRef text As String) As Boolean
+        If editor IsNot tb OrElse tb Is Nothing OrElse r <> editR OrElse c <> editC Then Return False
+        text = tb.Text
+        Return True
+    End Function
     Private Sub tb_KeyPress(sender As Object, e As KeyPressEventArgs) Handles tb.KeyPress
         If Not Char.IsControl(e.KeyChar) AndAlso Not MaskAllows(MaskAt(editR, editC), e.KeyChar) Then e.Handled = True
     End Sub

@@ -142,6 +142,8 @@ Public Class Cell
     End Sub
     Public Property Text As String
         Get
+            Dim t As String = Nothing
+            If g.EditingText(R, C, t) Then Return t
             Dim x = g.Data(R, C, False)
             Return If(x Is Nothing, "", x.Text)
         End Get
