@@ -67,7 +67,7 @@ Public Class KongZhi
         Me.SplitContainer1.Left = 0
         Me.Panel1.Location = New Size(0, 0)
         Dim bxzhi As New baobiao.fuzhi
-        bxzhi.Fuzhi赋值(Conn)
+        bxzhi.Fuzhi赋值(gl.Module1.Conn)
         KongZhi_Resize(sender, e)
         '对消息进行处理
         xiaoxigrid.Column(0).Visible = False
