@@ -27,7 +27,7 @@ Public Class from注册
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        If TextBox1.Text = "" Or Trim(TextBox2.Text) = "" Then
+        If Trim(TextBox2.Text) = "" Then
             MsgBox("请输入注册码。", MsgBoxStyle.Information, "提示")
             Exit Sub
         End If
