@@ -216,7 +216,7 @@ L0:
                 If G_GengXing更新提示 = False Then
                     Select Case MsgBox("发现有新版本可以更新，是否现在执行更新？(本次提示后不更新，一小时后会强制更新)", MsgBoxStyle.Information + MsgBoxStyle.YesNo, "提示")
                         Case MsgBoxResult.Yes
-                            System.Diagnostics.Process.Start(Application.StartupPath & "\updatenew.exe")
+                            System.Diagnostics.Process.Start(IO.Path.Combine(Application.StartupPath, "updatenew.exe"))
                             End
                         Case Else
                             MsgBox("在一小时后系统会进行强制更新，系统会自动关闭，请及时保存数据！", MsgBoxStyle.Information, "提示")
@@ -224,7 +224,7 @@ L0:
                     G_GengXing更新提示 = True
                 Else
                     MsgBox("系统要进行强制更新，确定后关闭！", MsgBoxStyle.Exclamation, "自动更新提示")
-                    System.Diagnostics.Process.Start(Application.StartupPath & "\updatenew.exe")
+                    System.Diagnostics.Process.Start(IO.Path.Combine(Application.StartupPath, "updatenew.exe"))
 
                     End
 
@@ -591,7 +591,7 @@ L0:
 
         If aaW <> gllei.R("自动更新程序", "最新号", "zhi1") Then
             Try
-                System.Diagnostics.Process.Start(Application.StartupPath & "\updatenew.exe")
+                System.Diagnostics.Process.Start(IO.Path.Combine(Application.StartupPath, "updatenew.exe"))
                 End
             Catch ex As Exception
                 MsgBox("没有找到更新程序,请重装系统或与管理员联系！", MsgBoxStyle.Information, "提示")
