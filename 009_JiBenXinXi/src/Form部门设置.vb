@@ -49,9 +49,10 @@ Public Class Form部门设置
     Private Sub ToolStripButton4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton4.Click
         If TreeView1.SelectedNode Is Nothing Then Exit Sub
         If MsgBox("真的要删除吗？", MsgBoxStyle.YesNo Or MsgBoxStyle.Information, "提示") = MsgBoxResult.No Then Exit Sub
-        Dim s As String = bmlei.del(CStr(TreeView1.SelectedNode.Tag), gllei.gShezhi公设置.G_ZhuTi, TreeView1.SelectedNode.Text)
+        Dim bid As String = CStr(TreeView1.SelectedNode.Tag)
+        Dim s As String = bmlei.del(bid, gllei.gShezhi公设置.G_ZhuTi, TreeView1.SelectedNode.Text)
         If s <> "" Then MsgBox(s, MsgBoxStyle.Information, "提示") : Exit Sub
-        If blsjl = CStr(TreeView1.SelectedNode.Tag) Then blsjl = ""
+        If blsjl = bid Then blsjl = ""
         bmlei.ShowTree(TreeView1, gllei.gShezhi公设置.G_ZhuTi)
     End Sub
 

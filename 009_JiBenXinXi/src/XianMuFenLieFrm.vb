@@ -43,9 +43,10 @@ Public Class XianMuFenLieFrm
     Private Sub ToolStripButton4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton4.Click
         If TreeView1.SelectedNode Is Nothing Then Exit Sub
         If MsgBox("真的要删除吗？", MsgBoxStyle.YesNo Or MsgBoxStyle.Information, "提示") = MsgBoxResult.No Then Exit Sub
-        Dim s As String = xmlei.del(CStr(TreeView1.SelectedNode.Tag))
+        Dim bid As String = CStr(TreeView1.SelectedNode.Tag)
+        Dim s As String = xmlei.del(bid)
         If s <> "" Then MsgBox(s, MsgBoxStyle.Information, "提示") : Exit Sub
-        If blsjl = CStr(TreeView1.SelectedNode.Tag) Then blsjl = ""
+        If blsjl = bid Then blsjl = ""
         xmlei.bty.ShowTree(TreeView1)
     End Sub
 

@@ -17,7 +17,7 @@ Public Class ZhangTaoSheZhi
         TextBox1.Text = ListBox1.SelectedItem.ToString
         TextBox2.Text = gllei.R("帐套管理", bxbid, "zhi5")
         If ztlei.RiQi(bxbid) <> Nothing Then DateTimePicker1.Value = ztlei.RiQi(bxbid)
-        CheckBox1.Checked = (ztlei.morenzhangtao = bxbid)
+        CheckBox1.Checked = (ztlei.morenzhangtao = ListBox1.SelectedItem.ToString)
     End Sub
 
     Private Sub ToolStripButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton1.Click
@@ -30,10 +30,11 @@ Public Class ZhangTaoSheZhi
 
     Private Sub ToolStripButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton2.Click
         If Trim(TextBox1.Text) = "" Then MsgBox("请指定账套名称！", MsgBoxStyle.Information, "提示") : Exit Sub
+        Dim mr As String = ztlei.getBID固定号(ztlei.morenzhangtao) 'the default so far stays unless this set is ticked
         ztlei.Save(bxbid, Trim(TextBox1.Text), DateTimePicker1.Value.Date, Trim(TextBox2.Text))
         ' A new set gets its bid on save; it is looked up by name for the default flag.
         Dim bid As String = ztlei.getBID固定号(Trim(TextBox1.Text))
-        If CheckBox1.Checked And bid <> "" Then ztlei.morenzhangtao = bid
+        ztlei.morenzhangtao = If(CheckBox1.Checked And bid <> "", bid, mr)
         ztlei.ZangTaoTable(ListBox1)
         bxbid = bid
     End Sub

@@ -47,9 +47,10 @@ Public Class frm核算主体
     Private Sub ToolStripButton4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton4.Click
         If TreeView1.SelectedNode Is Nothing Then Exit Sub
         If MsgBox("真的要删除吗？", MsgBoxStyle.YesNo Or MsgBoxStyle.Information, "提示") = MsgBoxResult.No Then Exit Sub
-        Dim s As String = ztlei.del(CStr(TreeView1.SelectedNode.Tag), "", TreeView1.SelectedNode.Text)
+        Dim bid As String = CStr(TreeView1.SelectedNode.Tag)
+        Dim s As String = ztlei.del(bid, "", TreeView1.SelectedNode.Text)
         If s <> "" Then MsgBox(s, MsgBoxStyle.Information, "提示") : Exit Sub
-        If blsjl = CStr(TreeView1.SelectedNode.Tag) Then blsjl = ""
+        If blsjl = bid Then blsjl = ""
         ztlei.ShowTree(TreeView1)
     End Sub
 
