@@ -340,7 +340,7 @@ Partial Public Class Grid
                 End If
             Case CellTypeEnum.Button
                 If Not (LockButton AndAlso Not editable) Then RaiseButtonClick(r, c)
-            Case CellTypeEnum.CellTypeHyperLink
+            Case CellTypeEnum.CellTypeHyperLink, CellTypeEnum.Label
                 Dim e = RaiseHyperLink(r, c)
                 If Not String.IsNullOrEmpty(e.URL) Then
                     Try
