@@ -509,10 +509,11 @@ Partial Public Class Grid
             Case Else
                 If tb Is Nothing Then tb = New TextBox With {.Visible = False, .BorderStyle = System.Windows.Forms.BorderStyle.None} : Controls.Add(tb)
                 tb.MaxLength = If(ColData(c).MaxLength > 0, ColData(c).MaxLength, 32767)
-                editor = tb
                 tb.Text = If(initial, text)
                 tb.SelectionStart = tb.Text.Length
                 If initial Is Nothing Then tb.SelectAll()
+                editor = tb
+                If initial IsNot Nothing Then RaiseCellChanging(r, c)
         End Select
         editor.Font = CellFont(r, c)
         editor.Bounds = If(editor Is tb, New Rectangle(rc.X + 2, rc.Y + Math.Max(1, (rc.Height - tb.PreferredHeight) \ 2), rc.Width - 4, rc.Height - 2), rc)
