@@ -5,9 +5,10 @@
 ''' </summary>
 Public Class Form透视查询
     Inherits System.Windows.Forms.Form
-    Friend WithEvents Label2 As New Label With {.Name = "Label2", .Dock = DockStyle.Top, .Height = 20}
-    Friend WithEvents TextBox1 As New TextBox With {.Name = "TextBox1", .Dock = DockStyle.Top}
-    Friend WithEvents Grid1 As New FlexCell.Grid With {.Name = "Grid1", .Dock = DockStyle.Fill}
+    ' Placed, not docked: frm我的报表 moves these three into its panel and sets their Top itself.
+    Friend WithEvents Label2 As New Label With {.Name = "Label2", .Location = New Point(4, 32), .AutoSize = True}
+    Friend WithEvents TextBox1 As New TextBox With {.Name = "TextBox1", .Location = New Point(240, 28), .Width = 100}
+    Friend WithEvents Grid1 As New FlexCell.Grid With {.Name = "Grid1", .Location = New Point(0, 54), .Size = New Size(360, 300), .Anchor = AnchorStyles.Left Or AnchorStyles.Top Or AnchorStyles.Right Or AnchorStyles.Bottom}
     Friend WithEvents HScrollBar1 As New HScrollBar With {.Name = "HScrollBar1", .Dock = DockStyle.Bottom, .Minimum = 1, .Maximum = 256}
     Friend WithEvents Label3 As New Label With {.Name = "Label3", .Dock = DockStyle.Bottom, .Height = 18, .Text = "提示：点击列头可以排序"}
     Friend WithEvents CheckBox1 As New CheckBox With {.Name = "CheckBox1", .Dock = DockStyle.Bottom, .Text = "跟随表中选择的单元格", .Checked = True}
