@@ -1,35 +1,21 @@
-' 014_update: the updater START launches. Files published into updateTab the way 001's
-' BanBen.WFlieTodata stores them are written beside the program by Gengxinglei.
+' 014_update: the updater START launches. Files published into updateTab through 001's
+' BanBen.WFlieTodata are written beside the program by Gengxinglei.
 Imports System.Data.SqlClient
 Imports System.IO
 Imports Xunit
 
 Public Class UpdateTests
-    ' BanBen.WFlieTodata's statements (001 does not build yet): the file's bytes in a
-    ' Dim myByte(fsr.Length) array, saved through SqlCommandBuilder.
-    Private Sub FaBu(cs As String, lujing As String, RuanJianMing As String, BanBen As String)
-        Dim fsr As New FileStream(lujing, FileMode.Open, FileAccess.Read)
-        Dim myByte(fsr.Length) As Byte
-        fsr.Read(myByte, 0, Int(fsr.Length))
-        Dim fn As String = Path.GetFileName(lujing)
-        Using conn As New SqlConnection(cs)
-            Dim SqlAdp As New SqlDataAdapter("select * from  updateTab where chengxuname='" & Replace(RuanJianMing, "'", "''") & "' and banben='" & Replace(BanBen, "'", "''") & "' and filename='" & Replace(fn, "'", "''") & "'", conn)
-            Dim SqlCb As New SqlCommandBuilder(SqlAdp)
-            Dim gDataSet As New DataSet
-            SqlAdp.Fill(gDataSet, "b")
-            Dim Dr As DataRow = gDataSet.Tables("b").NewRow
-            Dr.Item("shuju") = myByte
-            Dr.Item("filename") = fn
-            Dr.Item("filepath") = ""
-            Dr.Item("chengxuname") = RuanJianMing
-            Dr.Item("banben") = BanBen
-            Dr.Item("shuming") = "test"
-            Dr.Item("shijian") = Now
-            Dr.Item("Filesize") = fsr.Length
-            gDataSet.Tables("b").Rows.Add(Dr)
-            SqlAdp.Update(gDataSet, "b")
-        End Using
-        fsr.Close()
+    ' Publishes a file through 001's BanBen.WFlieTodata, closing its "增加成功！" box.
+    Private Sub FaBu(lujing As String)
+        Dim t As New Timer With {.Interval = 50}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                   If f.GetType().Name.Contains("MessageBox") Then f.Close()
+                               Next
+                           End Sub
+        t.Start()
+        Call New 集团协同管控.BanBen().WFlieTodata(lujing, "", "test", "集团协同管控", "1.2")
+        t.Dispose()
     End Sub
 
     <Fact>
@@ -43,8 +29,11 @@ Public Class UpdateTests
                 Call New Random(5).NextBytes(big)
                 File.WriteAllBytes(Path.Combine(src, "a.dll"), big)
                 File.WriteAllText(Path.Combine(src, "说明.txt"), "第一版")
-                FaBu(db.ConnectionString, Path.Combine(src, "a.dll"), "集团协同管控", "1.2")
-                FaBu(db.ConnectionString, Path.Combine(src, "说明.txt"), "集团协同管控", "1.2")
+                gl.Module1.Conn.Close()
+                gl.Module1.Conn.ConnectionString = db.ConnectionString
+                gl.Module1.G_MeTime = Now ' set by START in the program
+                FaBu(Path.Combine(src, "a.dll"))
+                FaBu(Path.Combine(src, "说明.txt"))
                 File.WriteAllLines(Path.Combine(app, "edit.txt"), {"127.0.0.1", "JiTuanGuanKong", "u", "p", "", "", "", "", "", "old", "11"})
 
                 update.Conn = New SqlConnection(db.ConnectionString)
