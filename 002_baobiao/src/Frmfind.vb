@@ -6,7 +6,7 @@ Public Class Frmfind
     Inherits System.Windows.Forms.Form
     Friend WithEvents TextBox1 As New TextBox With {.Location = New Point(70, 10), .Width = 200}
     Friend WithEvents TextBox2 As New TextBox With {.Location = New Point(70, 40), .Width = 200}
-    Friend WithEvents RadioButton1 As New RadioButton With {.Text = "查找", .Location = New Point(12, 72), .AutoSize = True, .Checked = True}
+    Friend WithEvents RadioButton1 As New RadioButton With {.Text = "查找", .Location = New Point(12, 72), .Width = 70, .Checked = True}
     Friend WithEvents RadioButton2 As New RadioButton With {.Text = "替换", .Location = New Point(90, 72), .AutoSize = True}
     Friend WithEvents Button1 As New Button With {.Text = "查找下一个", .Location = New Point(280, 8), .Width = 90}
     Friend WithEvents Button2 As New Button With {.Text = "替换", .Location = New Point(280, 38), .Width = 90}
@@ -49,7 +49,7 @@ Public Class Frmfind
         For r As Integer = 1 To bGrid.Rows - 1
             For c As Integer = 1 To bGrid.Cols - 1
                 If Not bGrid.Cell(r, c).Locked AndAlso InStr(bGrid.Cell(r, c).Text, s) > 0 Then
-                    bGrid.Cell(r, c).Text = Replace(bGrid.Cell(r, c).Text, s, t)
+                    SetCell(r, c, Replace(bGrid.Cell(r, c).Text, s, t))
                     n += 1
                 End If
             Next
@@ -57,13 +57,23 @@ Public Class Frmfind
         Return n
     End Function
 
+    ' ShowTab's CellChange takes a cell's new value from its edit bar (TextBox1), so it is set first.
+    Private Sub SetCell(ByVal r As Integer, ByVal c As Integer, ByVal t As String)
+        If Owner IsNot Nothing Then
+            For Each bar As Control In Owner.Controls.Find("TextBox1", True)
+                bar.Text = t
+            Next
+        End If
+        bGrid.Cell(r, c).Text = t
+    End Sub
+
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         If Not Find查找下一个(TextBox1.Text) Then MsgBox("没有找到 """ & TextBox1.Text & """", MsgBoxStyle.Information, "提示")
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         If bC > 0 AndAlso InStr(bGrid.Cell(bR, bC).Text, TextBox1.Text) > 0 AndAlso Not bGrid.Cell(bR, bC).Locked Then
-            bGrid.Cell(bR, bC).Text = Replace(bGrid.Cell(bR, bC).Text, TextBox1.Text, TextBox2.Text)
+            SetCell(bR, bC, Replace(bGrid.Cell(bR, bC).Text, TextBox1.Text, TextBox2.Text))
         End If
         Button1_Click(sender, e)
     End Sub
