@@ -45,6 +45,7 @@ Partial Public Class ShowTab
         Grid1.AutoRedraw = True
         Grid1.Refresh()
         bxg = False
+        lie行列名()
         Me.Text = bZiBiaoRow("name").ToString
         Label3.Text = "状态：" & bZiBiaoRow("ZhuangTai").ToString
         b提示保存 = False
