@@ -57,6 +57,7 @@ Public Class UpdateTests
                 Assert.Equal(0, update.G_UPdataShuliang)
                 Assert.Equal(2, New TextSet.TextSet().ZuShu(update.g_YiYou))
             Finally
+                gl.Module1.Conn.Close() ' WFlieTodata leaves it open
                 update.Conn.Dispose()
                 Directory.Delete(root, True)
             End Try
