@@ -23,10 +23,6 @@ Public Module Module1
     Public G_FuZhic As Integer
     Public G_FuzhiBanNeiRong As Object
 
-    ''' <summary>
-    ''' The data table of a template: TabSet gives a template the bid plus its table number
-    ''' (bty.update(no)) and shows the number as Mid(bid, 21), so the table is BaoBiaoShuJu + that.
-    ''' </summary>
     ''' <summary>Runs a select with its values as parameters @p0, @p1 ... on Conn.</summary>
     Friend Function SqlTab(ByVal sql As String, ByVal ParamArray v() As String) As DataTable
         Dim t As New DataTable
@@ -52,6 +48,10 @@ Public Module Module1
         Return c
     End Function
 
+    ''' <summary>
+    ''' The data table of a template: TabSet gives a template the bid plus its table number
+    ''' (bty.update(no)) and shows the number as Mid(bid, 21), so the table is BaoBiaoShuJu + that.
+    ''' </summary>
     Public Function GetBaoBiaoShuJuName(ByVal mobanbid As String) As String
         Return "BaoBiaoShuJu" & Trim(Mid(mobanbid, 21))
     End Function

@@ -840,7 +840,7 @@ ErrorHandler:
         adat.Fill(Dset, tabname)
         Conn.Close()
     End Sub
-    Private Function NewCommand(ByVal sqls As String, ByVal ParamArray values() As String) As SqlCommand
+    Public Function NewCommand(ByVal sqls As String, ByVal ParamArray values() As String) As SqlCommand
         Dim cmd As New SqlCommand(sqls, Conn)
         Dim i As Integer
         For i = 0 To values.Length - 1

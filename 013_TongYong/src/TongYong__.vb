@@ -59,21 +59,14 @@ Public Class TongYong数据
     End Sub
 
 #Region "SQL"
-    Private Function Cmd(ByVal sql As String, ByVal v() As String) As SqlCommand
-        Dim c As New SqlCommand(sql, gllei.GConn)
-        For i As Integer = 0 To v.Length - 1
-            c.Parameters.AddWithValue("@p" & i, If(v(i), ""))
-        Next
-        Return c
-    End Function
     Private Function Tab(ByVal sql As String, ByVal ParamArray v() As String) As DataTable
         Dim t As New DataTable
-        Dim ad As New SqlDataAdapter(Cmd(sql, v))
+        Dim ad As New SqlDataAdapter(gllei.NewCommand(sql, v))
         ad.Fill(t)
         Return t
     End Function
     Private Sub Zhi执行(ByVal sql As String, ByVal ParamArray v() As String)
-        Dim c As SqlCommand = Cmd(sql, v)
+        Dim c As SqlCommand = gllei.NewCommand(sql, v)
         If c.Connection.State = ConnectionState.Closed Then c.Connection.Open()
         c.ExecuteNonQuery()
     End Sub
@@ -212,7 +205,7 @@ Public Class TongYong数据
         Dim re As String = JianCha检查("", bh, name, bu)
         If re <> "" Then Return re
         If bidLie = "" Then bidLie = MyTj.WeiYiLie唯一列名
-        Dim ad As New SqlDataAdapter(Cmd("select * from " & MyTj.TabName & " where 1=0", New String() {}))
+        Dim ad As New SqlDataAdapter(gllei.NewCommand("select * from " & MyTj.TabName & " where 1=0"))
         Dim t As New DataTable
         ad.Fill(t)
         Dim r As DataRow = t.NewRow
@@ -228,7 +221,7 @@ Public Class TongYong数据
     End Function
     Public Function Edit(ByVal bid As String, ByVal bh As String, ByVal name As String, ByVal bu As String, ByVal ke As String, ByVal shuzhi As String, Optional ByVal bidLie As String = "") As String
         If bidLie = "" Then bidLie = MyTj.WeiYiLie唯一列名
-        Dim ad As New SqlDataAdapter(Cmd("select * from " & W(" and " & bidLie & "=@p0"), New String() {bid}))
+        Dim ad As New SqlDataAdapter(gllei.NewCommand("select * from " & W(" and " & bidLie & "=@p0"), bid))
         Dim t As New DataTable
         ad.Fill(t)
         If t.Rows.Count = 0 Then Return "想要修改的内容已不存在！"
