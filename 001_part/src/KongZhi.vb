@@ -40,6 +40,8 @@ Public Class KongZhi
                     System.Windows.Forms.Application.DoEvents()
 
                     '记录下线日志
+                    ' The copy made in Load predates the login; read the settings the login saved.
+                    gllei.GetG_SheZhi得到设置()
                     bIpJianShi.RLiShiend历史写结束(gllei.GetIP(), G_MeTime.ToString("yyyy-MM-dd HH:mm:ss"), gllei.gShezhi公设置.G_BanBen, gllei.gShezhi公设置.G_zhangTao, gllei.gShezhi公设置.G_zhangTaoName, gllei.gShezhi公设置.G_yonghu, "", gllei.gShezhi公设置.G_YongHuName, gllei.gShezhi公设置.G_ZhuTi, gllei.gShezhi公设置.G_ZhuTiName, gllei.GetIPName(), "应用了新的用户名", "")
                     ' The End that follows stops the process at once, so no later closing or
                     ' cleanup handlers run; anything that must happen on exit has to come before

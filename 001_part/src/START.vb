@@ -479,6 +479,11 @@ L0:
 
     End Sub
 
+    Private Sub 退出ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 退出ToolStripMenuItem.Click
+        ' The main window's FormClosing asks, records the logout and ends the program.
+        bxform.Close()
+    End Sub
+
     Private Sub 查看帮助ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 查看帮助ToolStripMenuItem.Click
         Try
 

@@ -39,7 +39,7 @@ Public Class dengLu
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         If Me.ComboBox1.Text <> "" Then
-            If (DateTime.Compare(ztlei.RiQi(Me.ComboBox1.Text), DateTimePicker1.Value)) > 0 Then
+            If (DateTime.Compare(ztlei.RiQi(ztlei.GetIDOrName(Me.ComboBox1.Text)), DateTimePicker1.Value)) > 0 Then
                 MsgBox("指定的登陆日期不可小于建账日期!", MsgBoxStyle.Information, "提示")
                 Exit Sub
             End If
@@ -201,7 +201,7 @@ Public Class dengLu
         ' button, but without the registration step.
         If Asc(e.KeyChar) = 13 Then
             If Me.ComboBox1.Text <> "" Then
-                If (DateTime.Compare(ztlei.RiQi(Me.ComboBox1.Text), DateTimePicker1.Value)) > 0 Then
+                If (DateTime.Compare(ztlei.RiQi(ztlei.GetIDOrName(Me.ComboBox1.Text)), DateTimePicker1.Value)) > 0 Then
                     MsgBox("指定的登陆日期不可小于建账日期!", MsgBoxStyle.Information, "提示")
                     Exit Sub
                 End If
@@ -222,7 +222,7 @@ Public Class dengLu
         If Me.ComboBox1.Text <> "" Then
             ' An earlier date than the account set's creation date is refused; an equal or later
             ' one passes. The check is skipped when no account set is selected.
-            If (DateTime.Compare(ztlei.RiQi(Me.ComboBox1.Text), DateTimePicker1.Value)) > 0 Then
+            If (DateTime.Compare(ztlei.RiQi(ztlei.GetIDOrName(Me.ComboBox1.Text)), DateTimePicker1.Value)) > 0 Then
                 MsgBox("指定的登陆日期不可小于建账日期!", MsgBoxStyle.Information, "提示")
                 Exit Sub
             End If
