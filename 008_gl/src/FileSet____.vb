@@ -122,7 +122,7 @@ Public Class FileSet文件控制
             End If
         End If
 
-        Dim by(dtcd) As Byte  'dt的二进制值
+        Dim by(dtcd - 1) As Byte  'dt的二进制值
         fs.Read(by, 0, Int(dtcd))
         fs.Close()
         RaiseEvent w写入前打开文件(name, dt文件名)
