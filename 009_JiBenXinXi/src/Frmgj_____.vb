@@ -349,7 +349,7 @@ Public Class Frmgj关键字定义
             If z <> "" Then
                 z = "," & z
             End If
-            sx = Grid2.Cell(Grid2.Selection.FirstRow, 1).Text
+            sx = Grid2.Cell(e.Row, 1).Text
             Select Case sx
                 Case "保存的数据库列"
                     ' A database column that is not in the rule's column list is cleared.
