@@ -137,3 +137,25 @@ Public Class GlSettingsTests
         End Using
     End Sub
 End Class
+
+Public Class FileSetTests
+    <Fact>
+    Public Sub StoredFileComesBackUnchanged()
+        Using db As New SqlStandIn()
+            Dim old = gl.Module1.Conn
+            gl.Module1.Conn = New SqlClient.SqlConnection(db.ConnectionString)
+            Dim src = IO.Path.GetTempFileName(), dst = IO.Path.GetTempFileName()
+            Try
+                Dim bytes As Byte() = {1, 2, 3, 4, 5, 6, 7, 8, 9, 10}
+                IO.File.WriteAllBytes(src, bytes)
+                Dim fs As New gl.FileSet文件控制("001", "", "", "附件", "消息", "")
+                Assert.Null(fs.AddFile("a.bin", src))
+                Assert.Equal("", fs.DownLoad下载("a.bin", dst))
+                Assert.Equal(bytes, IO.File.ReadAllBytes(dst))
+            Finally
+                gl.Module1.Conn = old
+                IO.File.Delete(src) : IO.File.Delete(dst)
+            End Try
+        End Using
+    End Sub
+End Class

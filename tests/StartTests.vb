@@ -59,6 +59,43 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub LoginRefusesADateBeforeTheSetsStartDate()
+        Using db As New SqlStandIn()
+            gl.Module1.Conn.Close()
+            gl.Module1.Conn.ConnectionString = db.ConnectionString
+            Call New JiBenXinXi.fuzhi数据库引用().Fuzhi赋值(db.ConnectionString)
+            Dim f As New 集团协同管控.dengLu()
+            f.GetType().GetMethod("dengLu_Load", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, {f, EventArgs.Empty})
+            Assert.Equal("默认账套", Ctl(f, "ComboBox1").Text)
+            Ctl(f, "TextBox1").Text = "admin"
+            Ctl(f, "TextBox2").Text = "admin"
+            Dim messages As Integer
+            Dim t As New Timer With {.Interval = 100}
+            AddHandler t.Tick, Sub()
+                                   For Each m As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                       If m.GetType().Name = "MessageBoxForm" Then messages += 1 : m.Close()
+                                   Next
+                               End Sub
+            t.Start()
+            Dim login As MethodInfo = f.GetType().GetMethod("Button1_Click_1", BindingFlags.Instance Or BindingFlags.NonPublic)
+            gl.Module1.G_YiDengLu = False
+            ' The seeded set starts on 2024-01-01: a day before it is refused.
+            CType(Ctl(f, "DateTimePicker1"), DateTimePicker).Value = #12/31/2023#
+            login.Invoke(f, {f, EventArgs.Empty})
+            Assert.False(gl.Module1.G_YiDengLu)
+            Assert.Equal(1, messages)
+            CType(Ctl(f, "DateTimePicker1"), DateTimePicker).Value = Today
+            login.Invoke(f, {f, EventArgs.Empty})
+            t.Dispose()
+            Assert.True(gl.Module1.G_YiDengLu)
+            Assert.Equal(1, messages)
+            gl.Module1.G_YiDengLu = False
+            f.Dispose()
+            gl.Module1.Conn.Close()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub LicenceCheckGivesTheFreeLevelForAMissingOrWrongRegistration()
         Dim zhuce = GetType(集团协同管控.START).Assembly.GetType("集团协同管控.zhuce注册代码")
         Assert.Equal(0, CInt(zhuce.GetMethod("GetBanBenHao返回版本号").Invoke(Nothing, New Object() {"", "", ""})))
