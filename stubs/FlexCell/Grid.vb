@@ -423,7 +423,7 @@ Partial Public Class Grid
         ar = Math.Max(0, Math.Min(ar, rowL.Count - 1)) : ac = Math.Max(0, Math.Min(ac, colL.Count - 1))
         If SelectionMode = SelectionModeEnum.ByRow Then c1 = mFixedCols : c2 = colL.Count - 1
         If SelectionMode = SelectionModeEnum.ByColumn Then r1 = mFixedRows : r2 = rowL.Count - 1
-        If Not MultiSelect Then r1 = ar : r2 = ar : If SelectionMode <> SelectionModeEnum.ByRow Then c1 = ac : c2 = ac
+        If Not MultiSelect OrElse SelectionMode = SelectionModeEnum.ByCell Then r1 = ar : r2 = ar : If SelectionMode <> SelectionModeEnum.ByRow Then c1 = ac : c2 = ac
         EndEdit(True)
         Dim oldR = actRow, oldC = actCol
         If ar <> oldR OrElse ac <> oldC Then

@@ -329,7 +329,7 @@ Partial Public Class Grid
     End Sub
 
     ' What a click does by the cell's type: toggle a check box, press a button, follow a link,
-    ' drop a combo or calendar of the cell that was already active.
+    ' drop a combo or calendar, or press the pop-up list button of the cell that was already active.
     Private Sub CellClicked(r As Integer, c As Integer, wasActive As Boolean)
         Dim editable = Not Locked AndAlso Not IsLocked(r, c)
         Select Case CellTypeAt(r, c)
@@ -348,7 +348,9 @@ Partial Public Class Grid
                     Catch
                     End Try
                 End If
-            Case CellTypeEnum.ComboBox, CellTypeEnum.PopList, CellTypeEnum.Calendar
+            Case CellTypeEnum.PopList
+                If wasActive AndAlso editable Then RaiseButtonClick(r, c)
+            Case CellTypeEnum.ComboBox, CellTypeEnum.Calendar
                 If wasActive Then BeginEdit(Nothing)
         End Select
     End Sub
@@ -389,7 +391,7 @@ Partial Public Class Grid
         Dim p = PointToClient(MousePosition), r, c As Integer
         If HitTest(p, r, c) AndAlso r = ActRowIndex AndAlso c = ActColIndex AndAlso r >= FixedRows AndAlso c >= FixedCols Then
             Select Case CellTypeAt(r, c)
-                Case CellTypeEnum.TextBox, CellTypeEnum.ComboBox, CellTypeEnum.PopList, CellTypeEnum.Calendar : BeginEdit(Nothing)
+                Case CellTypeEnum.TextBox, CellTypeEnum.ComboBox, CellTypeEnum.Calendar : BeginEdit(Nothing)
             End Select
         End If
         MyBase.OnDoubleClick(e)
@@ -427,7 +429,7 @@ Partial Public Class Grid
                 If EnterKeyMoveTo = MoveToEnum.NextRow Then r += 1 Else c += 1
             Case Keys.F2 : BeginEdit(Nothing) : Return
             Case Keys.Space
-                If CellTypeAt(r, c) = CellTypeEnum.CheckBox OrElse CellTypeAt(r, c) = CellTypeEnum.Button Then CellClicked(r, c, True)
+                If CellTypeAt(r, c) = CellTypeEnum.CheckBox OrElse CellTypeAt(r, c) = CellTypeEnum.Button OrElse CellTypeAt(r, c) = CellTypeEnum.PopList Then CellClicked(r, c, True)
                 Return
             Case Keys.Delete
                 If Not Locked Then
@@ -482,19 +484,19 @@ Partial Public Class Grid
         Dim r = ActRowIndex, c = ActColIndex
         If r < FixedRows OrElse c < FixedCols OrElse Locked OrElse IsLocked(r, c) Then Return
         Dim type = CellTypeAt(r, c)
-        If type <> CellTypeEnum.TextBox AndAlso type <> CellTypeEnum.ComboBox AndAlso type <> CellTypeEnum.PopList AndAlso type <> CellTypeEnum.Calendar Then Return
+        If type <> CellTypeEnum.TextBox AndAlso type <> CellTypeEnum.ComboBox AndAlso type <> CellTypeEnum.Calendar Then Return
         If Not RaiseCellChanging(r, c) Then Return
         Dim rc = CellRect(r, c)
         If rc.IsEmpty Then Return
         editR = r : editC = c
         Dim text = Cell(r, c).Text
         Select Case type
-            Case CellTypeEnum.ComboBox, CellTypeEnum.PopList
+            Case CellTypeEnum.ComboBox
                 RaiseComboDropDown(r, c)
                 If cb Is Nothing Then cb = New System.Windows.Forms.ComboBox With {.Visible = False} : Controls.Add(cb)
                 Dim src = ComboBox(c)
                 If src.Items.Count = 0 Then src = ComboBox(0)
-                cb.DropDownStyle = If(src.Locked OrElse type = CellTypeEnum.PopList, ComboBoxStyle.DropDownList, ComboBoxStyle.DropDown)
+                cb.DropDownStyle = If(src.Locked, ComboBoxStyle.DropDownList, ComboBoxStyle.DropDown)
                 cb.Items.Clear()
                 For Each it In src.Items.List : cb.Items.Add(If(it, "").ToString()) : Next
                 cb.DropDownWidth = If(src.DropDownWidth > 0, src.DropDownWidth, rc.Width)

@@ -2,48 +2,54 @@
 ' Cell, Column, Row, Range, ComboBox, Chart, PageSetup and image objects the program calls.
 Imports System.Drawing
 
+' The values follow the numbers the code sets: 1 a combo box, 4 a button, 5 a hyperlink.
 Public Enum CellTypeEnum
     TextBox
     ComboBox
     CheckBox
-    Button
-    Label
     Calendar
-    PopList
+    Button
     CellTypeHyperLink
+    Label
+    PopList
     flexCellTypeCheckBox = CheckBox
 End Enum
 
+' 1 (a locked user list) selects rows; 3 (frm管理权's grid of buttons) one cell at a time.
 Public Enum SelectionModeEnum
     Free
     ByRow
     ByColumn
+    ByCell
     flexSelectionByRow = ByRow
 End Enum
 
+' A horizontal part (1 left, 2 centre, 3 right) plus a vertical part (4 top, 8 centre, 12 bottom),
+' 0 being general: the code sets 10 on merged cells and adds General + VCenter.
 Public Enum AlignmentEnum
-    General
-    LeftTop
-    LeftCenter
-    LeftBottom
-    CenterTop
-    CenterCenter
-    CenterBottom
-    RightTop
-    RightCenter
-    RightBottom
-    VCenter
+    General = 0
+    LeftTop = 5
+    CenterTop = 6
+    RightTop = 7
+    VCenter = 8
+    LeftCenter = 9
+    CenterCenter = 10
+    RightCenter = 11
+    LeftBottom = 13
+    CenterBottom = 14
+    RightBottom = 15
     GeneralGeneral = General
     flexAlignCenterCenter = CenterCenter
 End Enum
 
+' SetGrid sums and right-aligns the columns of mask 6, the numeric mask.
 Public Enum MaskEnum
     None
-    Numeric
     Letter
     Digital
     Real
     IntegerMask
+    Numeric = 6
 End Enum
 
 Public Enum BorderStyleEnum
