@@ -59,7 +59,8 @@ Public Class ShebeiTests
                 Assert.Equal(1, t.Rows.Count)
                 Assert.Equal("房屋建筑物", t.Rows(0)("name").ToString)
 
-                ' 删除
+                ' 删除, on the node of the tree that 保存 drew again
+                tv.SelectedNode = tv.Nodes(0)
                 Click(frm, "Button3_Click")
                 Assert.Equal(0, Rows(db.ConnectionString).Rows.Count)
             Finally

@@ -75,6 +75,24 @@ Public Class TongYongTests
     End Sub
 
     <Fact>
+    Public Sub DrawnTreeFollowsAddEditAndDelete()
+        Using db As New SqlStandIn()
+            Dim t = MingXi(db)
+            Dim tv As New TreeView
+            t.showTree(tv)
+            Add(t, "01", "华东")
+            Assert.Equal("01 华东", tv.Nodes(0).Text)
+            Dim bid As String = t.GetBidFor编号("01")
+            t.edit(bid)
+            t.GBRow("name") = "华东区"
+            t.update()
+            Assert.Equal("01 华东区", tv.Nodes(0).Text)
+            t.del(bid)
+            Assert.Equal(0, tv.Nodes.Count)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub PickerReturnsTheChosenRow()
         Using db As New SqlStandIn()
             Dim t = MingXi(db)

@@ -37,7 +37,6 @@ Public Class TongYong数据
     ''' <summary>The unique id given to the row the last Add inserted.</summary>
     Public zjAddBid As String = ""
     Public Event Text_tag修改(ByVal NewTag As String, ByVal oldtag As String)
-    Private bShuaXin刷新树 As Boolean
     Private TV As TreeView
     Private WithEvents bT As TextBox
     Private WithEvents bB As Button
@@ -54,8 +53,8 @@ Public Class TongYong数据
             .Kekong可空列名 = kekong : .Shuzhi数值列名 = shuzhi : .BHMoJilie末级标志 = moJi : .EditFM非末级可改 = editFM
             .upEdit修改时间列 = upEdit
         End With
-        ' True keeps a tree drawn by ShowTree in step after Add, Edit and Del.
-        bShuaXin刷新树 = sx刷新树
+        ' sx刷新树 is not read: the tree ShowTree drew follows Add, Edit and Del whatever it says,
+        ' as the screens of TongYongData (which passes False) expect.
     End Sub
 
 #Region "SQL"
@@ -261,7 +260,7 @@ Public Class TongYong数据
 
 #Region "显示"
     Private Sub ShuaXin刷新()
-        If bShuaXin刷新树 And TV IsNot Nothing Then ShowTree(TV)
+        If TV IsNot Nothing Then ShowTree(TV)
     End Sub
     ''' <summary>Nodes "code name" with the id in Tag, each under the node of its upper-level code.</summary>
     Public Sub ShowTree(ByVal tv As TreeView)
