@@ -54,6 +54,8 @@ Public Class SelectGet
             zx子项名 = gllei.ts.QuKongQian(zx子项名)
             ''设置类型
             Dim BiaoJiSheZhi As New TongYong.TongYongData(qt其它项目名称)
+            ' The lookup is the named item's settings; what follows adds its conditions to them.
+            BXty = BiaoJiSheZhi
             ''不可输入
             If qt其它项目名称 = "公共标记设置" Then
                 Select Case zx子项名
