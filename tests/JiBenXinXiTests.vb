@@ -104,6 +104,17 @@ Public Class JiBenXinXiTests
     End Sub
 
     <Fact>
+    Public Sub PickerOfAMarkListReadsItsTable()
+        Dim ty As New TongYong.TongYongData("公共标记设置")
+        ty.Add()
+        ty.GBRow("Zhangtao") = "001" : ty.GBRow("Zztid") = "zt1" : ty.GBRow("biaojiname") = "账套报表体系名称"
+        ty.GBRow("bianhao") = "0001" : ty.GBRow("name") = "体系一"
+        Assert.Equal("", ty.update() & "")
+        Dim sel As New JiBenXinXi.SelectGet("公共标记设置", "账套报表体系名称")
+        Assert.Equal("体系一", sel.Show("0001", JiBenXinXi.SelectGet.Get方法.getRow)("name").ToString)
+    End Sub
+
+    <Fact>
     Public Sub ProjectCategoryRuleCheckedAndDetailsKept()
         Dim x As New JiBenXinXi.XiangMu
         Assert.Equal("", x.add("工程", "2,2", ""))
