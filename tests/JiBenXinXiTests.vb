@@ -163,4 +163,15 @@ Public Class JiBenXinXiTests
         f.Load通知("账套级", back)
         Assert.Equal(tb.Font.Size, back.Font.Size)
     End Sub
+
+    <Fact>
+    Public Sub JianDansetListIsSavedInGGJiLuAndReadBack()
+        Dim js As New JiBenXinXi.JianDanset简单设置("账表查询命令设置", "001", "", "admin", "2,2")
+        Assert.Equal("", js.save("01", "q1", "tag1"))
+        Dim bid As String = Scalar("select bid from GGJiLu where XiangMu='账表查询命令设置' and YongHu='admin'")
+        Dim back As New JiBenXinXi.JianDanset简单设置("账表查询命令设置", "001", "", "admin", "2,2")
+        Assert.Equal("", back.Edit(bid))
+        Assert.Equal("q1", back(JiBenXinXi.JianDanset简单设置.Lie数据列.name))
+        Assert.Equal("tag1", back(JiBenXinXi.JianDanset简单设置.Lie数据列.Tag))
+    End Sub
 End Class

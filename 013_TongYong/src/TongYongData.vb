@@ -51,7 +51,7 @@ Public Class TongYongData
 
         ' Names other screens use for the same settings.
         条件 = 1 : 特殊条件 = 26 : 保存的数据库列 = 1 : shuxing = 1 : zu = 1 : 员工 = 1 : 附条件 = 1 : relcol = 1 : tj条件 = 1 : 字段 = 1 : 两级目录列 = 1 : Filter = 1 : 规则名称 = 1
-        Table = 0 : 单表 = 0
+        Table = 0
         Bid = 2 : id = 2 : 显示用唯一值3 = 2 : 工号 = 2
         编号 = 3
         表 = 4 : 选择项目 = 4 : 值4 = 4 : 帮助前提条件 = 4 : BMBID = 4 : 编号新规则 = 4 : FXiang属性 = 4
@@ -63,6 +63,8 @@ Public Class TongYongData
         关联关键字字段 = 26
         ' Settings of a storage rule with no column of their own above; stored under their own names.
         存储表名 = 27 : 账套列 = 28 : 主体列 = 29 : 日期列 = 30
+        ' The table of a caller that names its item in 表名 (JianDanset简单设置); read as the table when set.
+        单表 = 31
     End Enum
     ''' <summary>
     ''' The returned text is the key looked up in the 属性 column. It must match the names written by
@@ -153,7 +155,7 @@ Public Class TongYongData
     ''' </summary>
     Private Sub newgbdata()
         gbdata = gllei.GetNewDateTableStrOrDouble新表("属性,值,说明", "")
-        Dim ss As String = "表名,where,Bid名称,编号列名,编号规则,名称列,名称列名称,本项目名称,不为空列名,不为空列提示名,可以没有编号,可为空列名,数值名称,末级标志列名,非末级可改,最后修改时间列名,ShowFrm数据列名称,ShowFrm文本列名称,ShowFrm筛选列,Text非焦点显示列,Text焦点显示列,ShowFrm只要末级,ShowFrm窗口名称,text分级显示名称,W文本_SetGrid,S数据库_SetGrid,特别数据列,存储表名,账套列,主体列,日期列"
+        Dim ss As String = "表名,where,Bid名称,编号列名,编号规则,名称列,名称列名称,本项目名称,不为空列名,不为空列提示名,可以没有编号,可为空列名,数值名称,末级标志列名,非末级可改,最后修改时间列名,ShowFrm数据列名称,ShowFrm文本列名称,ShowFrm筛选列,Text非焦点显示列,Text焦点显示列,ShowFrm只要末级,ShowFrm窗口名称,text分级显示名称,W文本_SetGrid,S数据库_SetGrid,特别数据列,存储表名,账套列,主体列,日期列,单表"
         Dim i, zus As Integer
         zus = gllei.ts.ZuShu(ss)
         For i = 1 To zus
@@ -166,7 +168,7 @@ Public Class TongYongData
     End Sub
     Public Sub NewBTY()
         If bty Is Nothing Then
-            bty = New TongYong数据(Me.Col(sx属性.表名), Me.Col(sx属性.[Where]), Me.Col(sx属性.Bid名称), Me.Col(sx属性.编号列名), Me.Col(sx属性.编号规则) _
+            bty = New TongYong数据(Tab表(), Me.Col(sx属性.[Where]), Me.Col(sx属性.Bid名称), Me.Col(sx属性.编号列名), Me.Col(sx属性.编号规则) _
                     , Me.Col(sx属性.名称列), Me.Col(sx属性.名称列名称), Me.Col(sx属性.本项目名称), Me.Col(sx属性.不为空列名), Me.Col(sx属性.不为空列提示名), (Val(Me.Col(sx属性.可以没有编号)) <> 0), Me.Col(sx属性.可为空列名), Me.Col(sx属性.数值名称), Me.Col(sx属性.末级标志列名), (Val(Me.Col(sx属性.非末级可改)) <> 0), Me.Col(sx属性.最后修改时间列名), False)
             bty.MyTj.Show对话框值.Fenji分级显示名称 = (Val(Me.Col(sx属性.text分级显示名称)) <> 0)
             bty.MyTj.Show对话框值.fText非焦点显示列 = Me.Col(sx属性.Text非焦点显示列)
@@ -187,8 +189,11 @@ Public Class TongYongData
         End If
 
     End Sub
+    Private Function Tab表() As String
+        Return If(Me.Col(sx属性.单表) <> "", Me.Col(sx属性.单表), Me.Col(sx属性.表名))
+    End Function
     Public Sub NewCol()
-        bty.MyTj.TabName = Me.Col(sx属性.表名)
+        bty.MyTj.TabName = Tab表()
         bty.MyTj.Where条件 = Me.Col(sx属性.[Where])
         bty.MyTj.WeiYiLie唯一列名 = Me.Col(sx属性.Bid名称)
         bty.MyTj.BianHaolie = Me.Col(sx属性.编号列名)
@@ -319,7 +324,7 @@ Public Class TongYongData
         ' one row of the table meets the condition.
         If Me.Col(sx属性.[Where]) <> "" Then
             Dim DD1 As New DataTable
-            DD1 = gllei.GetDataTable("select  top 1 id from " & Me.Col(sx属性.表名) & " where " & Me.Col(sx属性.[Where]))
+            DD1 = gllei.GetDataTable("select  top 1 id from " & Tab表() & " where " & Me.Col(sx属性.[Where]))
             If DD1.Rows.Count > 0 Then Return True Else Return False
         Else
             Return True
