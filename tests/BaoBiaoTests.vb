@@ -316,4 +316,34 @@ Public Class BaoBiaoTests
         Assert.Equal("B2:B4", Cell("select fanwei from BaoBiaoChaXun where name='年度汇总'"))
         Assert.Equal("年度汇总", GridOf(f).Cell(1, 1).Text)
     End Sub
+
+    ' 对应名称关系 on a template with no saved mapping: the pairs typed are kept and dyname() reads them.
+    <Fact>
+    Public Sub NamePairsAreKeptAndReadByDyname()
+        TemplateWithTwoSubTables()
+        Dim st As New baobiao.ShowTab(MoBanBid, "年=2024;")
+        st.gts退出时提示 = False
+        st.Show()
+        Dim g = st.Controls.OfType(Of FlexCell.Grid)().First(Function(x) x.Name = "Grid1")
+        g.Cell(3, 3).Tag = "=dyname(KH)"
+        Dim t As New Timer With {.Interval = 300}
+        AddHandler t.Tick, Sub()
+                               Dim f = Application.OpenForms.OfType(Of baobiao.findgetfrm对应名称关系)().FirstOrDefault()
+                               If f Is Nothing Then Exit Sub
+                               t.Stop()
+                               Dim tools = f.Controls.OfType(Of ToolStrip)().First()
+                               tools.Items("ToolStripButton1").PerformClick()
+                               tools.Items("ToolStripButton6").PerformClick()
+                               Dim p = f.Controls.Find("Grid2", True).OfType(Of FlexCell.Grid)().First()
+                               p.Cell(1, 1).Text = "ZT" : p.Cell(1, 2).Text = "zhuti"
+                               p.Cell(2, 1).Text = "KH" : p.Cell(2, 2).Text = "kehu"
+                               f.Controls.Find("Button1", True).OfType(Of Button)().First().PerformClick()
+                           End Sub
+        t.Start()
+        Dim menu = CType(st.Controls.Find("MenuStrip1", True).First(), MenuStrip)
+        CType(menu.Items("设置ToolStripMenuItem"), ToolStripMenuItem).DropDownItems("对应名称关系ToolStripMenuItem").PerformClick()
+        CType(menu.Items("查看VToolStripMenuItem"), ToolStripMenuItem).DropDownItems("公式重算ToolStripMenuItem").PerformClick()
+        Assert.Equal("kehu", g.Cell(3, 3).Text)
+        st.Close()
+    End Sub
 End Class

@@ -35,7 +35,7 @@ Partial Public Class ShowTab
         Grid记录别名.Cols = Grid1.Cols
         GetAndSet别名togrid = bJLMoBanRow("bieMingAll").ToString
         bTuBiaoSet图表设置 = bJLMoBanRow("TuBiaoXingXi").ToString
-        If bJLMoBanRow("findget").ToString <> "" Then bb.bFindGetForDyname对应取数 = New TextSet.XMLfast类似(bJLMoBanRow("findget").ToString, "|<|>|#|;", "|#>>").GetTab三列()
+        bb.bFindGetForDyname对应取数 = New TextSet.XMLfast类似(bJLMoBanRow("findget").ToString, "|<|>|#|;", "|#>>").GetTab三列()
         getshow()
         CHongSuan(False)
         QuanXianSuo(False, False)
