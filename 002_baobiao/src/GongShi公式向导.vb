@@ -15,7 +15,6 @@ Public Class GongShi公式向导
     Public g表间取数 As Boolean = False
     Public g确定 As Boolean = False
     Public byes As String = ""
-    Private Shared bSelect As select选择表
 
     Public Sub New()
         Me.Text = "公式向导"
@@ -39,10 +38,11 @@ Public Class GongShi公式向导
     End Sub
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
-        If bSelect Is Nothing OrElse bSelect.IsDisposed Then bSelect = New select选择表
-        bSelect.bYes = ""
-        bSelect.ShowDialog()
-        If bSelect.bYes <> "" Then Insert("gettabcell(" & bSelect.bYes & ")")
+        ' A new picker each time: it hides itself, and Mono never maps a hidden dialog shown again.
+        Using bSelect As New select选择表
+            bSelect.ShowDialog()
+            If bSelect.bYes <> "" Then Insert("gettabcell(" & bSelect.bYes & ")")
+        End Using
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click

@@ -1,6 +1,6 @@
 ''' <summary>
 ''' The queries (BaoBiaoChaXun) of one template: pick one to edit, add/modify/delete them through
-''' ChaXun, and run the chosen one (汇总 or 追加 over the sub-tables picked by condition) into GridShow.
+''' ChaXun, and run the chosen one (汇总 or 追加 over the sub-tables picked in frm子表选择) into GridShow.
 ''' </summary>
 Public Class form查询选择
     Inherits System.Windows.Forms.Form
@@ -117,7 +117,7 @@ Public Class form查询选择
         End If
         Dim ff As ChaXun.fangfa汇总 = If(r("lei").ToString = "追加", ChaXun.fangfa汇总.zj追加汇总, ChaXun.fangfa汇总.jh汇总汇总)
         GridShow.Rows = 1
-        bCX.GetHuiZongTab汇总(r("bid").ToString, bMoBanBid, r("fanwei").ToString, ff, GridShow, CInt(Val(r("gudingrow").ToString)), r("xiaojifanwei").ToString, ChaXun.chaxue方法.t条件选择, Val(r("Xiaoji").ToString) <> 0, Val(r("HeTonglei").ToString) <> 0, r("morenxuanxiang").ToString, True, r("KongHangFanWei").ToString)
+        bCX.GetHuiZongTab汇总(r("bid").ToString, bMoBanBid, r("fanwei").ToString, ff, GridShow, CInt(Val(r("gudingrow").ToString)), r("xiaojifanwei").ToString, ChaXun.chaxue方法.z子表选择, Val(r("Xiaoji").ToString) <> 0, Val(r("HeTonglei").ToString) <> 0, r("morenxuanxiang").ToString, True, r("KongHangFanWei").ToString)
     End Sub
 
     Private Sub bCX_BiLi计算比例(ByVal blshu As String) Handles bCX.BiLi计算比例

@@ -212,7 +212,8 @@ CREATE TABLE [dbo].[BaoBiaoZiBiao] (
 	[ZhuangTai] [nvarchar] (255) NULL ,
 	[filebanben] [nvarchar] (255) NULL ,
 	[xitong] [nvarchar] (255) NULL ,
-	[ChuanJianTime] [datetime] NULL
+	[ChuanJianTime] [datetime] NULL ,
+	[beizhu] [nvarchar] (4000) NULL
 )
 GO
 
