@@ -38,9 +38,11 @@ Public Class GongShi公式向导
     End Sub
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
-        ' A new picker each time: it hides itself, and Mono never maps a hidden dialog shown again.
+        ' A new picker each time: it hides itself, and Mono never maps a hidden dialog shown again, nor
+        ' enables again the forms its ShowDialog disabled (that is done only when a dialog closes).
         Using bSelect As New select选择表
             bSelect.ShowDialog()
+            Me.Enabled = True
             If bSelect.bYes <> "" Then Insert("gettabcell(" & bSelect.bYes & ")")
         End Using
     End Sub
