@@ -20,7 +20,7 @@ Public Class frmchaxue查询
     Private Sub frmchaxue查询_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         '设置背景图片
         Try
-            Dim bbbb As New Bitmap(Application.StartupPath & "\96.jpg")
+            Dim bbbb As New Bitmap(IO.Path.Combine(Application.StartupPath, "96.jpg"))
             PictureBox1.BackgroundImage = bbbb
         Catch ex As Exception
             ' Loading continues after this message with no background image.
