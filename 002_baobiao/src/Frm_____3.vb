@@ -63,7 +63,7 @@ Public Class Frm存储表设置3
             drx = s.Show(Grid1.Cell(e.Row, e.Col).Text, JiBenXinXi.SelectGet.Get方法.show)
             If Not drx Is Nothing Then
 
-                Grid1.Cell(e.Row, 1).Text = drx(s.Gty.Col(TongYong.TongYongData.sx属性.名称)).ToString
+                Grid1.Cell(e.Row, 1).Text = drx(s.Gty.Col(TongYong.TongYongData.sx属性.名称列)).ToString
                 ' The Tag holds the 工号 and is the key that gets saved. The cell text is only the
                 ' display name.
                 Grid1.Cell(e.Row, 1).Tag = drx(s.Gty.Col(TongYong.TongYongData.sx属性.工号)).ToString
