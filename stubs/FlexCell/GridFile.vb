@@ -55,8 +55,10 @@ Partial Public Class Grid
         Return If(v, "1", "0")
     End Function
 
-    ' Writes the whole grid, content and formats, to a file.
+    ' Writes the whole grid, content and formats, to a file (asked for when the name is empty, as for the exports).
     Public Function SaveFile(fileName As String) As Boolean
+        fileName = AskFile(fileName, "FlexCell|*.flx")
+        If fileName Is Nothing Then Return False
         Dim w As New List(Of String) From {FileHeader, String.Join(vbTab, "Grid", Rows, Cols, FixedRows, FixedCols, FrozenRows, FrozenCols)}
         For c = 0 To Cols - 1
             Dim l = ColData(c)
