@@ -257,7 +257,9 @@ Partial Public Class Grid
         For Each k In charts.Keys.Where(Function(p) p.Y >= rowL.Count OrElse p.X >= colL.Count).ToList()
             charts.Remove(k)
         Next
-        Dim r = Math.Max(Math.Min(actRow, rowL.Count - 1), Math.Min(mFixedRows, rowL.Count - 1))
+        ' A grid emptied to its fixed rows keeps its active cell there when rows come again, so that
+        ' picking the first row raises RowColChange (frm管理权, frm权限共享 load a row's data on it).
+        Dim r = Math.Min(actRow, rowL.Count - 1)
         Dim c = Math.Max(Math.Min(actCol, colL.Count - 1), Math.Min(mFixedCols, colL.Count - 1))
         actRow = Math.Max(r, 0) : actCol = Math.Max(c, 0)
         selR1 = actRow : selR2 = actRow : selC1 = actCol : selC2 = actCol
