@@ -73,6 +73,15 @@ Public Class BaoBiaoTests
         Return f.Controls.OfType(Of FlexCell.Grid)().First()
     End Function
 
+    ' ShowTab on the 2024 sub-table, shown without the prompt on closing; g is its sheet, Grid1.
+    Private Function OpenSheet(ByRef g As FlexCell.Grid) As baobiao.ShowTab
+        Dim st As New baobiao.ShowTab(MoBanBid, "年=2024;")
+        st.gts退出时提示 = False
+        st.Show()
+        g = st.Controls.OfType(Of FlexCell.Grid)().First(Function(x) x.Name = "Grid1")
+        Return st
+    End Function
+
     ' Job 6: the formula engine computes a sheet (sum, round, if, a cell reference).
     <Fact>
     Public Sub FormulasOfASheetAreComputed()
@@ -217,10 +226,8 @@ Public Class BaoBiaoTests
     <Fact>
     Public Sub SheetSavedThenOpenedGivesBackItsCells()
         TemplateWithTwoSubTables()
-        Dim st As New baobiao.ShowTab(MoBanBid, "年=2024;")
-        st.gts退出时提示 = False
-        st.Show()
-        Dim g = st.Controls.OfType(Of FlexCell.Grid)().First(Function(x) x.Name = "Grid1")
+        Dim g As FlexCell.Grid = Nothing
+        Dim st = OpenSheet(g)
         Assert.Equal("7", g.Cell(2, 2).Text)
         Assert.Equal("14", g.Cell(4, 2).Text)
         ' Typing in a cell: the formula bar follows the editor, then the cell changes.
@@ -228,10 +235,8 @@ Public Class BaoBiaoTests
         g.Cell(3, 3).Text = "已核对"
         CType(st.Controls("ToolStrip1"), ToolStrip).Items("ToolStripButton7").PerformClick()
         st.Close()
-        Dim st2 As New baobiao.ShowTab(MoBanBid, "年=2024;")
-        st2.gts退出时提示 = False
-        st2.Show()
-        Dim g2 = st2.Controls.OfType(Of FlexCell.Grid)().First(Function(x) x.Name = "Grid1")
+        Dim g2 As FlexCell.Grid = Nothing
+        Dim st2 = OpenSheet(g2)
         Assert.Equal("已核对", g2.Cell(3, 3).Text)
         Assert.Equal("7", g2.Cell(2, 2).Text)
         st2.Close()
@@ -321,10 +326,8 @@ Public Class BaoBiaoTests
     <Fact>
     Public Sub NamePairsAreKeptAndReadByDyname()
         TemplateWithTwoSubTables()
-        Dim st As New baobiao.ShowTab(MoBanBid, "年=2024;")
-        st.gts退出时提示 = False
-        st.Show()
-        Dim g = st.Controls.OfType(Of FlexCell.Grid)().First(Function(x) x.Name = "Grid1")
+        Dim g As FlexCell.Grid = Nothing
+        Dim st = OpenSheet(g)
         g.Cell(3, 3).Tag = "=dyname(KH)"
         Dim t As New Timer With {.Interval = 300}
         AddHandler t.Tick, Sub()

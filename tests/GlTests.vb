@@ -107,55 +107,54 @@ Public Class SetGridTests
     End Sub
 End Class
 
+' gl against the SQL Server stand-in, through a connection of its own that is handed back afterwards.
 Public Class GlSettingsTests
+    Implements IDisposable
+    Private ReadOnly db As New SqlStandIn()
+    Private ReadOnly old As SqlClient.SqlConnection = gl.Module1.Conn
+
+    Public Sub New()
+        gl.Module1.Conn = New SqlClient.SqlConnection(db.ConnectionString)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        gl.Module1.Conn = old
+        db.Dispose()
+    End Sub
+
     <Fact>
     Public Sub SettingsRoundTripOnEditAndZtedit()
-        Using db As New SqlStandIn()
-            Dim old = gl.Module1.Conn
-            gl.Module1.Conn = New SqlClient.SqlConnection(db.ConnectionString)
-            Try
-                Dim g As New gl.gl(False)
-                ' edit: a new row, then the same row updated; a number names the column by position.
-                g.W("测试", "甲", "zhi3", "三")
-                Assert.Equal("三", g.R("测试", "甲", "zhi3"))
-                g.W("测试", "甲", "zhi3", "四")
-                Assert.Equal("四", g.R("测试", "甲", "3"))
-                Assert.Equal(1, g.GetDataTable("select * from edit where lei='测试'").Rows.Count)
-                ' An empty value clears the column; a row that is not there reads as "".
-                g.W("测试", "甲", "zhi3", "")
-                Assert.Equal("", g.R("测试", "甲", "zhi3"))
-                Assert.Equal("", g.R("测试", "乙", "zhi3"))
-                ' ztedit, for the seeded account set 001: with and without the year.
-                g.W("001", "2024", "编码规则", "部门", "zhi1", "2,2,2")
-                Assert.Equal("2,2,2", g.R("001", "2024", "编码规则", "部门", "zhi1"))
-                Assert.Equal("", g.R("001", "2025", "编码规则", "部门", "zhi1"))
-                g.W("001", "", "编码规则", "部门", "zhi1", "4,2")
-                Assert.Equal("4,2", g.R("001", "2024", "编码规则", "部门", "zhi1"))
-            Finally
-                gl.Module1.Conn = old
-            End Try
-        End Using
+        Dim g As New gl.gl(False)
+        ' edit: a new row, then the same row updated; a number names the column by position.
+        g.W("测试", "甲", "zhi3", "三")
+        Assert.Equal("三", g.R("测试", "甲", "zhi3"))
+        g.W("测试", "甲", "zhi3", "四")
+        Assert.Equal("四", g.R("测试", "甲", "3"))
+        Assert.Equal(1, g.GetDataTable("select * from edit where lei='测试'").Rows.Count)
+        ' An empty value clears the column; a row that is not there reads as "".
+        g.W("测试", "甲", "zhi3", "")
+        Assert.Equal("", g.R("测试", "甲", "zhi3"))
+        Assert.Equal("", g.R("测试", "乙", "zhi3"))
+        ' ztedit, for the seeded account set 001: with and without the year.
+        g.W("001", "2024", "编码规则", "部门", "zhi1", "2,2,2")
+        Assert.Equal("2,2,2", g.R("001", "2024", "编码规则", "部门", "zhi1"))
+        Assert.Equal("", g.R("001", "2025", "编码规则", "部门", "zhi1"))
+        g.W("001", "", "编码规则", "部门", "zhi1", "4,2")
+        Assert.Equal("4,2", g.R("001", "2024", "编码规则", "部门", "zhi1"))
     End Sub
-End Class
 
-Public Class FileSetTests
     <Fact>
     Public Sub StoredFileComesBackUnchanged()
-        Using db As New SqlStandIn()
-            Dim old = gl.Module1.Conn
-            gl.Module1.Conn = New SqlClient.SqlConnection(db.ConnectionString)
-            Dim src = IO.Path.GetTempFileName(), dst = IO.Path.GetTempFileName()
-            Try
-                Dim bytes As Byte() = {1, 2, 3, 4, 5, 6, 7, 8, 9, 10}
-                IO.File.WriteAllBytes(src, bytes)
-                Dim fs As New gl.FileSet文件控制("001", "", "", "附件", "消息", "")
-                Assert.Null(fs.AddFile("a.bin", src))
-                Assert.Equal("", fs.DownLoad下载("a.bin", dst))
-                Assert.Equal(bytes, IO.File.ReadAllBytes(dst))
-            Finally
-                gl.Module1.Conn = old
-                IO.File.Delete(src) : IO.File.Delete(dst)
-            End Try
-        End Using
+        Dim src = IO.Path.GetTempFileName(), dst = IO.Path.GetTempFileName()
+        Try
+            Dim bytes As Byte() = {1, 2, 3, 4, 5, 6, 7, 8, 9, 10}
+            IO.File.WriteAllBytes(src, bytes)
+            Dim fs As New gl.FileSet文件控制("001", "", "", "附件", "消息", "")
+            Assert.Null(fs.AddFile("a.bin", src))
+            Assert.Equal("", fs.DownLoad下载("a.bin", dst))
+            Assert.Equal(bytes, IO.File.ReadAllBytes(dst))
+        Finally
+            IO.File.Delete(src) : IO.File.Delete(dst)
+        End Try
     End Sub
 End Class
