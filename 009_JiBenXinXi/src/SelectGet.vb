@@ -36,7 +36,7 @@ Public Class SelectGet
     Public WithEvents Gty As TongYong.TongYongData
     Dim gllei As gl.gl
     ''' <summary>
-    ''' Gty must exist before setTongYong runs, because setTongYong writes into its columns.
+    ''' Gty starts as a blank lookup; setTongYong puts the named item's settings in its place.
     ''' </summary>
     Sub New(Optional ByVal qt其它项目名称 As String = "", Optional ByVal zx子项名 As String = "")
         Gty = New TongYong.TongYongData("")
