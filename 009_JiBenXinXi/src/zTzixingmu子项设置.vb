@@ -71,9 +71,10 @@ Public Class zTzixingmu子项设置
     Private Sub ToolStripButton4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton4.Click
         If TreeView1.SelectedNode Is Nothing Then Exit Sub
         If MsgBox("真的要删除吗？", MsgBoxStyle.YesNo Or MsgBoxStyle.Information, "提示") = MsgBoxResult.No Then Exit Sub
-        Dim s As String = bty.del(CStr(TreeView1.SelectedNode.Tag), False, "", False, TreeView1.SelectedNode.Text)
+        Dim bid As String = CStr(TreeView1.SelectedNode.Tag)
+        Dim s As String = bty.del(bid, False, "", False, TreeView1.SelectedNode.Text)
         If s <> "" Then MsgBox(s, MsgBoxStyle.Information, "提示") : Exit Sub
-        If b_bh = CStr(TreeView1.SelectedNode.Tag) Then b_bh = ""
+        If b_bh = bid Then b_bh = ""
         bty.showTree(TreeView1)
     End Sub
 
