@@ -123,11 +123,19 @@ L0:
                 Me.MdiChildren(0).Close()
             End If
         Loop
+        ' Cleared first, so a dialog closed without logging in leaves the session as it was.
+        G_ShuaXinXX = False
+        ' The old user's settings: the clock timer reads the new ones in while the dialog is up.
+        Dim jiu As gl.gl.g设置 = gllei.gShezhi公设置
         Dim c As New dengLu
         c.ShowDialog()
+        c.Dispose()
+        ' The old user's history row is ended as the exit does.
+        If G_ShuaXinXX Then bIpJianShi.RLiShiend历史写结束(gllei.GetIP(), G_MeTime.ToString("yyyy-MM-dd HH:mm:ss"), jiu.G_BanBen, jiu.G_zhangTao, jiu.G_zhangTaoName, jiu.G_yonghu, "", jiu.G_YongHuName, jiu.G_ZhuTi, jiu.G_ZhuTiName, gllei.GetIPName(), "应用了新的用户名", "")
         gllei.GetG_SheZhi得到设置()
         ' Trees and status bar are rebuilt only when the login dialog sets G_ShuaXinXX.
         If G_ShuaXinXX = True Then
+            DengLuHou登录后()
             w写登入信息()
             ' Same startup-screen choice as at the end of Time数据第一次加载. Keep the two in step.
             Select Case gllei.gShezhi公设置.g_GeXing用户个性化.g_dengLuJieMian打开时的界面
@@ -637,6 +645,7 @@ L0:
         Dim a As New dengLu
 
         a.ShowDialog()
+        a.Dispose()
         If G_ShuaXinXX = True Then
             gllei.GetG_SheZhi得到设置()
             w写登入信息()
@@ -656,6 +665,16 @@ L0:
         End If
 
 
+        DengLuHou登录后()
+
+        ' Set just under the 600 threshold so the first online record is written on the fifth tick
+        ' after this point rather than ten minutes later.
+        G_XiTongSetTimeip = 597
+
+    End Sub
+
+    ''' <summary>What the start-up login and 注销's login share, for the user just logged in.</summary>
+    Private Sub DengLuHou登录后()
         ' Backup and restore are shown only for the user named admin.
         If gllei.gShezhi公设置.G_yonghu = "admin" Then
             Me.备份数据库ToolStripMenuItem.Visible = True
@@ -667,10 +686,5 @@ L0:
 
         ' Uses the server-adjusted time, like the online records.
         bIpJianShi.RLiShi历史写开始(gllei.GetIP(), Now.AddSeconds(-G_TimeCha), gllei.gShezhi公设置.G_BanBen, gllei.gShezhi公设置.G_zhangTao, gllei.gShezhi公设置.G_zhangTaoName, gllei.gShezhi公设置.G_yonghu, "", gllei.gShezhi公设置.G_YongHuName, gllei.gShezhi公设置.G_ZhuTi, gllei.gShezhi公设置.G_ZhuTiName, gllei.GetIPName, "应用了新的用户名", "")
-
-        ' Set just under the 600 threshold so the first online record is written on the fifth tick
-        ' after this point rather than ten minutes later.
-        G_XiTongSetTimeip = 597
-
     End Sub
 End Class
