@@ -130,11 +130,11 @@ L0:
         Dim c As New dengLu
         c.ShowDialog()
         c.Dispose()
-        ' The old user's history row is ended as the exit does.
-        If G_ShuaXinXX Then bIpJianShi.RLiShiend历史写结束(gllei.GetIP(), G_MeTime.ToString("yyyy-MM-dd HH:mm:ss"), jiu.G_BanBen, jiu.G_zhangTao, jiu.G_zhangTaoName, jiu.G_yonghu, "", jiu.G_YongHuName, jiu.G_ZhuTi, jiu.G_ZhuTiName, gllei.GetIPName(), "应用了新的用户名", "")
         gllei.GetG_SheZhi得到设置()
         ' Trees and status bar are rebuilt only when the login dialog sets G_ShuaXinXX.
         If G_ShuaXinXX = True Then
+            ' The old user's history row is ended as the exit does.
+            bIpJianShi.RLiShiend历史写结束(gllei.GetIP(), G_MeTime.ToString("yyyy-MM-dd HH:mm:ss"), jiu.G_BanBen, jiu.G_zhangTao, jiu.G_zhangTaoName, jiu.G_yonghu, "", jiu.G_YongHuName, jiu.G_ZhuTi, jiu.G_ZhuTiName, gllei.GetIPName(), "应用了新的用户名", "")
             DengLuHou登录后()
             w写登入信息()
             ' Same startup-screen choice as at the end of Time数据第一次加载. Keep the two in step.
