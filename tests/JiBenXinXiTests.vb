@@ -36,6 +36,17 @@ Public Class JiBenXinXiTests
     End Sub
 
     <Fact>
+    Public Sub UserEntityChoiceIsReadAtNextLogin()
+        Dim sj As New gl.shuju数据控制
+        sj.Begin("yonghu", "Bid='u2'")
+        sj("zhangtao") = "001" : sj("Bid") = "u2" : sj("Nameid") = "u2" : sj("zhuti") = "zt1"
+        sj.update()
+        Dim yh As New JiBenXinXi.YongHu("001")
+        yh.HSZTbid("u2") = "zt2"
+        Assert.Equal("zt2", New JiBenXinXi.YongHu("001").HSZTbid("u2"))
+    End Sub
+
+    <Fact>
     Public Sub ZhangTaoLeiListsSeedSetAndDate()
         Dim zt As New JiBenXinXi.ZhangTaoLei
         Dim lb As New ListBox

@@ -247,7 +247,7 @@ Public Class YongHu
                         gllei.W("用户账户", "用户名", "zhi5", Zhi)
                     Else
                         If value <> "" Then
-                            WR(yhbid, "Zztid") = value
+                            WR(yhbid, "zhuti") = value
                         End If
                     End If
 
