@@ -1,5 +1,5 @@
 ' 011_shebei: the fixed-asset categories of Frm单据模板设置 (tree code 030102), through its own
-' button handlers, kept in the table the datatab rows 固定资产_分类 name.
+' button handlers, kept in the table the datatab rows 固定资产_分类 name, and a card layout kept on its category.
 Imports System.Data.SqlClient
 Imports System.Reflection
 Imports Xunit
@@ -17,6 +17,15 @@ Public Class ShebeiTests
         Return t
     End Function
 
+    ' Account set 001, entity zt1, user admin on the stand-in db, then the form opened.
+    Private Shared Function OpenOn(db As SqlStandIn) As shebei.Frm单据模板设置
+        gl.Conn.ConnectionString = db.ConnectionString
+        Dim s As New gl.gl.g设置
+        s.G_zhangTao = "001" : s.G_ZhuTi = "zt1" : s.G_nian = "2026" : s.G_yonghu = "admin"
+        gl.G_Shezhi = s
+        Return Open()
+    End Function
+
     Private Shared Function Open() As shebei.Frm单据模板设置
         Dim frm As New shebei.Frm单据模板设置
         frm.Show()
@@ -26,11 +35,7 @@ Public Class ShebeiTests
     <Fact>
     Public Sub CategoryAddEditDelete()
         Using db As New SqlStandIn()
-            gl.Conn.ConnectionString = db.ConnectionString
-            Dim s As New gl.gl.g设置
-            s.G_zhangTao = "001" : s.G_ZhuTi = "zt1" : s.G_nian = "2026" : s.G_yonghu = "admin"
-            gl.G_Shezhi = s
-            Dim frm = Open()
+            Dim frm = OpenOn(db)
             Try
                 ' 增加 then 保存
                 Click(frm, "Button1_Click")
@@ -63,6 +68,43 @@ Public Class ShebeiTests
                 tv.SelectedNode = tv.Nodes(0)
                 Click(frm, "Button3_Click")
                 Assert.Equal(0, Rows(db.ConnectionString).Rows.Count)
+            Finally
+                frm.Dispose()
+                gl.Conn.Close()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CardLayoutSavedOnChosenCategory()
+        Using db As New SqlStandIn()
+            Dim frm = OpenOn(db)
+            Try
+                Click(frm, "Button1_Click")
+                CType(Ctl(frm, "TextBox1"), TextBox).Text = "01"
+                CType(Ctl(frm, "TextBox2"), TextBox).Text = "房屋"
+                Click(frm, "Button4_Click")
+                ' The 模板设置 tab's category box, filled as its picker fills it
+                frm.GetType().GetField("bty1", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frm).Text直接显示已绑定信息(Rows(db.ConnectionString).Rows(0)("bid").ToString)
+                Dim g = CType(Ctl(frm, "Grid2"), FlexCell.Grid)
+                g.Rows = 3 : g.Cols = 3
+                g.Cell(1, 1).Tag = "f1,,w|80" : g.Cell(2, 2).Tag = "f2,,w|60"
+                Click(frm, "Button12_Click")
+                Assert.Equal("f1,,w|80[<>]f2,,w|60", Rows(db.ConnectionString).Rows(0)("Zhi2").ToString)
+                g.Cell(2, 2).Tag = ""
+                Click(frm, "Button12_Click")
+                Assert.Equal("f1,,w|80", Rows(db.ConnectionString).Rows(0)("Zhi2").ToString)
+
+                ' 修改 then 保存 on the first tab still writes that category, and keeps its layout.
+                Dim tv = CType(Ctl(frm, "TreeView1"), TreeView)
+                tv.SelectedNode = tv.Nodes(0)
+                Click(frm, "Button2_Click")
+                CType(Ctl(frm, "TextBox2"), TextBox).Text = "房屋建筑物"
+                Click(frm, "Button4_Click")
+                Dim t = Rows(db.ConnectionString)
+                Assert.Equal(1, t.Rows.Count)
+                Assert.Equal("房屋建筑物", t.Rows(0)("name").ToString)
+                Assert.Equal("f1,,w|80", t.Rows(0)("Zhi2").ToString)
             Finally
                 frm.Dispose()
                 gl.Conn.Close()

@@ -402,6 +402,17 @@ Public Class Frm单据模板设置
 
     Private Sub Button12_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button12.Click
         If TextBox8.Tag <> "" Then
+            ' The layout the preview shows is kept in the chosen category's own row (Zhi2, which
+            ' the category rows leave unused); saving again replaces it.
+            Dim bKZKJ写控件 As New K写入控件
+            Dim cmd As SqlClient.SqlCommand = gllei.NewCommand("update XiangMuMingXi set Zhi2=@p0 where XiangMuName='固定资产分类' and bid=@p1", bKZKJ写控件.GridToText(Grid2), bty1.GetTagZhi(CStr(TextBox8.Tag), 1))
+            Try
+                If cmd.Connection.State = ConnectionState.Closed Then cmd.Connection.Open()
+                cmd.ExecuteNonQuery()
+            Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Information, "提示")
+            End Try
+            cmd.Connection.Close()
         End If
     End Sub
 End Class
