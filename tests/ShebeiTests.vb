@@ -84,6 +84,10 @@ Public Class ShebeiTests
                 CType(Ctl(frm, "TextBox1"), TextBox).Text = "01"
                 CType(Ctl(frm, "TextBox2"), TextBox).Text = "房屋"
                 Click(frm, "Button4_Click")
+                ' 修改 on the first tab before the layout is saved; its 保存 comes after.
+                Dim tv = CType(Ctl(frm, "TreeView1"), TreeView)
+                tv.SelectedNode = tv.Nodes(0)
+                Click(frm, "Button2_Click")
                 ' The 模板设置 tab's category box, filled as its picker fills it
                 frm.GetType().GetField("bty1", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frm).Text直接显示已绑定信息(Rows(db.ConnectionString).Rows(0)("bid").ToString)
                 Dim g = CType(Ctl(frm, "Grid2"), FlexCell.Grid)
@@ -95,10 +99,7 @@ Public Class ShebeiTests
                 Click(frm, "Button12_Click")
                 Assert.Equal("f1,,w|80", Rows(db.ConnectionString).Rows(0)("Zhi2").ToString)
 
-                ' 修改 then 保存 on the first tab still writes that category, and keeps its layout.
-                Dim tv = CType(Ctl(frm, "TreeView1"), TreeView)
-                tv.SelectedNode = tv.Nodes(0)
-                Click(frm, "Button2_Click")
+                ' The first tab's 保存 still writes that category, and keeps the latest layout.
                 CType(Ctl(frm, "TextBox2"), TextBox).Text = "房屋建筑物"
                 Click(frm, "Button4_Click")
                 Dim t = Rows(db.ConnectionString)

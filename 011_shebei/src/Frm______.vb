@@ -405,10 +405,14 @@ Public Class Frm单据模板设置
             ' The layout the preview shows is kept in the chosen category's own row (Zhi2, which
             ' the category rows leave unused); saving again replaces it.
             Dim bKZKJ写控件 As New K写入控件
-            Dim cmd As SqlClient.SqlCommand = gllei.NewCommand("update XiangMuMingXi set Zhi2=@p0 where XiangMuName='固定资产分类' and bid=@p1", bKZKJ写控件.GridToText(Grid2), bty1.GetTagZhi(CStr(TextBox8.Tag), 1))
+            Dim bid As String = bty1.GetTagZhi(CStr(TextBox8.Tag), 1)
+            Dim bGridText As String = bKZKJ写控件.GridToText(Grid2)
+            Dim cmd As SqlClient.SqlCommand = gllei.NewCommand("update XiangMuMingXi set Zhi2=@p0 where XiangMuName='固定资产分类' and bid=@p1", bGridText, bid)
             Try
                 If cmd.Connection.State = ConnectionState.Closed Then cmd.Connection.Open()
                 cmd.ExecuteNonQuery()
+                ' The first tab's 保存 writes the row its 修改 loaded, so a 修改 of this category takes the new layout too.
+                If bty1ms = bid Then bty1.GBRow("Zhi2") = bGridText
             Catch ex As Exception
                 MsgBox(ex.Message, MsgBoxStyle.Information, "提示")
             End Try
