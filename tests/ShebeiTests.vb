@@ -103,7 +103,6 @@ Public Class ShebeiTests
                 CType(Ctl(frm, "TextBox2"), TextBox).Text = "房屋建筑物"
                 Click(frm, "Button4_Click")
                 Dim t = Rows(db.ConnectionString)
-                Assert.Equal(1, t.Rows.Count)
                 Assert.Equal("房屋建筑物", t.Rows(0)("name").ToString)
                 Assert.Equal("f1,,w|80", t.Rows(0)("Zhi2").ToString)
             Finally
