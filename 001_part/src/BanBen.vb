@@ -21,9 +21,9 @@ Public Class BanBen
     End Property
     Public Sub WFlieTodata(ByVal lujing As String, ByVal UpdateLuJing As String, ByVal ShuoMing As String, ByVal RuanJianMing As String, ByVal BanBen As String)
 
-        Dim fsr As New IO.FileStream(lujing, IO.FileMode.Open, IO.FileAccess.Read)
+        Using fsr As New IO.FileStream(lujing, IO.FileMode.Open, IO.FileAccess.Read)
 
-        Dim myByte(fsr.Length) As Byte
+        Dim myByte(fsr.Length - 1) As Byte
         fsr.Read(myByte, 0, Int(fsr.Length))
         Dim fn As String
         fn = IO.Path.GetFileName(lujing)
@@ -61,6 +61,7 @@ Public Class BanBen
             SqlAdp.Update(gDataSet, "b")
             MsgBox("修改成功！")
         End If
+        End Using
 
     End Sub
     Public Sub LieBiao(ByVal myListView As ListView, ByVal RuanJianMing As String, ByVal BanBen As String)

@@ -27,7 +27,7 @@ Public Class Gengxinglei
                 If Not IsDBNull(dt.Rows(i)("shuju")) Then
                     shuju = dt.Rows(i)("shuju")
                     chang = shuju.Length
-                    ' BanBen.WFlieTodata stores the file with one trailing byte more (Dim myByte(fsr.Length));
+                    ' Rows stored by older versions of BanBen.WFlieTodata hold one trailing byte more;
                     ' Filesize holds the file's own length.
                     If Val(dt.Rows(i)("Filesize").ToString) > 0 And Val(dt.Rows(i)("Filesize").ToString) < chang Then
                         chang = CInt(Val(dt.Rows(i)("Filesize").ToString))
