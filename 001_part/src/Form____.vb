@@ -140,8 +140,14 @@ Public Class Form数据维护
             dtu.Rows.Add(row)
         Next
         If Conn.State = ConnectionState.Closed Then Conn.Open()
-        da.Update(dtu)
-        Conn.Close()
+        Try
+            da.Update(dtu)
+        Catch ex As Exception
+            MsgBox(Err.Description, 48, "出错")
+            Exit Sub
+        Finally
+            Conn.Close()
+        End Try
         MsgBox("保存成功！共保存数据" & Btab.Rows.Count.ToString & "条。", vbOKOnly, "提示")
 
     End Sub
