@@ -26,7 +26,7 @@ Public Class KongZhi
             If bxret = vbYes Then
                 Dim ii As Integer
 
-                For ii = 0 To Me.MdiParent.MdiChildren.Length - 1
+                For ii = Me.MdiParent.MdiChildren.Length - 1 To 0 Step -1
                     ' This window is told apart from the other MDI children only by its Text
                     ' "主窗口"; changing that caption makes the loop close this form too.
                     If Me.MdiParent.MdiChildren(ii).Text <> "主窗口" Then Me.MdiParent.MdiChildren(ii).Close()
@@ -382,7 +382,7 @@ Public Class KongZhi
         bShow欢迎 = True
         If Panel3.Width > Panel2.Width Then
             Panel3.Left = Panel2.Width - Panel3.Width
-        ElseIf Panel3.Left <= Panel2.Width - Panel3.Width - 2 Then
+        ElseIf Panel3.Left <= Panel2.Width - Panel3.Width + 2 Then
             Panel3.Left = Panel2.Width - Panel3.Width
             Tiem特效.Enabled = False
             Exit Sub
@@ -410,10 +410,12 @@ Public Class KongZhi
 
     Private Sub Panel3_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Panel3.Paint
         Dim bxcanvas As Graphics
-        bxcanvas = Panel3.CreateGraphics() '初始化Graphics对象
+        bxcanvas = e.Graphics '初始化Graphics对象
         ' Y midway between Label2 and Label3. Example: 67 + 16 + (113 - 67 - 16) / 2 = 98.
         Dim bxy As Integer = Label2.Top + Label2.Height + (Label3.Top - Label2.Top - Label2.Height) / 2
-        bxcanvas.DrawLine(New Pen(Color.Blue, 1), 4, bxy, Panel3.ClientSize.Width - 8, bxy)
+        Using bxpen As New Pen(Color.Blue, 1)
+            bxcanvas.DrawLine(bxpen, 4, bxy, Panel3.ClientSize.Width - 8, bxy)
+        End Using
     End Sub
 
     Sub show我的消息显示()
