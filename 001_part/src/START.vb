@@ -200,6 +200,8 @@ L0:
         Me.ToolStripStatusLabel7.Text = "服务器时间：" & G_MeTime.ToString("yyyy-MM-dd HH:mm:ss")
         ' Width follows the measured text plus 100 pixels of padding.
         Me.ToolStripStatusLabel7.Width = g.MeasureString(Me.ToolStripStatusLabel7.Text, newFont).Width + 100
+        g.Dispose()
+        newFont.Dispose()
 
         gllei.GetG_SheZhi得到设置()
         If gllei.gShezhi公设置.G_zhangTaoName.ToString <> "" Then
@@ -326,7 +328,7 @@ L0:
             End If
             If aTb1.Rows(i)("zhangtaoquanxian").ToString = "所有用户可见" Then bh = True
             If bh = False Then
-                If bianma类.MoJi(aTb1.Rows(i)("bianhao").ToString, aTb1, "bianhao", "2,2,2,2") = True Then aTb1.Rows(i)("bianhao") = ""
+                If bianma类.MoJi(aTb1.Rows(i)("bianhao").ToString, aTb1, "bianhao", "2,2,2,2,2") = True Then aTb1.Rows(i)("bianhao") = ""
             End If
             If aTb1.Rows(i)("zhangtaoquanxian").ToString = "公共版隐藏" Then
                 If gllei.gShezhi公设置.G_GongGongOrKaifa = "1" Then
