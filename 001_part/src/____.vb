@@ -194,9 +194,9 @@ Public Class zhuanghuan
         bOpenFile.Filter = "数据库文件|*.mdb|文本文件|*.txt|集团管控专用文件|*.JTGK"
         If bOpenFile.ShowDialog = Windows.Forms.DialogResult.OK Then
             If bOpenFile.FileName <> "" Then
-                ' The comparison is case-sensitive, and every other extension is read as the text
+                ' The comparison ignores case, and every other extension is read as the text
                 ' format. Cancelling returns Nothing.
-                If System.IO.Path.GetExtension(bOpenFile.FileName) = ".mdb" Then
+                If String.Equals(System.IO.Path.GetExtension(bOpenFile.FileName), ".mdb", StringComparison.OrdinalIgnoreCase) Then
                     Return accessToDatatab(bOpenFile.FileName, MiMa, dataTabName, sqlWhere)
                 Else
                     Return TextToDatatab(bOpenFile.FileName)
@@ -233,6 +233,7 @@ Public Class zhuanghuan
             AccConn.Dispose()
             Return Btab
         Catch ex As Exception
+            If AccConn IsNot Nothing Then AccConn.Dispose()
             MsgBox("打开数据库出错 。 " & Err.Description, MsgBoxStyle.Exclamation, "提示")
             Exit Function
         End Try
