@@ -26,6 +26,7 @@ Public Class frm创建数据库
         sSqlDataSource = csb.ConnectionString         'master为默认   
         cnSc如果连接 = New SqlConnection(sSqlDataSource)   '实例化SqlCmd连接
         Try
+        Try
             If Not cnSc如果连接.State = ConnectionState.Open Then cnSc如果连接.Open()
 
         Catch ex As Exception
@@ -59,7 +60,7 @@ Public Class frm创建数据库
             ' backup must hold files with those names whatever database name is chosen. For folder
             ' D:\data\ and name ABC, the files become D:\data\ABC_Data.mdf and
             ' D:\data\ABC_Log.ldf.
-            sSqlDataSource = " RESTORE DATABASE @db FROM DISK=@disk with move 'JiTuanGuanKong_Data' to @data ,move 'JiTuanGuanKong_Log' to @log "
+            sSqlDataSource = " RESTORE DATABASE @db FROM DISK=@disk with move 'JiTuanGuanKong_Data' to @data ,move 'JiTuanGuanKong_Log' to @log ,replace "
             sm = New SqlCommand(sSqlDataSource, cnSc如果连接)
             sm.Parameters.AddWithValue("@db", Trim(TextBox4.Text))
             sm.Parameters.AddWithValue("@disk", TextBox1.Text)
@@ -74,12 +75,12 @@ Public Class frm创建数据库
             cnStrCmd = "CREATE DATABASE  [" + Replace(Trim(TextBox4.Text), "]", "]]") + "]"
             scm = New SqlCommand(cnStrCmd, cnSc如果连接)
             Try
-                scm.ExecuteNonQuery()
+                If dt.Rows.Count = 0 Then scm.ExecuteNonQuery()
             Catch ex As Exception
                 MsgBox(Err.Description)
                 Exit Sub
             End Try
-            ' REPLACE lets the restore overwrite the empty database just created.
+            ' REPLACE lets the restore overwrite the empty database just created, or the existing one.
             sSqlDataSource = " RESTORE DATABASE @db FROM DISK=@disk with replace "
             sm = New SqlCommand(sSqlDataSource, cnSc如果连接)
             sm.Parameters.AddWithValue("@db", Trim(TextBox4.Text))
@@ -93,6 +94,9 @@ Public Class frm创建数据库
             MsgBox("成功创建完成！", MsgBoxStyle.Information, "提示")
         Catch ex As Exception
             MsgBox(Err.Description)
+        End Try
+        Finally
+            cnSc如果连接.Dispose()
         End Try
     End Sub
 
