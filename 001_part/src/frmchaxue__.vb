@@ -183,7 +183,7 @@ Public Class frmchaxue查询
         ' LinkLabel1 is right-aligned 10 px from the edge, and LinkLabel2 is placed left of it.
         Me.LinkLabel1.Left = Me.Label1.Width - Me.LinkLabel1.Width - 10
         Me.LinkLabel2.Top = Me.LinkLabel1.Top
-        Me.LinkLabel2.Left = Me.LinkLabel1.Left - Me.LinkLabel1.Width - 10
+        Me.LinkLabel2.Left = Me.LinkLabel1.Left - Me.LinkLabel2.Width - 10
 
 
         Me.Grid1.Width = Me.ClientSize.Width - Me.Grid1.Left - 6
@@ -204,6 +204,8 @@ Public Class frmchaxue查询
         Me.PictureBox2.Width = Me.Panel1.ClientSize.Width
         ' 实例化Bitmap类，定义图片的宽和高
         Dim bt As New Bitmap(Me.Panel1.Width, Me.Panel1.Height)
+        Dim oldBt1 As Image = Me.Panel1.BackgroundImage
+        Dim oldBt2 As Image = Me.PictureBox2.BackgroundImage
 
         Dim newGraph As Graphics = Graphics.FromImage(bt)
 
@@ -211,9 +213,12 @@ Public Class frmchaxue查询
         ' transparent over PictureBox1. The source rectangle is in image pixels. For example,
         ' Panel1 at (0,30) sized 207x500 takes image pixels x 0–206, y 30–529.
         newGraph.DrawImage(PictureBox1.BackgroundImage, 0, 0, New Rectangle(Me.Panel1.Left, Me.Panel1.Top, Me.Panel1.Width, Me.Panel1.Height), GraphicsUnit.Pixel)
+        newGraph.Dispose()
 
         Me.PictureBox2.BackgroundImage = bt
         Me.Panel1.BackgroundImage = bt
+        If oldBt1 IsNot Nothing Then oldBt1.Dispose()
+        If oldBt2 IsNot Nothing AndAlso oldBt2 IsNot oldBt1 Then oldBt2.Dispose()
     End Sub
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
@@ -289,6 +294,7 @@ Public Class frmchaxue查询
             HS汇总 = False
             Label1.Text = "无内容"
             Me.UseWaitCursor = False
+            Exit Function
         End If
 
         HS汇总 = True
@@ -571,6 +577,12 @@ Public Class frmchaxue查询
     Private Sub TSshow加入透视(ByVal sender As System.Object, ByVal e As System.EventArgs)
         ' Each summary or single-table open replaces whatever pivot controls the previous run
         ' moved into Panel2.
+        While Me.SplitContainer1.Panel2.Controls.Count > 0
+            Me.SplitContainer1.Panel2.Controls(0).Dispose()
+        End While
+        TsGrid = Nothing
+        btslabel2 = Nothing
+        btstextbox1 = Nothing
         Me.SplitContainer1.Panel2.Controls.Clear()
         bForm透视查询 = New baobiao.Form透视查询(bMobanRow, "a1", bJlNew约束条件for明细)
         bForm透视查询.Visible = False
@@ -661,6 +673,7 @@ Public Class frmchaxue查询
                     End If
                 Else
                     MsgBox("表的模板已不存在", MsgBoxStyle.Information, "提示")
+                    Exit Sub
                 End If
             Else
                 MsgBox("表已不存在", MsgBoxStyle.Information, "提示")
