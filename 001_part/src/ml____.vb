@@ -102,6 +102,7 @@ Public Class ml命令设置
                 If b <> "" Then      '' 删除时不检查命令被引用的情况
                     MsgBox(b)
                 Else
+                    Label7.Text = "增加"
                     bEditbid = ""
                 End If
             End If
