@@ -121,7 +121,7 @@ Public Class ChaXun
         ' In condition mode GetSql returns only a WHERE clause. In sub-table mode it returns a
         ' full UNION query.
         If Chafangfa方法 = chaxue方法.t条件选择 Then
-            bb = gllei.GetDataTable("select row,col,text from " & btt & " where " & strSql)
+            bb = gllei.GetDataTable("select row,col,text,tiaoJian from " & btt & " where " & strSql)
         Else
             bb = gllei.GetDataTable(strSql)
         End If
@@ -426,7 +426,7 @@ Public Class ChaXun
                 frm.LoadShow()
                 ' Row 0 is the header, so at least two rows are needed before any condition item
                 ' exists.
-                If frm.Grid1.Rows - 1 < 1 Then MsgBox("没有条件项目", MsgBoxStyle.Information, "提示") : Exit Function
+                If frm.Grid1.Rows - 1 < 1 Then MsgBox("没有条件项目", MsgBoxStyle.Information, "提示") : frm.Dispose() : Exit Function
                 If mr查询默认条件 <> "" Then
                     Dim tiaojian2 As String = lk.SetOrGet属性("汇总", "条件")
                     If tiaojian2 <> "" Then
@@ -439,7 +439,7 @@ Public Class ChaXun
 
                 frm.ShowDialog()
 
-                If Not frm.GSelectYes Then Exit Function
+                If Not frm.GSelectYes Then frm.Dispose() : Exit Function
                 Dim strtj As String = ""
                 For sj = 1 To frm.Grid1.Rows - 1
                     If strtj = "" Then
@@ -484,6 +484,7 @@ Public Class ChaXun
                         End If
                     End If
                 Next
+                frm.Dispose()
                 ' LIKE is used only when a wildcard is present. Otherwise the whole condition
                 ' string must match exactly.
                 If tiaojian返回条件 <> "" Then
@@ -544,6 +545,7 @@ Public Class ChaXun
                 Else
                     yobzh = yy已有子表号
                 End If
+                frm.Dispose()
 
 
                 If yobzh <> "" Then
