@@ -131,6 +131,7 @@ Public Class Form1
                     End If
                 Else
                     MsgBox("表的模板已不存在", vbInformation, "提示")
+                    Exit Sub
                 End If
             Else
                 MsgBox("表已不存在", vbInformation, "提示")
@@ -147,6 +148,7 @@ Public Class Form1
                 frmshu = frmshu + 1
                 If frmshu > 10000 Then
                     MsgBox("不可以再进行打开，最多可以打开10000次，你可以退出本窗口，再打开。", MsgBoxStyle.Information, "提示")
+                    frmshu = frmshu - 1
                     Exit Sub
                 End If
                 bxfrm(frmshu) = New ShowTab(btmpbid, btmps, "", "")

@@ -297,6 +297,7 @@ Public Class frm我的报表
         frmshu = frmshu + 1
         If frmshu > 10000 Then
           MsgBox("不可以再进行打开，最多可以打开10000次，你可以退出本窗口，再打开。", MsgBoxStyle.Information, "提示")
+          frmshu = frmshu - 1
           Exit Sub
         End If
 
