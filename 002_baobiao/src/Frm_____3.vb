@@ -171,7 +171,7 @@ Public Class Frm存储表设置3
         End If
         Dim sqlstr As String
 
-        sqlstr = "    CREATE TABLE [dbo].[BaoBiaoShuJu" & Trim(TextBox2.Text) & "] (" & _
+        sqlstr = "    CREATE TABLE [dbo].[BaoBiaoShuJu" & Replace(Trim(TextBox2.Text), "]", "]]") & "] (" & _
         "	 [Id] [bigint] IDENTITY (1, 1) NOT NULL ," & _
         "	[baobiaoBid] [varchar] (50) COLLATE Chinese_PRC_CI_AS NULL ," & _
         "[row] [bigint] NULL ," & _
@@ -192,12 +192,12 @@ Public Class Frm存储表设置3
         "[bieMing] [varchar] (50) COLLATE Chinese_PRC_CI_AS NULL ," & _
         "[zhangtao] [varchar] (50) COLLATE Chinese_PRC_CI_AS NULL " & _
         ")"
-        sqlstr = sqlstr & " alter table BaoBiaoShuJu" & Trim(TextBox2.Text) & " add primary key (id)"
+        sqlstr = sqlstr & " alter table [BaoBiaoShuJu" & Replace(Trim(TextBox2.Text), "]", "]]") & "] add primary key (id)"
 
         ' Index names only need to be unique per table in SQL Server, so every BaoBiaoShuJu table
         ' can reuse these names.
-        sqlstr = sqlstr & " CREATE NONCLUSTERED INDEX IX_BaoBiaoShuJu ON BaoBiaoShuJu" & Trim(TextBox2.Text) & "(baobiaoBid,row,col,tiaoJian,Nian,yue,ri,bieMing)"
-        sqlstr = sqlstr & " CREATE NONCLUSTERED INDEX IX_BaoBiaoShuJu_1 ON BaoBiaoShuJu" & Trim(TextBox2.Text) & "(baobiaoBid,row,col,tiaoJian)"
+        sqlstr = sqlstr & " CREATE NONCLUSTERED INDEX IX_BaoBiaoShuJu ON [BaoBiaoShuJu" & Replace(Trim(TextBox2.Text), "]", "]]") & "](baobiaoBid,row,col,tiaoJian,Nian,yue,ri,bieMing)"
+        sqlstr = sqlstr & " CREATE NONCLUSTERED INDEX IX_BaoBiaoShuJu_1 ON [BaoBiaoShuJu" & Replace(Trim(TextBox2.Text), "]", "]]") & "](baobiaoBid,row,col,tiaoJian)"
 
 
         Dim cmd As SqlClient.SqlCommand = New SqlClient.SqlCommand(sqlstr, Conn)
