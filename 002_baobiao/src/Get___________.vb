@@ -61,11 +61,11 @@ Public Class Get返回设置的匹配保存规则
         Else
             Tab日匹配分类 = bxt.GetTab三列("日分类")
             If Tab日匹配分类.Rows.Count > 0 Then
-                ' Rnd() is below 1, so with 5 rows Int(4 * Rnd()) gives 0 to 3.
-                Dim ii As Integer = Int((Tab日匹配分类.Rows.Count - 1) * Rnd())
+                ' Rnd() is below 1, so with 5 rows Int(5 * Rnd()) gives 0 to 4.
+                Dim ii As Integer = Int(Tab日匹配分类.Rows.Count * Rnd())
                 If Tab日匹配分类.Rows(ii).Item("value").ToString = "" Then
                     ' An empty value gets one redraw, then falls back to the 默认 setting.
-                    ii = Int((Tab日匹配分类.Rows.Count - 1) * Rnd())
+                    ii = Int(Tab日匹配分类.Rows.Count * Rnd())
 
                     If Tab日匹配分类.Rows(ii).Item("value").ToString = "" Then
 
@@ -110,15 +110,15 @@ Public Class Get返回设置的匹配保存规则
                 Str默认(i) = gllei.ts.QuShu(sz, i)
             Next i
 
-            ' Rnd() is below 1, so the index stays below i_Zushu and inside the array.
-            s_Rnd = Str默认(Int(Rnd() * i_Zushu))
+            ' Rnd() is below 1, so the index stays from 1 to i_Zushu and inside the array.
+            s_Rnd = Str默认(Int(Rnd() * i_Zushu) + 1)
 
             ' 排除空的默认单位  以避免会发生空单位 表 的匹配 
             If Trim(s_Rnd) = "" Then
                 ' There are at most two redraws, so an empty value can still be returned.
-                s_Rnd = Str默认(Int(Rnd() * i_Zushu))
+                s_Rnd = Str默认(Int(Rnd() * i_Zushu) + 1)
                 If Trim(s_Rnd) = "" Then
-                    s_Rnd = Str默认(Int(Rnd() * i_Zushu))
+                    s_Rnd = Str默认(Int(Rnd() * i_Zushu) + 1)
                 End If
 
             End If
