@@ -1437,7 +1437,7 @@ Public Class MoBanAndZiBiao
                 If FanWeiText = "" Then
                     '  自动范围内的内容
                     For iii As Integer = 0 To bb.Rows.Count - 1
-                        If Val(bb.Rows(iii)("row").ToString < Grid1.Rows) And Val(bb.Rows(iii)("col").ToString) < Grid1.Cols Then
+                        If Val(bb.Rows(iii)("row").ToString) < Grid1.Rows And Val(bb.Rows(iii)("col").ToString) < Grid1.Cols Then
                             Grid1.Cell(Val(bb.Rows(iii)("row").ToString), Val(bb.Rows(iii)("col").ToString)).Text = bb.Rows(iii)("text").ToString
                             Grid1.Cell(Val(bb.Rows(iii)("row").ToString), Val(bb.Rows(iii)("col").ToString)).Tag = bb.Rows(iii)("tag").ToString
                         End If
