@@ -472,7 +472,7 @@ Partial Public Class ShowTab
                 If Grid1.Cell(i, j).Tag <> "" Then
                     ' The match ignores case, so GetTabCell( and gettabcell( both count.
                     If InStr(Grid1.Cell(i, j).Tag.ToLower, "gettabcell(") > 0 Then
-                        ig = gllei.ts.AddTextTo串中无就增加(ig, bb.ExcelMode(j) & Str(i.ToString))
+                        ig = gllei.ts.AddTextTo串中无就增加(ig, bb.ExcelMode(j) & i.ToString)
                     End If
 
                 End If
