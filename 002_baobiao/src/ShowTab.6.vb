@@ -369,6 +369,7 @@ Partial Public Class ShowTab
         If sR = "" Then Exit Sub
         ' Val gives 0 for non-numeric input, so that input is rejected by the lower bound. An
         ' unchanged count is skipped.
+        If Math.Abs(Val(sR)) > 10000000 Then Exit Sub
         iValue = Val(sR)
         If iValue = Me.Grid1.Rows Or iValue < 1 Or iValue > 10000000 Then
             Exit Sub
@@ -384,6 +385,7 @@ Partial Public Class ShowTab
         If sC = "" Then Exit Sub
         ' The same rules apply as for rows: the value must be in 1 to 10,000,000 and different
         ' from the current count.
+        If Math.Abs(Val(sC)) > 10000000 Then Exit Sub
         iValue = Val(sC)
         If iValue = Me.Grid1.Cols Or iValue < 1 Or iValue > 10000000 Then
             Exit Sub
@@ -671,6 +673,7 @@ Partial Public Class ShowTab
         tz通知()
         附加显示情况("未完成")
         Me.Grid1.Locked = False
+        Me.TextBox1.ReadOnly = Me.Grid1.Cell(Me.Grid1.Selection.FirstRow, Me.Grid1.Selection.FirstCol).Locked
         Me.bZiBiaoRow = bxmoban.Getzibiaorow(Me.gbtabNamebid, Me.bJLTiaoJian)
         Me.Label1.Text = "已标记为未完成"
 
@@ -741,8 +744,8 @@ Partial Public Class ShowTab
                 End If
             Next
         Next
-        Me.Grid1.Refresh()
         Me.Grid1.AutoRedraw = True
+        Me.Grid1.Refresh()
     End Sub
 
 End Class
