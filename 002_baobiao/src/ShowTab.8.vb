@@ -306,6 +306,7 @@ Partial Public Class ShowTab
         obj.bxfilelei.Max文件上限 = 1048576
         obj.bxfilelei.Max系统上限 = 1048576
         obj.ShowDialog()
+        obj.Dispose()
     End Sub
 
     Private Sub ToolStripButton2_Click_1(sender As Object, e As EventArgs) Handles ToolStripButton2.Click
@@ -325,6 +326,7 @@ Partial Public Class ShowTab
                 ToolStripButton2.Visible = True
                 ToolStripButton2.Text = obj.bxfilelei.GetCount("", "", "").ToString & "个附件"
             End If
+            obj.Dispose()
         Else
             ToolStripButton2.Text = "附件"
             ToolStripButton2.Visible = True
@@ -367,6 +369,7 @@ Partial Public Class ShowTab
         If bTuBiaoSet图表设置 <> frm.bgset已设置内容 Then
             bTuBiaoSet图表设置 = frm.bgset已设置内容
         End If
+        frm.Dispose()
         If str <> "" Then
             Dim id, bzhi As String
             bxml = New TextSet.XMLfast类似(str, "|<|>|#|;", "|#>>")
@@ -528,6 +531,7 @@ Partial Public Class ShowTab
         If b寻找的公式 = "" Then
             Exit Sub
         End If
+        bys取消标亮()
         For rr = 1 To Grid1.Rows - 1
             For cc = 1 To Grid1.Cols - 1
                 Grid记录别名.Cell(rr, cc).BackColor = Grid1.Cell(rr, cc).BackColor
