@@ -70,6 +70,7 @@ Partial Public Class ShowTab
         Dim frm说明 As New MoBan模板说明
         ' With no template row there is nothing to show, so the dialog is never opened.
         If bJLMoBanRow Is Nothing Then
+            frm说明.Dispose()
             Exit Sub
         End If
 
@@ -87,6 +88,8 @@ Partial Public Class ShowTab
             frm说明.ShowDialog()
         Catch ex As Exception
             MsgBox("出错，不可以查看，请联系管理员！" & Err.Description, MsgBoxStyle.Exclamation, "提示出错")
+        Finally
+            frm说明.Dispose()
         End Try
 
     End Sub
@@ -101,8 +104,12 @@ Partial Public Class ShowTab
         ' Now正粘贴 is True only for the duration of the PasteData call.
         Now正粘贴 = True
 
-        Grid1.Selection.PasteData()
-        Now正粘贴 = False
+        Try
+            Grid1.Selection.PasteData()
+        Finally
+            Now正粘贴 = False
+            Label1.Text = "就绪"
+        End Try
 
         ' The grid is redrawn only when b提示保存 is set.
         If b提示保存 = True Then
@@ -183,6 +190,7 @@ Partial Public Class ShowTab
             End If
             bb.bFindGetForDyname对应取数 = frm.bzhi
         End If
+        frm.Dispose()
     End Sub
 
 
