@@ -332,6 +332,7 @@ Partial Public Class ShowTab
                 jl颜色 = scdColorDialog.Color
             End If
             scdColorDialog.Dispose()
+            If jl颜色.IsEmpty Then Exit Sub
         End If
 
 
@@ -603,7 +604,7 @@ Partial Public Class ShowTab
             If Conn.State = ConnectionState.Closed Then Conn.Open()
             Dim jldata As New DataTable
             shuju.Fill(jldata)
-            If Grid1.Rows > 1 And Grid2.Cols > 1 Then
+            If Grid1.Rows > 1 And Grid1.Cols > 1 Then
                 Dim r, c As Integer
                 Dim jlrow As DataRow
                 For r = 1 To Grid1.Rows - 1
