@@ -275,6 +275,8 @@ Public Class TabSet
                     Else
                         gllei.gShezhi公设置.BaoBiaoShuJuHao = Me.TextBox4.Text
                     End If
+                Else
+                    gllei.gShezhi公设置.BaoBiaoShuJuHao = Me.TextBox4.Text
                 End If
             End If
             ' Only a new record is given the table number; edits pass an empty string.
