@@ -601,7 +601,7 @@ Public Class TiaoJian条件选择For分汇总
                         End If
                     Else
                         If Grid1.Cell(Row, Col).Text <> "" Then
-                            If Grid1.Cell(Row, Col).Text = "<全部>" Or InStr(NowText, "<全部>") > 0 Then
+                            If Grid1.Cell(Row, Col).Text = "<全部>" Then
                                 NowText = ""
                                 If BTabGrid.Rows(Col - 1)("当前显示的项").ToString = "常规" Then
                                     BTabGrid.Rows(Col - 1)("常规值") = DBNull.Value
