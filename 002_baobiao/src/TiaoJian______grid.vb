@@ -21,10 +21,12 @@ Public Class TiaoJian条件选择设置grid
         ' On success no Return is reached, so the function returns Nothing. Only the failure paths
         ' return text.
         If brow Is Nothing Then
+            GX现在不可以进行刷新 = False
             Return "指定的模板不存在"
         End If
         Dim sxName As String = brow("tiaoJianxiangmu").ToString()
         If sxName = "" Then
+            GX现在不可以进行刷新 = False
             Return "没有设置保存关键字"
         End If
         ' The defaults table lives as long as this object. It is seeded from the global year,
