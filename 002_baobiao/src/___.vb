@@ -175,6 +175,8 @@ Public Class select选择表
         End If
 
         bjlMbbid = TreeView1.SelectedNode.Tag
+        BTiaoJian = ""
+        gjl记录选择的表的单元格 = ""
 
     End Sub
 
@@ -352,8 +354,6 @@ Public Class select选择表
                 Exit Sub
             End If
         End If
-        RadioButton1.Visible = False
-        RadioButton2.Visible = False
         gjl记录选择的表的单元格 = ""
         Dim G1 As DataRow = bxbiao.GetMoBanRow(b, "")
         If Not G1 Is Nothing Then
@@ -367,6 +367,8 @@ Public Class select选择表
             MsgBox("要打开的表模板已不存在！", MsgBoxStyle.Information, "提示")
             Exit Sub
         End If
+        RadioButton1.Visible = False
+        RadioButton2.Visible = False
         If RadioButton1.Checked Then
             Dim B1 As String = bxbiao.Open只打开模板(TreeView1.SelectedNode.Tag, Grid2)
             If B1 = "" Then
@@ -599,6 +601,8 @@ Public Class select选择表
         ' 100 is the limit on recent sub-tables stated in the help text below; TreeView1 passes 0.
         bxbiao.showgrid(TreeView2.SelectedNode.Name, Grid1, False, 100, "")
         bjlMbbid = TreeView2.SelectedNode.Name
+        BTiaoJian = ""
+        gjl记录选择的表的单元格 = ""
 
     End Sub
 
