@@ -89,6 +89,7 @@ Public Class Form领导查询设置
             TextandButton1.Tag = gllei.ts.QuShu(bset.Gyes, 1)
             ShowTabChaXun(TextandButton1.Tag)
         End If
+        bset.Dispose()
 
     End Sub
 
