@@ -152,6 +152,7 @@ Public Class findgetfrm对应名称关系
             bChongFu = Grid1row
             Exit Function
         End If
+        Grid1.Cell(Grid1row, 1).Text = Trim(Grid1.Cell(Grid1row, 1).Text)
         For I As Integer = 1 To Grid1.Rows - 1
             If Grid1.Cell(Grid1row, 1).Text = Grid1.Cell(I, 1).Text And I <> Grid1row Then
                 MsgBox("分类名不可以重复", MsgBoxStyle.Information, "提示")
@@ -183,6 +184,7 @@ Public Class findgetfrm对应名称关系
             Next
         End If
         bzhi.AcceptChanges()
+        bChongFu = 0
         XieTObzhi = True
     End Function
 
@@ -217,7 +219,9 @@ Public Class findgetfrm对应名称关系
         Grid1.Cell(Grid1.Rows - 1, 1).Text = GetName自动名称(1)
         ' No rows are stored under the new name yet, so leaving this row only adds what Grid2
         ' holds.
-        bJLFenName = Grid1.Cell(Grid1.Rows - 1, 1).Text
+        If Grid1.Selection.FirstRow = Grid1.Rows - 1 Then
+            bJLFenName = Grid1.Cell(Grid1.Rows - 1, 1).Text
+        End If
     End Sub
     '删除分类
     Private Sub ToolStripButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton2.Click
@@ -289,9 +293,12 @@ Public Class findgetfrm对应名称关系
                     End If
                     ' Overwrites any existing content of the file.
                     Dim mywriter As New System.IO.StreamWriter(M.FileName, False)
-                    mywriter.WriteLine(ll) '写入一行
-                    mywriter.Close()
-                    mywriter.Dispose()
+                    Try
+                        mywriter.WriteLine(ll) '写入一行
+                    Finally
+                        mywriter.Close()
+                        mywriter.Dispose()
+                    End Try
                 End If
             End If
         End If
