@@ -82,6 +82,7 @@ Public Class frm管理权
             bxshang = ""
             Grid1.Selection.DeleteByRow()
             W显示指定id的属性(Grid1.Cell(Grid1.Selection.FirstRow, 1).Tag)
+            bxshang = Grid1.Cell(Grid1.Selection.FirstRow, 1).Tag
         End If
     End Sub
 
@@ -151,6 +152,8 @@ Public Class frm管理权
                         bTkong.SetOrGet属性(id, Grid2.Cell(i, 1).Tag) = Grid2.Cell(i, 2).Text
                     End If
                 Next
+            ElseIf id = bxshang Then
+                bTkong.del清除指定id(id)
             End If
         End If
     End Sub

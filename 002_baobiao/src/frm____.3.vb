@@ -186,6 +186,7 @@ Public Class frm权限共享
             Grid1.Locked = False
             Grid1.Selection.DeleteByRow()
             Me.W显示指定id的属性(Grid1.Cell(Grid1.Selection.FirstRow, 1).Tag)
+            bxShang = Grid1.Cell(Grid1.Selection.FirstRow, 1).Tag
 
             Grid1.Locked = True
             Grid1.Refresh()
