@@ -24,6 +24,7 @@ Public Class frm我的报表
     If frmshu > 0 Then
       Dim bfrmshu As Integer
       For bfrmshu = 1 To frmshu
+        If bxfrm(bfrmshu) Is Nothing Then Continue For
         ' Cleared before Close so the child forms close without their exit prompt.
         bxfrm(bfrmshu).gts退出时提示 = False
         bxfrm(bfrmshu).Close()
@@ -978,10 +979,14 @@ Public Class frm我的报表
         End If
       Next
     Else
+      Me.UseWaitCursor = False
+      Label4.Text = "无查询子表内容"
       Exit Sub
     End If
 
     If bJLbid = "" Then
+      Me.UseWaitCursor = False
+      Label4.Text = "无查询子表内容"
       Exit Sub
     End If
 
@@ -1118,6 +1123,7 @@ Public Class frm我的报表
       HS汇总 = False
       Label4.Text = "无查询子表内容"
       Me.UseWaitCursor = False
+      Exit Function
     End If
     HS汇总 = True
 
@@ -1193,6 +1199,12 @@ Public Class frm我的报表
 
   Private Sub TSshow加入透视(ByVal sender As Object, ByVal e As System.EventArgs)
 
+    For bc As Integer = Me.SplitContainer2.Panel2.Controls.Count - 1 To 0 Step -1
+      Me.SplitContainer2.Panel2.Controls(bc).Dispose()
+    Next
+    TsGrid = Nothing
+    btslabel2 = Nothing
+    btstextbox1 = Nothing
     Me.SplitContainer2.Panel2.Controls.Clear()
 
     ' The pivot form is shown hidden only so its controls exist and Button1_Click can fill them.
@@ -1285,9 +1297,11 @@ Public Class frm我的报表
       ' writes back only the rows changed below.
       Dim cb As New SqlClient.SqlCommandBuilder(da)
 
+      Try
       If Conn.State = ConnectionState.Closed Then
         Conn.Open()
       End If
+      bt.Clear()
       da.Fill(bt)
 
       If bt.Rows.Count = 0 Then
@@ -1311,6 +1325,9 @@ Public Class frm我的报表
       End If
       da.Update(bt)
       Conn.Close()
+      Finally
+        Conn.Close()
+      End Try
 
       MsgBox("修改完成")
 
