@@ -53,8 +53,9 @@ Partial Public Class yonghubaobiao
             GoTo zhixingwan
         End If
         w1 = ""
+        If gllei.ts.ZuShu(h) = 2 Then h = h & "," & bxmmblei.Get条件变公式(baobiaoTiaoJian)
         s数 = gllei.ts.ZuShu(h)
-        ReDim s(s数)
+        ReDim s(Math.Max(s数, 2))
         at = h.Length
         ji = 1
         yu = 1
@@ -79,7 +80,6 @@ Partial Public Class yonghubaobiao
             biaoming = "#无效的函数内容"
             GoTo zhixingwan
         End If
-        If s数 = 2 Then h = h & "," & bxmmblei.Get条件变公式(baobiaoTiaoJian)
         ta = New System.Data.DataTable
         If s数 >= 0 Then
             ta = gllei.GetNewDateTableStrOrDouble新表("条件,值,本表值", "")
@@ -90,7 +90,7 @@ Partial Public Class yonghubaobiao
                 w2 = (s(i))
                 If i Mod 2 = 1 Then
                     qpz = ta.NewRow
-                    qpz("条件") = w2
+                    qpz("条件") = Trim(w2)
                 Else
                     qpz("值") = gllei.ts.QuKongQian(w2)
                     qpz("本表值") = bxmmblei.Getz值for等于条件(baobiaoTiaoJian, qpz("条件"), True)
