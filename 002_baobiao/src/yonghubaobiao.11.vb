@@ -221,7 +221,7 @@ Partial Public Class yonghubaobiao
                             End If
                         End If
                         If str(i) <> ("") And strNew(i) <> "" Then
-                            gs = gs.Replace(DanYuanGe, str(i).ToLower)
+                            gs = TH替换整个单元格(gs, DanYuanGe, str(i).ToLower)
                         End If
                     Else
                         ' A reference without a positive row and column becomes "#错误" at once, and
@@ -276,7 +276,7 @@ Partial Public Class yonghubaobiao
                             strnew(i) = ExcelMode(newC) & (NewY + ((Er - Sr + 1)))
                         End If
                         If str(i) <> ("") And strnew(i) <> "" Then '替换公式中的单元格为一个不会重复的标记
-                            gs = gs.Replace(DanYuanGe, str(i).ToLower)
+                            gs = TH替换整个单元格(gs, DanYuanGe, str(i).ToLower)
                         End If
                     Else
                         str(i) = "#错误"
@@ -337,7 +337,7 @@ Partial Public Class yonghubaobiao
                             End If
                         End If
                         If str(i) <> ("") And strNew(i) <> "" Then
-                            gs = gs.Replace(DanYuanGe, str(i).ToLower) '将原来的单元格替换为唯一的标签
+                            gs = TH替换整个单元格(gs, DanYuanGe, str(i).ToLower) '将原来的单元格替换为唯一的标签
 
                         End If
                     Else
@@ -388,7 +388,7 @@ Partial Public Class yonghubaobiao
                             strNew(i) = ExcelMode(newC + ((EC - SC + 1))) & NewY
                         End If
                         If str(i) <> ("") And strNew(i) <> "" Then
-                            gs = gs.Replace(DanYuanGe, str(i).ToLower)
+                            gs = TH替换整个单元格(gs, DanYuanGe, str(i).ToLower)
                         End If
                     Else
                         str(i) = "#错误"
@@ -411,5 +411,11 @@ Partial Public Class yonghubaobiao
 
         Else
         End If
+    End Function
+    ''' <summary>
+    ''' Replaces only whole occurrences of a cell reference, so A1 does not match inside A10 or BA1.
+    ''' </summary>
+    Private Function TH替换整个单元格(ByVal gs As String, ByVal dyg As String, ByVal bj As String) As String
+        Return System.Text.RegularExpressions.Regex.Replace(gs, "(?<![a-z])" & System.Text.RegularExpressions.Regex.Escape(dyg) & "(?![0-9])", Function(m As System.Text.RegularExpressions.Match) bj)
     End Function
 End Class
