@@ -113,12 +113,13 @@ Partial Public Class yonghubaobiao
                 z2 = x2(z1)
                 If (z1 Mod 2 = 0) Then
                     y = gTinY.NewRow
-                    y.Item("条件") = z2
+                    y.Item("条件") = Trim(z2)
                 Else
                     y.Item("值") = gllei.ts.QuKongQian(z2)
                     gTinY.Rows.Add(y)
                 End If
             Next
+            If G1 Mod 2 = 0 Then gTinY.Rows.Add(y)
             zh1 = New TextSet.ZhiFu任意字符分段(";")
             CSS = zh1.ZuShu(baobiaoTiaoJian) - 1
             zh2 = New TextSet.ZhiFu任意字符分段("=")
