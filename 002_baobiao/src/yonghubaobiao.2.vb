@@ -186,8 +186,8 @@ Partial Public Class yonghubaobiao
                 Del2tab删除指定的公式(name)
                 set一个单元改变计算(G, name, name)
             ElseIf Mid(zhi, 1, 1) = "=" Then
-                ' The fill flag is cleared while checking. It is restored only when the formula is
-                ' accepted, so after "#无效公式" or "#死循环" it stays False.
+                ' The fill flag is cleared while checking. It is restored before leaving, whether
+                ' the formula is accepted or rejected with "#无效公式" or "#死循环".
                 Dim bL As Boolean = bxTianChong填充时
                 ' The old formula is removed before the checks, so a rejected entry does not bring
                 ' it back.
@@ -195,11 +195,13 @@ Partial Public Class yonghubaobiao
                 bxTianChong填充时 = False
                 If Not PanDuan公式单元合法(zhi, G, name) Then
                     G.Cell(R, C).Text = "#无效公式"
+                    bxTianChong填充时 = bL
                     Exit Sub
                 End If
                 If JianCi死循环(name, zhi, name) Then
                     zhi = ""
                     G.Cell(R, C).Text = "#死循环"
+                    bxTianChong填充时 = bL
                     Exit Sub
                 End If
 
@@ -381,7 +383,7 @@ Partial Public Class yonghubaobiao
             Next
 dd1:
 
-            If pd含有非函数括号(gs) Then
+            If I <= Le AndAlso pd含有非函数括号(gs) Then
                 YText = js括号内内容(gs, g)
             End If
             YText = YText
