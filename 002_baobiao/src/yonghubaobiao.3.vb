@@ -268,6 +268,7 @@ Partial Public Class yonghubaobiao
                     If Mid(hs, i, 1) = "(" Then ylian = ylian + 1 Else If Mid(hs, i, 1) = ")" Then ylian = ylian - 1
                     If ylian = 0 Then
                         hs = GetNewText替换字符(hs, bi, i, JSgs计算一个单独文本公式(Mid(hs, bi, i - bi + 1), g))
+                        ghs = get函数值(hs, g)
                         Exit For
                     End If
                 Next
@@ -379,10 +380,10 @@ Partial Public Class yonghubaobiao
                     Dim x As Double
 
                     zhi = gllei.ts.ZuShu(th)
-                    ' The precision comes from the zhi-th item, and the value comes from the items
-                    ' before it.
-                    jindu = Int(Val(JSgs计算一个单独文本公式(gllei.ts.QuShu(th, zhi), g)))
-                    If zhi = 2 Then
+                    ' With more than one item, the precision comes from the zhi-th item, and the
+                    ' value comes from the items before it. A single item is rounded to 0 digits.
+                    If zhi > 1 Then jindu = Int(Val(JSgs计算一个单独文本公式(gllei.ts.QuShu(th, zhi), g)))
+                    If zhi <= 2 Then
                         x = Val(JSgs计算一个单独文本公式(gllei.ts.QuShu(th, 1), g))
                     Else
                         ' With more than two items, the value is all text before the zhi-th comma.
@@ -447,9 +448,11 @@ Partial Public Class yonghubaobiao
                     tcs = Mid(ghs, qs, i - qs)
                     If tcs <> "" Then
                         If InStr(tcs, ":") > 0 Then
-                            zhiji = zhiji + get冒号范围(tcs, False, g)
+                            zhiji = zhiji + get范围计数(tcs, g)
+                        ElseIf getRC(tcs, 2) > 0 AndAlso tcs.ToLower = (ExcelMode(getRC(tcs, 2)) & getRC(tcs, 1)).ToLower Then
+                            zhiji = zhiji + get范围计数(tcs & ":" & tcs, g)
                         Else
-                            zhiji = zhiji + Val(JSgs计算一个单独文本公式(tcs, g))
+                            If IsNumeric(JSgs计算一个单独文本公式(tcs, g)) Then zhiji = zhiji + 1
                         End If
                     End If
                     qs = i + 1
@@ -459,9 +462,11 @@ Partial Public Class yonghubaobiao
                 tcs = Mid(ghs, qs, zs - qs + 1)
                 If tcs <> "" Then
                     If InStr(tcs, ":") > 0 Then
-                        zhiji = zhiji + get冒号范围(tcs, True, g)
+                        zhiji = zhiji + get范围计数(tcs, g)
+                    ElseIf getRC(tcs, 2) > 0 AndAlso tcs.ToLower = (ExcelMode(getRC(tcs, 2)) & getRC(tcs, 1)).ToLower Then
+                        zhiji = zhiji + get范围计数(tcs & ":" & tcs, g)
                     Else
-                        zhiji = zhiji + Val(JSgs计算一个单独文本公式(tcs, g))
+                        If IsNumeric(JSgs计算一个单独文本公式(tcs, g)) Then zhiji = zhiji + 1
                     End If
                 End If
             End If
@@ -469,6 +474,15 @@ Partial Public Class yonghubaobiao
         End If
 
         Return "0"
+    End Function
+
+    Private Function get范围计数(ByVal t As String, ByVal g As Grid) As Integer
+        Dim n As Integer = 0
+        For Each c As String In get冒号范围(t, False, g).Split(","c)
+            Dim v As String = getCellText(g, c).Replace(",", "")
+            If c <> "" And v <> "" And IsNumeric(v) Then n = n + 1
+        Next
+        Return n
     End Function
 
     Private Function getCellText(ByVal g As Grid, ByVal Cell As String) As String
