@@ -105,11 +105,6 @@ Partial Public Class yonghubaobiao
                         Else
                             hs = Mid$(hs, 1, n - 1)
                         End If
-                        If get函数中引用单元格 = "" Then
-                            get函数中引用单元格 = get函数中引用单元格(hs)
-                        Else
-                            get函数中引用单元格 = get函数中引用单元格 + "," + get函数中引用单元格(hs)
-                        End If
                     Else
                         Return ""
                     End If
