@@ -92,7 +92,7 @@ Partial Public Class yonghubaobiao
                         If datelie <> "" Then
                             ' When a date column is given, rows with an empty date are never kept.
                             If tab.Rows(j).Item(datelie).ToString <> "" Then
-                                If tab.Rows(j).Item(datelie) >= d1 And tab.Rows(j).Item(datelie) <= d2 Then
+                                If tab.Rows(j).Item(datelie) >= date1 And tab.Rows(j).Item(datelie) <= date2 Then
                                     Dim nrow As DataRow = nTab.NewRow
                                     For jp As Integer = 0 To tab.Columns.Count - 1
                                         nrow.Item(jp) = tab.Rows(j).Item(jp)
