@@ -346,7 +346,7 @@ L0:
                 左 = ss1.QuShu(if条件, 1)
                 右 = ss1.QuShu(if条件, 2)
             Else
-                GetIFWei如果的位值 = 2
+                GetIFWei如果的位值 = ""
                 Exit Function
             End If
             If wei = 1 Then
@@ -360,7 +360,7 @@ L0:
                 左 = ss1.QuShu(if条件, 1)
                 右 = ss1.QuShu(if条件, 2)
             Else
-                GetIFWei如果的位值 = 2
+                GetIFWei如果的位值 = ""
                 Exit Function
             End If
             If wei = 1 Then
@@ -374,7 +374,7 @@ L0:
                 左 = ss1.QuShu(if条件, 1)
                 右 = ss1.QuShu(if条件, 2)
             Else
-                GetIFWei如果的位值 = 2
+                GetIFWei如果的位值 = ""
                 Exit Function
             End If
             If wei = 1 Then
@@ -388,7 +388,7 @@ L0:
                 左 = ss1.QuShu(if条件, 1)
                 右 = ss1.QuShu(if条件, 2)
             Else
-                GetIFWei如果的位值 = 2
+                GetIFWei如果的位值 = ""
                 Exit Function
             End If
             If wei = 1 Then
@@ -430,6 +430,7 @@ L0:
                 右 = j
             End If
         Next
+        If 左 = 0 Or 右 < 左 Then Exit Function
         Get函数内值 = Mid(t, 左, 右 - 左)
     End Function
 
