@@ -27,7 +27,7 @@ Partial Public Class yonghubaobiao
         Dim qishuzhi As Integer = 1
         Dim I As Integer
         Dim duanshu As Integer = gllei.ts.ZuShu(name)
-        ReDim shuzu(duanshu)
+        ReDim shuzu(Math.Max(duanshu, 2))
         faneimingcheng = ""
 
         ' Splits on every comma, so no part of the formula content may itself contain a comma.
@@ -64,7 +64,7 @@ Partial Public Class yonghubaobiao
                 ' position. A row is added only when its value is reached.
                 If ii Mod 2 = 1 Then
                     dr = tjtab.NewRow
-                    dr("条件") = faneimingcheng
+                    dr("条件") = Trim(faneimingcheng)
                 Else
                     dr("值") = gllei.ts.QuKongQian(faneimingcheng)
                     tjtab.Rows.Add(dr)
