@@ -1,6 +1,7 @@
 Option Strict Off
 Imports TongYong
 Imports System.Data.SqlClient
+Imports System.Text.RegularExpressions
 Imports FlexCell
 Imports gl.gl
 Imports JiBenXinXi
@@ -66,11 +67,11 @@ Partial Public Class yonghubaobiao
                         ' then that B2 into C3. With placeholders the result is "=B2+C3".
                         tihuanstr(i) = gllei.ts.QuShu(TJgs, i) & "_" & i & Rnd(1000)
                         YSFWstr(i) = ExcelMode(l1 + c) & r + h1
-                        gs = gs.Replace(gllei.ts.QuShu(TJgs, i), tihuanstr(i).ToLower)
+                        gs = Regex.Replace(gs, "(?<![a-z0-9_])" & Regex.Escape(gllei.ts.QuShu(TJgs, i)) & "(?![0-9_])", tihuanstr(i).ToLower)
                     Else
                         tihuanstr(i) = "#错误"
                         YSFWstr(i) = "#错误"
-                        gs = gs.Replace(gllei.ts.QuShu(TJgs, i), tihuanstr(i).ToLower)
+                        gs = Regex.Replace(gs, "(?<![a-z0-9_])" & Regex.Escape(gllei.ts.QuShu(TJgs, i)) & "(?![0-9_])", tihuanstr(i).ToLower)
                     End If
                 Next
                 ' Second pass turns each placeholder into its shifted name. Both sides are
@@ -231,6 +232,8 @@ Partial Public Class yonghubaobiao
                         GJLGetTabDataTab = gllei.GetDataTable(GJLGetTabSQL)
                     End If
                     bGetTabCell计算方式 = GetTabCell取值的方法.a全表
+                Else
+                    bGetTabCell计算方式 = GetTabCell取值的方法.d单格
                 End If
                 JS公式表(bgstb, g)
                 bGetTabCell计算方式 = GetTabCell取值的方法.d单格
@@ -264,7 +267,7 @@ Partial Public Class yonghubaobiao
     ''' <param name="zhi"></param>
     ''' <param name="ys原始单元"></param>
     ''' <remarks></remarks>
-    Private Sub JS公式表2(ByRef tab As DataTable, ByVal g As FlexCell.Grid, ByVal zhi As String, ByVal ys原始单元 As String)
+    Private Sub JS公式表2(ByRef tab As DataTable, ByVal g As FlexCell.Grid, ByVal zhi As String, ByVal ys原始单元 As String, Optional ByVal lj As String = "")
         Dim y As Integer = 0
         Dim Cellname, Gs, Gs中的单元 As String
         Dim bb As Boolean
@@ -281,26 +284,24 @@ Partial Public Class yonghubaobiao
                         Dim i As Integer
                         bb = False
                         For i = 1 To zushu
-                            ' ys原始单元 is the cell this chain started from and must be lowercase.
-                            ' Reaching it again is a circular reference: the row is dropped
-                            ' without being computed and this branch ends.
-                            If gllei.ts.QuShu(Gs中的单元, i).ToLower = ys原始单元 Then    '查是否递归死循环，
+                            ' ys原始单元 is the cell this chain started from and must be lowercase; lj
+                            ' holds the cells passed on the way. Reaching either again is a circular
+                            ' reference: the row is dropped without being computed and this branch ends.
+                            If gllei.ts.QuShu(Gs中的单元, i).ToLower = ys原始单元 OrElse gllei.ts.FindBaoHanText(lj, gllei.ts.QuShu(Gs中的单元, i)) Then    '查是否递归死循环，
                                 tab.Rows(y).Delete()   '公式中相互错误引用，造成死循环，删除此行，
                                 Exit Sub
                             ElseIf gllei.FintTable(tab, "cell", gllei.ts.QuShu(Gs中的单元, i)) = True Then
-                                JS公式表2(tab, g, gllei.ts.QuShu(Gs中的单元, i), ys原始单元)
+                                JS公式表2(tab, g, gllei.ts.QuShu(Gs中的单元, i), ys原始单元, gllei.ts.AddTextTo串中无就增加(lj, Cellname))
                             End If
                         Next
                         ' The recursive calls above delete rows from tab, so y may now be past the
                         ' end or point at another row. The name is rechecked, and if the row moved
                         ' it is removed by name.
-                        If y < tab.Rows.Count Then
-                            Me(g, Cellname) = JSgs计算一个单独文本公式(Gs, g)
-                            If tab.Rows(y).Item("cell").ToString = Cellname Then
-                                tab.Rows(y).Delete()
-                            Else
-                                DelRolCellForTab(tab, Cellname)
-                            End If
+                        Me(g, Cellname) = JSgs计算一个单独文本公式(Gs, g)
+                        If y < tab.Rows.Count AndAlso tab.Rows(y).Item("cell").ToString = Cellname Then
+                            tab.Rows(y).Delete()
+                        Else
+                            DelRolCellForTab(tab, Cellname)
                         End If
                     Else
                         If y < tab.Rows.Count Then
@@ -356,6 +357,7 @@ Partial Public Class yonghubaobiao
                                             If bGLtab.Rows(cc).Item("gl").ToString = "" Then
                                                 bGLtab.Rows(cc).Delete()
                                                 bb = True
+                                                Exit For
                                             End If
                                         End If
                                     Next
@@ -426,7 +428,7 @@ Partial Public Class yonghubaobiao
                                 ' because this loop reaches them next. Example: a1 feeds "b1,c1"
                                 ' and b1 also feeds c1. c1 is skipped inside b1's chain and
                                 ' computed once, after b1.
-                                jsgs计算指定单元格中的公式(g, TJeStr, YuanGe原格, gllei.ts.AddTextto串1中增加串2(gllei.ts.Getcuan文本块后的所有块(YGG, TJeStr), YS已有格计算))     '计算完后接着计算它的关联公式，实现递归
+                                jsgs计算指定单元格中的公式(g, TJeStr, YuanGe原格, gllei.ts.AddTextto串1中增加串2(gllei.ts.AddTextto串1中增加串2(gllei.ts.Getcuan文本块后的所有块(YGG, TJeStr), YS已有格计算), cellname))     '计算完后接着计算它的关联公式，实现递归
                             Next
                         End If
                     End If
