@@ -402,7 +402,7 @@ Partial Public Class Calculator
                     返Value = InputBox(M(0), M(1), "", -1, -1)
 
                 ElseIf n = 0 Then
-                    返Value = InputBox(M(0), "", "", -1, -1)
+                    返Value = IsDate(M(0))
 
                 End If
                 '----------------------------
