@@ -260,7 +260,7 @@ Partial Public Class Calculator
                     Exit Function
                 End If
                 For i = 0 To n
-                    If M(n) = "" Then
+                    If M(i) = "" Then
                         ERRORTF = True
                         ERRORN = 14
                         Exit Function
