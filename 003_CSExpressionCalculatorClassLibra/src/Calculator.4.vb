@@ -32,16 +32,16 @@ Partial Public Class Calculator
         j = InStrRev(Temp1, "^`") + InStrRev(Temp1, "*`") + InStrRev(Temp1, "/`") + InStrRev(Temp1, "\`") + InStrRev(Temp1, "%`") + InStrRev(Temp1, "+`") + InStrRev(Temp1, "-`") + InStrRev(Temp1, "=`") + InStrRev(Temp1, ">`") + InStrRev(Temp1, "<`") + InStrRev(Temp1, ":`") + InStrRev(Temp1, ";`")
         If j <> 0 Then
             n = InStrRev(Temp1, "`")
-            k = InStrRev(Temp1, "&")
-            k3 = InStrRev(Temp1, "!")
-            k4 = InStrRev(Temp1, "|")
+            k = InStr(n + 1, Temp1, "&")
+            k3 = InStr(n + 1, Temp1, "!")
+            k4 = InStr(n + 1, Temp1, "|")
             m1 = Len(Temp1) + 1
             If k < m1 And k > n Then m1 = k
             If k3 < m1 And k3 > n Then m1 = k3
             If k4 < m1 And k4 > n Then m1 = k4
             If m1 > n Then
                 ' The text after the last backtick, up to the first "&", "!" or "|" after it, is
-                ' wrapped as "(`...)". Example: "a+`b&c" becomes "(a+(`b)&c)". InStrRev returns 0
+                ' wrapped as "(`...)". Example: "a+`b&c" becomes "(a+(`b)&c)". InStr returns 0
                 ' when a mark is absent, so the "> n" tests ignore missing marks.
                 Temp1 = Mid$(Temp1, 1, n - 1) & "(`" & Mid$(Temp1, n + 1, m1 - n - 1) & ")" & Mid$(Temp1, m1)
             Else
@@ -278,13 +278,13 @@ Partial Public Class Calculator
                         Case NTN("ISDATE"), NTN("ISNUMERIC"), NTN("VAL")
                             t = c
                         Case Else
-                            s = c
+                            If M(0) <> "" Then s = c
                     End Select
                     Select Case Temp7
                         Case NTN("QBCOLOR") : g2 = QBColor(s)
                         Case NTN("ISDATE") : g2 = IsDate(t)
                         Case NTN("ISNUMERIC") : g2 = IsNumeric(t)
-                        Case NTN("VAL") : g2 = CDbl(t)
+                        Case NTN("VAL") : g2 = Val(t)
                         Case NTN("SIN") : g2 = Math.Sin(s)
                         Case NTN("COS") : g2 = Math.Cos(s)
                         Case NTN("ABS") : g2 = Math.Abs(s)
