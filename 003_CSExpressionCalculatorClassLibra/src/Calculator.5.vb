@@ -27,15 +27,19 @@ Partial Public Class Calculator
         ' Sign pairs are collapsed first, so "5--2" reads as "5+2" and "5+-2" as "5-2".
         Do Until InStr(tmp, "--") = 0
             tmp = Replace(tmp, "--", "+")
+            str1 = Replace(str1, "--", "+")
         Loop
         Do Until InStr(tmp, "++") = 0
             tmp = Replace(tmp, "++", "+")
+            str1 = Replace(str1, "++", "+")
         Loop
         Do Until InStr(tmp, "+-") = 0
             tmp = Replace(tmp, "+-", "-")
+            str1 = Replace(str1, "+-", "-")
         Loop
         Do Until InStr(tmp, "-+") = 0
             tmp = Replace(tmp, "-+", "-")
+            str1 = Replace(str1, "-+", "-")
         Loop
         ' A minus directly after another operator is a sign, not subtraction, so it becomes "{"
         ' and survives the comma split below.
@@ -179,10 +183,10 @@ Partial Public Class Calculator
             End If
         End If
         If InStr(rstr1, "$") <> 0 And InStr(lstr1, "?") <> 0 Then
-            If IsDate(Val(Replace(rstr1, "$", ""))) Then
+            If IsDate(StrV(Val(Replace(rstr1, "$", "")))) Then
                 DateN = DateN + 1
                 ReDim Preserve DateV(DateN)
-                DateV(DateN) = Str(Val(Replace(rstr1, "$", "")))
+                DateV(DateN) = StrV(Val(Replace(rstr1, "$", "")))
                 rstr1 = Str(DateN) + "?"
             End If
         End If
