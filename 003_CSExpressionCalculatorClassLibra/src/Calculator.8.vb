@@ -227,6 +227,9 @@ Partial Public Class Calculator
                 N = BLName(I)
                 BLName(I) = BLName(K)
                 BLName(K) = N
+                N = BLValue(I)
+                BLValue(I) = BLValue(K)
+                BLValue(K) = N
             End If
         Next I
         For I = 1 To BLN
