@@ -228,8 +228,9 @@ Public Class Form1
                 End If
             End If
 
-            ' The total only depends on amounts, so only amount edits recompute it.
-            If e.Col = bgset.GetColindex("预算金额", Grid1, 0) Then
+            ' The total depends on amounts and on which rows have a unit, so amount and unit edits
+            ' recompute it.
+            If e.Col = bgset.GetColindex("预算金额", Grid1, 0) Or e.Col = bgset.GetColindex("控制单位编号", Grid1, 0) Then
                 sum()
             End If
             bqd = True
