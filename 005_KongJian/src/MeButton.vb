@@ -55,7 +55,10 @@ Public Class MeButton
         g1 = Graphics.FromImage(b1)
 
         g1.DrawImage(beijingtu, 0.0, 0.0, New RectangleF(Me.Left, Me.Top + Hig高差, Me.Width, Me.Height), GraphicsUnit.Pixel)
+        g1.Dispose()
+        Dim oldBack As Drawing.Image = Me.BackgroundImage
         Me.BackgroundImage = b1
+        If oldBack IsNot Nothing Then oldBack.Dispose()
 
         b2 = b1
 
@@ -82,7 +85,11 @@ Public Class MeButton
 
         ' b2 is the control-sized copy, so Label1's Left and Top are read relative to the control.
         g1.DrawImage(b2, New Rectangle(0, 0, Label1.Width, Label1.Height), Label1.Left, Label1.Top, Label1.Width, Label1.Height, GraphicsUnit.Pixel, ImageAttr)
+        g1.Dispose()
+        ImageAttr.Dispose()
+        Dim oldLabel As Drawing.Image = Label1.Image
         Label1.Image = b1
+        If oldLabel IsNot Nothing Then oldLabel.Dispose()
 
     End Sub
 
@@ -109,7 +116,10 @@ Public Class MeButton
         g1 = Graphics.FromImage(b1)
 
         g1.DrawImage(bIMG, 0.0, 0.0, New RectangleF(zs左上角.X, zs左上角.Y, Me.Width, Me.Height), GraphicsUnit.Pixel)
+        g1.Dispose()
+        Dim oldBack As Drawing.Image = Me.BackgroundImage
         Me.BackgroundImage = b1
+        If oldBack IsNot Nothing Then oldBack.Dispose()
 
         b2 = bIMG
 
@@ -136,7 +146,11 @@ Public Class MeButton
 
 
         g1.DrawString(Label1.Text, Label1.Font, Brushes.Yellow, 0.0F, 0.0F)
+        g1.Dispose()
+        ImageAttr.Dispose()
+        Dim oldLabel As Drawing.Image = Label1.Image
         Label1.Image = b1
+        If oldLabel IsNot Nothing Then oldLabel.Dispose()
     End Sub
     Private Sub MeButton_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         BResize()
@@ -157,7 +171,9 @@ Public Class MeButton
         End Get
         Set(ByVal Value As String)
             If Not ID = "" And Not SX = "" Then
+                bXMLLei.GText = bXML说明
                 bXMLLei.SetOrGet属性(ID, SX, True) = Value
+                bXML说明 = bXMLLei.GText
             Else
                 bXML说明 = Value
             End If
