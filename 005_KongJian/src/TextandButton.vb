@@ -9,16 +9,19 @@ Public Class TextandButton
     Dim bJLtext As String
     Dim bJLTag As String
     ''' <summary>
-    ''' Setting a different value also fires TextChanged, so TextChange can reach handlers twice for
-    ''' one set.
+    ''' Setting a different value fires TextChanged, which raises TextChange; setting the same value
+    ''' raises TextChange here, so each set reaches handlers once.
     ''' </summary>
     Public Overrides Property Text() As String
         Get
             Return Me.TextBox1.Text
         End Get
         Set(ByVal value As String)
-            Me.TextBox1.Text = value
-            RaiseEvent TextChange(value, Me.TextBox1.Tag)
+            If Me.TextBox1.Text = value Then
+                RaiseEvent TextChange(value, Me.TextBox1.Tag)
+            Else
+                Me.TextBox1.Text = value
+            End If
         End Set
     End Property
     Public Property Tab() As String
