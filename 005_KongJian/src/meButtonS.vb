@@ -16,12 +16,12 @@ Public Class MeButtonColl
         newButton.XMl说明("", "") = xml说明
         newButton.Location = New Point(0, 0)
         newButton.Visible = True
-        bconctrol.Add(newButton)
         ' Nodess does not yet hold the new button, so with Height 30 the first button sits at 10
         ' and the third at 70.
-        newButton.Top = Nodess.Count * newButton.Height + 10
-        ' A repeated ButtonText throws here, after the button is already in bconctrol.
+        newButton.Top = NextTop()
+        ' A repeated ButtonText throws here, before the button is placed in bconctrol.
         Nodess.Add(ButtonText, newButton)
+        bconctrol.Add(newButton)
         newButton.BringToFront()
         AddHandler newButton.Click, AddressOf me_Click
         Return newButton
@@ -29,6 +29,13 @@ Public Class MeButtonColl
     Private Sub me_Click(ByVal sender As System.Object, ByVal e As System.EventArgs, ByVal XMLs As TextSet.XMLfast类似)
         RaiseEvent Click(sender, e, XMLs)
     End Sub
+    Private Function NextTop() As Integer
+        Dim t As Integer = 10
+        For Each b As MeButton In Nodess.Values
+            If b.Top + b.Height > t Then t = b.Top + b.Height
+        Next
+        Return t
+    End Function
     Public Sub add(ByVal newButton As MeButton)
         If newButton IsNot Nothing Then
             ' A repeated ButtonText throws here, before the button is placed on the control.
@@ -40,6 +47,7 @@ Public Class MeButtonColl
             ' 40.
             newButton.Top = Nodess.Count * newButton.Height + 10
             newButton.BringToFront()
+            AddHandler newButton.Click, AddressOf me_Click
         End If
     End Sub
     Public ReadOnly Property Nodes(ByVal key As String) As MeButton
@@ -140,9 +148,12 @@ Public Class meButtonS
 
         Dim imgbj As Bitmap
         imgbj = New Bitmap(Me.Width, Me.Height)
-        Dim imgjx As Graphics = Graphics.FromImage(imgbj)
-        imgjx.DrawImage(bIMG, 0, 0, New Rectangle(zs左上角.X, zs左上角.Y, Me.Width, Me.Height), GraphicsUnit.Pixel)
+        Using imgjx As Graphics = Graphics.FromImage(imgbj)
+            imgjx.DrawImage(bIMG, 0, 0, New Rectangle(zs左上角.X, zs左上角.Y, Me.Width, Me.Height), GraphicsUnit.Pixel)
+        End Using
+        Dim oldBj As Image = Me.BackgroundImage
         Me.BackgroundImage = imgbj
+        If oldBj IsNot Nothing Then oldBj.Dispose()
         If meZu.Count > 0 Then
             Dim i As Integer
             For i = 0 To meZu.Count - 1
@@ -158,9 +169,12 @@ Public Class meButtonS
         If beijingtu IsNot Nothing Then
             Dim imgbj As Bitmap
             imgbj = New Bitmap(Me.Width, Me.Height)
-            Dim imgjx As Graphics = Graphics.FromImage(imgbj)
-            imgjx.DrawImage(beijingtu, 0, 0, New Rectangle(Me.Left, Me.Top, Me.Width, Me.Height), GraphicsUnit.Pixel)
+            Using imgjx As Graphics = Graphics.FromImage(imgbj)
+                imgjx.DrawImage(beijingtu, 0, 0, New Rectangle(Me.Left, Me.Top, Me.Width, Me.Height), GraphicsUnit.Pixel)
+            End Using
+            Dim oldBj As Image = Me.BackgroundImage
             Me.BackgroundImage = imgbj
+            If oldBj IsNot Nothing Then oldBj.Dispose()
             If meZu.Count > 0 Then
                 Dim i As Integer
                 For i = 0 To meZu.Count - 1
