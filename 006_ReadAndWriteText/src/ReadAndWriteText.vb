@@ -54,6 +54,8 @@ Error01:
         ' Creates a missing file so the reader below can open it.
         R(1, File)
         Dim sr As New IO.StreamReader(File), Line As String
+        ' A file that cannot be opened leaves sr Nothing, and the loop below would never end.
+        If sr Is Nothing Then Exit Sub
         Line = ""
         Dim re As Integer = GetLineLen(File) + 1
         Dim rea(re) As String
