@@ -29,6 +29,7 @@ Public Class easyFileSave
 
             If Len(shuoming) > 50 Then
                 strErr = "说明不可超50字"
+                f.Close()
                 Return strErr
             End If
 
