@@ -31,7 +31,7 @@ Public Class kongjianCaozuo
         If com.Items.Count > 0 Then
             Dim text As String = CStr(com.SelectedItem)
             For i As Integer = 0 To com.Items.Count - 1 Step 1
-                If text = com.Items.Item(i).ToString Then
+                If i = com.SelectedIndex Then
                     GetCombobox选择的bid = bt.QuShu(CStr(com.Tag), i + 1)
                     Exit For
                 End If
