@@ -20,7 +20,7 @@ Public Class Frm模板设置属性
                     Grid1.Cell(I1, 2).CellType = FlexCell.CellTypeEnum.ComboBox
                 Case "选择项目"
                     Grid1.Cell(I1, 2).CellType = FlexCell.CellTypeEnum.ComboBox
-                Case "得到的项目列"
+                Case "得到的项目列", "Grid.Tag赋值", "保存时的取值属性"
                     Grid1.Cell(I1, 2).CellType = FlexCell.CellTypeEnum.ComboBox
                 Case "关联行与列"
                     Grid1.Cell(I1, 2).CellType = FlexCell.CellTypeEnum.Button
