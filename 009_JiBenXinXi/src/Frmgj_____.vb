@@ -171,12 +171,11 @@ Public Class Frmgj关键字定义
             dt = bgjty.GetAllTab(False, "", 0)
             If Grid1.Rows > 1 Then
                 For k = 1 To Grid1.Rows - 1
-
-
-                    If dt.Rows(0)("name").ToString = Grid1.Cell(k, 1).Text Then
-                        Grid1.Cell(k, 1).Tag = dt.Rows(0)("shuxing").ToString
-                    End If
-
+                    For Each r As DataRow In dt.Rows
+                        If r("name").ToString = Grid1.Cell(k, 1).Text Then
+                            Grid1.Cell(k, 1).Tag = r("shuxing").ToString
+                        End If
+                    Next
                 Next
             End If
 
@@ -462,7 +461,7 @@ Public Class Frmgj关键字定义
                 ' Each keyword name appears twice, with all .Text entries first: keywords A and B
                 ' give A.Text, B.Text, A.Tag, B.Tag.
                 Case "关联关键字字段"
-                    If Grid1.Rows > 0 Then
+                    If Grid1.Rows > 1 Then
                         If Grid1.Cell(1, 1).Text <> "" Then
                             For z = 1 To Grid1.Rows - 1
                                 Grid2.ComboBox(0).Items.Add(Grid1.Cell(z, 1).Text & ".Text")
