@@ -87,12 +87,13 @@ Public Class SelectKongJian
             bSelLei = New SelectGet(textlei.QuShu(value, 1), textlei.QuShu(value, 2))
 
             bText变 = True
-            If StrTag <> "" Then
-                RaiseEvent Text_tag修改("", StrTag)
+            If TextBox1.Tag <> "" Then
+                RaiseEvent Text_tag修改("", TextBox1.Tag)
             End If
             TextBox1.ForeColor = Color.Black
             StrText = ""
             StrTag = ""
+            Jiu旧tag = ""
             TextBox1.Text = ""
             TextBox1.Tag = ""
             bText变 = False
@@ -234,13 +235,15 @@ Public Class SelectKongJian
                 If bText手动 = True Then
                     Dim aRow As DataRow = bSelLei.Gty.bty.FindTextToRow(bGLTextLei.QuKongQian(TextBox1.Text), "")
                     If aRow Is Nothing Then
-                        Dim OLDtag As String = TextBox1.Tag
+                        Dim OLDtag As String = Jiu旧tag
                         TextBox1.Tag = ""
+                        Jiu旧tag = ""
                         RaiseEvent Text_tag修改(TextBox1.Tag, OLDtag)
                         TextBox1.ForeColor = Color.Red
                         ToolTip1.SetToolTip(TextBox1, "")
                     Else
                         Dim oldtag As String = Jiu旧tag
+                        TextBox1.Tag = bSelLei.Gty.bty.ShowFh返回内容(TongYong.TongYong数据.hGet行中的值.bid, aRow, "\")
                         Dim bRE As Boolean = True
                         ' Compares with the GotFocus snapshot, not with the tag just cleared by
                         ' typing.
@@ -249,7 +252,6 @@ Public Class SelectKongJian
                         Else
                             bRE = False
                         End If
-                        TextBox1.Tag = bSelLei.Gty.bty.ShowFh返回内容(TongYong.TongYong数据.hGet行中的值.bid, aRow, "\")
 
 
                         TextBox1.ForeColor = Color.Black
@@ -260,6 +262,7 @@ Public Class SelectKongJian
                                 If aRow.Item(bSelLei.Gty.bty.MyTj.BHMoJilie末级标志).ToString = "1" Then
                                     TextBox1.ForeColor = Color.Red
                                     ToolTip1.SetToolTip(TextBox1, "")
+                                    TextBox1.Tag = ""
                                     bText手动 = False
                                     Exit Sub
                                 End If
@@ -295,7 +298,7 @@ Public Class SelectKongJian
 
                 End If
             Else
-                Dim OLDtag As String = TextBox1.Tag
+                Dim OLDtag As String = If(TextBox1.Tag <> "", TextBox1.Tag, Jiu旧tag)
                 TextBox1.Tag = ""
                 Dim bRE As Boolean = True
                 If (TextBox1.Text <> StrText) Or (StrTag <> TextBox1.Tag) Then
