@@ -112,7 +112,7 @@ Public Class XiangMu
         bty.MyTj.Show对话框值.tabLieName数据 = "XiangMuName,Zhi1,beizhu"
         Dim dr As DataRow = bty.ShowForm(bty.MyTj.Show对话框值.tabLieName数据, bty.MyTj.Show对话框值.TextLiename文本, "XiangMuName")
         If Not dr Is Nothing Then
-            showformGetXingMuName = CStr(dr("Name"))
+            showformGetXingMuName = CStr(dr("XiangMuName"))
         Else
             '操作
         End If
