@@ -67,7 +67,7 @@ Public Class XiangMuToGrid项目在grid中
                                     Next
                                     If wfi1 = False Then
                                         For xi1 = 0 To data1.Rows.Count - 1
-                                            If data1.Rows(xi1).Item("XiangMuName").ToString = gllei.ts.QuKongQian(bm1).ToLower Then
+                                            If data1.Rows(xi1).Item("XiangMuName").ToString.ToLower = gllei.ts.QuKongQian(bm1).ToLower Then
                                                 bm1 = data1.Rows(xi1).Item("bid").ToString
                                                 wfi1 = True
                                                 Exit For
