@@ -27,10 +27,10 @@ Public Class XiaoXiShow3
     End Function
     Private Sub show消息(ByVal xxbid As String)
         If xxbid = "" Then Exit Sub
-        bbid = xxbid
         Dim sjy As New gl.shuju数据控制()
         sjy.Begin("XiaoXi", " zhangtao='" & SqlText(gllei.gShezhi公设置.G_zhangTao) & "' and bid='" & SqlText(xxbid) & "'")
         If sjy.Count > 0 Then
+            bbid = xxbid
             TextBox1.Text = sjy.row("biaoti").ToString
             TextBox2.Text = sjy.row("neirong").ToString
 
