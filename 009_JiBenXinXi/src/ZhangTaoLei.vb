@@ -105,9 +105,9 @@ Public Class ZhangTaoLei
         End If
     End Function
     Function GetDaiJiezhangdate待结账日期(ByVal zt As String) As Date
-        ' Last closed month-end plus one month, e.g. closed 2024-03 gives 2024-03-31 and then
-        ' 2024-04-30, because AddMonths keeps within the shorter month.
-        GetDaiJiezhangdate待结账日期 = JieZhangjindatetodate(zt, True).AddMonths(1)
+        ' End of the month after the last closed one, e.g. closed 2024-03 gives 2024-04-30 and
+        ' closed 2024-04 gives 2024-05-31.
+        GetDaiJiezhangdate待结账日期 = JieZhangjindatetodate(zt).AddMonths(2).AddDays(-1)
     End Function
     '得到帐套最后一条结帐记录所在月的时间
     '        zt：要查询的帐套
@@ -116,7 +116,7 @@ Public Class ZhangTaoLei
     Function JieZhangjindatetodate(ByVal zt As String, Optional ByVal Jq精确月末 As Boolean = False) As Date
         If zt <> "" Then
             Dim ds As New DataSet
-            mylei.GetDataSet(ds, "select * from ztedit where zhangtao='" & Replace(zt, "'", "''") & "' and lei='帐套流程控制' and name='结帐记录' order by nian", "b")
+            mylei.GetDataSet(ds, "select * from ztedit where zhangtao='" & Replace(zt, "'", "''") & "' and lei='帐套流程控制' and name='结帐记录' order by nian, cast(zhi1 as int)", "b")
             If ds.Tables("b").Rows.Count > 0 Then
                 '结帐记录最后一月
                 JieZhangjindatetodate = ds.Tables("b").Rows(ds.Tables("b").Rows.Count - 1).Item("nian").ToString & "-" _
@@ -161,7 +161,7 @@ Public Class ZhangTaoLei
     Function JieZhangjindate(ByVal zt As String) As String
         If zt <> "" Then
             Dim ds As New DataSet
-            lei.GetDataSet(ds, "select * from ztedit where zhangtao='" & Replace(zt, "'", "''") & "' and lei='帐套流程控制' and name='结帐记录' order by nian", "b")
+            lei.GetDataSet(ds, "select * from ztedit where zhangtao='" & Replace(zt, "'", "''") & "' and lei='帐套流程控制' and name='结帐记录' order by nian, cast(zhi1 as int)", "b")
             If ds.Tables("b").Rows.Count > 0 Then
                 '结帐记录最后一月
                 JieZhangjindate = ds.Tables("b").Rows(ds.Tables("b").Rows.Count - 1).Item("nian").ToString & "年" _
@@ -195,7 +195,7 @@ Public Class ZhangTaoLei
             g.Rows = tab.Rows.Count + 1
             Dim i As Integer
             For i = 0 To tab.Rows.Count - 1
-                g.Cell(i + 1, 1).Text = tab.Rows(i).Item("name").ToString
+                g.Cell(i + 1, 1).Text = tab.Rows(i).Item("zhi1").ToString
             Next
         End If
 
@@ -212,10 +212,10 @@ Public Class ZhangTaoLei
     '当已经结帐返回-false,否则返回-true
     Function JianCe(ByVal zt As String, ByVal ShiJian As Date) As Boolean
         If zt <> "" Then
-            ' Compared against the first day of the last closed month, e.g. closing 2024-03 gives
-            ' 2024-03-01, so 2024-03-15 returns True.
-            Dim da As Date = Me.JieZhangjindatetodate(zt)
-            If da >= ShiJian Then
+            ' Compared against the last day of the last closed month, e.g. closing 2024-03 gives
+            ' 2024-03-31, so 2024-03-15 returns False.
+            Dim da As Date = Me.JieZhangjindatetodate(zt, True)
+            If da >= ShiJian.Date Then
                 JianCe = False
             Else
                 JianCe = True
