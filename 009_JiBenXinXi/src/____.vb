@@ -182,7 +182,11 @@ Public Class frm用户设置
 
         showgrid()
         If bxjlzhi = "" Then
-            bid = Grid1.Cell(Grid1.Rows - 1, 0).Tag
+            bid = byhlei.tylei.bty.zjAddBid
+            bxjlzhi = bid
+            byhlei.tylei.edit(bxjlzhi)
+            BYuanQuan原权限 = byhlei.tylei.GBRow("Quanxian")
+            Label7.Text = "修改"
         Else
             bid = bxjlzhi
         End If
@@ -282,6 +286,13 @@ Public Class frm用户设置
         Next
         Grid4.AutoRedraw = True
         Grid4.Refresh()
+
+        Grid2.AutoRedraw = False
+        For i As Integer = 1 To Grid2.Rows - 1
+            Grid2.Cell(i, 1).Text = "0"
+        Next
+        Grid2.AutoRedraw = True
+        Grid2.Refresh()
 
 
         CheckBox1.Enabled = True '此时用户变更主体是无效的。只是显示字体不一样而已
