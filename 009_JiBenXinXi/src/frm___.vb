@@ -66,7 +66,7 @@ Public Class frm对应表
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Try
-            OpenFileDialog1.ShowDialog()
+            If OpenFileDialog1.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
 
         Catch ex As Exception
             MsgBox("出错," & Err.Description, MsgBoxStyle.Exclamation, "提示")
@@ -163,17 +163,26 @@ Public Class frm对应表
             If Strings.Left(filebh, 2) = "02" Then
                 If Strings.Left(TextBox2.Text, 2) <> "02" Then MsgBox("账套内置模板编号必须在02之下。", MsgBoxStyle.Information, "提示") : Exit Sub
             End If
+            If Strings.Left(TextBox2.Text, 2) = "01" Then
+                If RadioButton1.Checked = False Then MsgBox("01编号只能由 系统内置 增加", MsgBoxStyle.Exclamation, "提示") : Exit Sub
+            End If
+            If Strings.Left(TextBox2.Text, 2) = "02" Then
+                If RadioButton2.Checked = False Then MsgBox("02编号只能由 账套内置 增加", MsgBoxStyle.Exclamation, "提示") : Exit Sub
+            End If
             ' The file is replaced only when a new one was picked. Button5 clears TextBox1, so an
             ' edit without a new file keeps the existing fileid.
             If TextBox1.Text <> "" Then
 
                 ff = ef.saveAddOrEditFile(TextBox1.Text, bty.Gbrow("fileid"), "", tt, zz)
                 If ff = "" Then
+                    If bty.Gbrow("fileid") & "" = "" Then bty.Gbrow("fileid") = ef.Gbid刚保存的文件bid号
                 Else
                     MsgBox("文件保存失败，" & ff, MsgBoxStyle.Exclamation, "提示")
                 End If
             Else
             End If
+            bty.Gbrow("Zhangtao") = tt
+            bty.Gbrow("Zhuti") = zz
             bty.Gbrow("Bianhao") = TextBox2.Text
             bty.Gbrow("filename") = TextBox3.Text
             bty.Gbrow("guizi") = ComboBox1.Text
