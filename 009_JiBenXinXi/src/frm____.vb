@@ -31,12 +31,13 @@ Public Class frm模板设置
         End If
 
 
-        Dim frmOpen As New frm对应表
+        Using frmOpen As New frm对应表
         frmOpen.ShowDialog()
         If frmOpen.G_OpenBH <> "" Then
 
             ' Cleared first so a failed open does not leave the previous rule in place.
             Bguize = ""
+            BGuanJiantab.Clear()
             bMoBanhao = frmOpen.G_OpenBH
             Dim bkey = bMoBanhao
             Dim brow As DataRow = mobanlei.GetRowForBid(bkey)
@@ -93,6 +94,7 @@ Public Class frm模板设置
             sz.SetCombobox(bfrmsx.ComboBox1, brow("guizi").ToString)
             bfrmsx.ComboBox1.Enabled = False
         End If
+        End Using
 
     End Sub
 
@@ -101,6 +103,7 @@ Public Class frm模板设置
         '----保存设置的格式文件
         If bMoBanhao = "" Then
             MsgBox(" 没有可以保存的项目", MsgBoxStyle.Exclamation, "提示")
+            Exit Sub
         End If
 
         Dim bkey = bMoBanhao
@@ -113,8 +116,8 @@ Public Class frm模板设置
             Exit Sub
         End If
 
-        ' Every cell is saved as TextBox; Grid格式 puts the ComboBox cells back once the upload
-        ' succeeds.
+        ' Every cell is saved as TextBox; Grid格式 puts the ComboBox cells back once the save
+        ' attempt ends.
         For i As Integer = 1 To Grid1.Rows - 1
             For j As Integer = 1 To Grid1.Cols - 1
                 Grid1.Cell(i, j).CellType = FlexCell.CellTypeEnum.TextBox
@@ -130,11 +133,11 @@ Public Class frm模板设置
             s = baoCun.saveAddOrEditFile(Application.StartupPath & "\Temps\" & brow("Bianhao").ToString & " " & brow("filename").ToString & ".flx", brow("fileid").ToString, "", "", "", True)
             If s = "" Then
                 MsgBox("保存成功", MsgBoxStyle.Information, "提示")
-                Grid格式()
             Else
                 MsgBox(s, MsgBoxStyle.Information, "提示")
             End If
         End If
+        Grid格式()
 
     End Sub
 
@@ -293,6 +296,7 @@ Public Class frm模板设置
         '----保存设置的格式文件
         If bMoBanhao = "" Then
             MsgBox(" 没有可以保存的项目", MsgBoxStyle.Exclamation, "提示")
+            Exit Sub
         End If
 
         Dim bkey = bMoBanhao
