@@ -17,6 +17,7 @@ Public Class yonghu用户关系
             Dim da As New SqlClient.SqlDataAdapter("select  top 1 * from YongHuGuanXI ", gllei.GConn)
             Dim dc As New SqlClient.SqlCommandBuilder(da)
             Dim dt_p As New DataTable
+            Try
             If gllei.GConn.State = ConnectionState.Closed Then
                 gllei.GConn.Open()
             End If
@@ -29,7 +30,11 @@ Public Class yonghu用户关系
                 dt_p.Rows.Add(dr_p)
             Next
             da.Update(dt_p)
-            gllei.GConn.Close()
+            Finally
+                gllei.GConn.Close()
+                dc.Dispose()
+                da.Dispose()
+            End Try
         End If
     End Function
     Public Function Get关系人(ByVal YongHu As String) As DataTable
