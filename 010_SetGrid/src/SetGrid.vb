@@ -372,6 +372,7 @@ L0:
                 If g.Cell(0, c).Text = a(i) Then
                     br = True
                     g.Column(c).Delete()
+                    Exit For
                 End If
             Next
             ' After a deletion the next column shifts into index c, so c advances only when
@@ -644,7 +645,7 @@ L0:
             End If
             dabi1 = dabi1 + 1
         Next
-        dtt = glei.GetNewDateTableStrOrDouble新表("bxcolname", "")
+        dtt = glei.GetNewDateTableStrOrDouble新表(mianlieleft, "")
         For re = row1 To row2
             dttrow = dtt.NewRow()
             For kebi = col1 To col2
@@ -1025,7 +1026,7 @@ L0:
                     For Hang_ii = 1 + StrRow To datatab.Rows.Count + StrRow
                         If TagTabLie <> "" Then
                             For tagtBi = 1 To tagZu
-                                g.Cell(Hang_ii, taggridAA(tagtBi)).Tag = datatab.Rows(Hang_ii - DataStrRow)(h行头tag(tagtBi)).ToString
+                                g.Cell(Hang_ii, taggridAA(tagtBi)).Tag = datatab.Rows(Hang_ii - 1 - StrRow)(h行头tag(tagtBi)).ToString
 
                             Next
                         End If
@@ -2040,11 +2041,11 @@ L0:
         If c1 >= g.Cols Then c1 = g.Cols - 1
         If c2 >= g.Cols Then c2 = g.Cols - 1
         ' Nothing is selected when the whole range lies at negative indexes.
-        If r2 < 0 Then Exit Sub
-        If c2 < 0 Then Exit Sub
+        If R1 < 0 Then Exit Sub
+        If c1 < 0 Then Exit Sub
 
-        If R1 < 0 Then R1 = 0
-        If c1 < 0 Then c1 = 0
+        If r2 < 0 Then r2 = 0
+        If c2 < 0 Then c2 = 0
 
         g.Range(R1, c1, r2, c2).SelectCells()
 
