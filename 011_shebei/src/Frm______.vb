@@ -86,6 +86,7 @@ Public Class Frm单据模板设置
         CheckBox2.Checked = False
         ComboBox1.SelectedIndex = 0
         TextBox5.Text = ""
+        bty2ms = ""
 
     End Sub
 
@@ -302,6 +303,9 @@ Public Class Frm单据模板设置
         End If
         If Val(TextBox7.Text) > 0 Then
             Grid2.Cols = CInt(Int(Val(TextBox7.Text)))
+            For i As Integer = 1 To Grid2.Cols - 1
+                Grid2.Column(i).CellType = FlexCell.CellTypeEnum.Button
+            Next
         End If
         Grid3Chenge = True
         ' Resizing may remove the selected cell, so Grid3 is cleared.
