@@ -114,7 +114,7 @@ Public Class TextSet
 
                     End If
                 Else
-
+                    Returntext = text
                 End If
             Else
                 ''取得最后一个的旧值暂时为0
@@ -313,7 +313,7 @@ Public Class TextSet
             Dim re As String = zhi.ToString
             If zhi > -1 And zhi < 1 Then
                 If zhi <> 0 Then
-                    If Left(zhi.ToString, 1) = "-" Then
+                    If Left(zhi.ToString, 2) = "-." Then
                         re = "-0" + Right(zhi.ToString, zhi.ToString.Length - 1)
                     ElseIf Left(zhi.ToString, 1) = "." Then
                         re = "0" + zhi.ToString
@@ -1099,6 +1099,7 @@ End Function
             zzsu = ZuShu(zhi)
             Dim dt As New DataTable
             dt.Columns.Add("all", System.Type.GetType("System.String"))
+            dt.CaseSensitive = True
             Dim x As Integer
             Dim dr As DataRow
             For ii = 1 To zzsu
@@ -1126,7 +1127,7 @@ End Function
                     dr_1(0) = dv.Item(x)(0)
                     yy.Rows.Add(dr_1)
                 Else
-                    If dv.Item(x)(0) <> dv.Item(x - 1)(0) Then
+                    If dv.Item(x)(0).ToString <> dv.Item(x - 1)(0).ToString Then
                         Dim dr_1 As System.Data.DataRow = Nothing
                         dr_1 = yy.NewRow()
                         dr_1(0) = dv.Item(x)(0)
@@ -1223,8 +1224,8 @@ End Function
                                 r_zifu = Mid(Chuan串, I + 1, len_str - I)
                                 Exit For
                             End If
-                            quxian_length = I + 1
                         End If
+                        quxian_length = I + 1
 
                     End If
                 Next
