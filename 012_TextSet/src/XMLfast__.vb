@@ -406,8 +406,12 @@ Public Class XMLfast类似
         Dim tex As String
         zs = Me.coundforid属性数(id)
         If zs > 0 Then
-            tex = Me.Intsforid所有属性名(id)
-            For i As Integer = 1 To zs
+            Dim texAll As String = Me.Intsforid所有属性名(id)
+            tex = ""
+            For j As Integer = 1 To ts.ZuShu(texAll)
+                tex = ts.AddTextTo串中无就增加(tex, ts.QuShu(texAll, j))
+            Next
+            For i As Integer = 1 To ts.ZuShu(tex)
                 Dim row As DataRow = table1.NewRow
                 row("sx") = ts.QuShu(tex, i)
                 ' Takes the first row's value for that attribute. A repeated attribute contributes
@@ -787,7 +791,7 @@ Public Class XMLfast类似
                             tex以块的字符串存放 = Kuai.QuShu(bText, i)
 
                             If tex以块的字符串存放 <> "" Then
-                                If id.ToLower = SX.QuShu(tex以块的字符串存放, 1) Then
+                                If id = SX.QuShu(tex以块的字符串存放, 1) Then
 
                                     If SX.QuShu(tex以块的字符串存放, 2) <> "" Then
                                         If rz = "" Then
