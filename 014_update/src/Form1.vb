@@ -66,11 +66,11 @@ Public Class Form1
         If bdchang > 0 And bzchang > 0 Then
             ProgressBar1.Maximum = bdchang
 
-            ProgressBar1.Value = bd
+            ProgressBar1.Value = Math.Min(bd, ProgressBar1.Maximum)
 
             ProgressBar2.Maximum = bzchang
 
-            ProgressBar2.Value = bz
+            ProgressBar2.Value = Math.Min(bz, ProgressBar2.Maximum)
         End If
 
 
