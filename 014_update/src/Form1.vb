@@ -41,10 +41,15 @@ Public Class Form1
         G_LuJing = Application.StartupPath
 
 
-        Connstr = "data source=" & read.ReadLineAt(1, bxg_XTML & "\edit.txt") & _
-                                                   ";initial catalog=" & read.ReadLineAt(2, bxg_XTML & "\edit.txt") & _
-                                                   ";user id=" & mypass.Pass解密(read.ReadLineAt(3, bxg_XTML & "\edit.txt"), 2013) & _
-                                                   ";password=" & mypass.Pass解密(read.ReadLineAt(4, bxg_XTML & "\edit.txt"), 2010) & ";"
+        Try
+            Connstr = "data source=" & read.ReadLineAt(1, bxg_XTML & "\edit.txt") & _
+                                                       ";initial catalog=" & read.ReadLineAt(2, bxg_XTML & "\edit.txt") & _
+                                                       ";user id=" & mypass.Pass解密(read.ReadLineAt(3, bxg_XTML & "\edit.txt"), 2013) & _
+                                                       ";password=" & mypass.Pass解密(read.ReadLineAt(4, bxg_XTML & "\edit.txt"), 2010) & ";"
+        Catch ex As Exception
+            MsgBox("连接出错！", MsgBoxStyle.Exclamation, "出错")
+            End
+        End Try
 
         Timer2.Enabled = True
     End Sub

@@ -164,6 +164,8 @@ suan:
         If Err.Number = 53 Then
             Dim f As IO.FileStream = IO.File.Create(file)
             f.Close()
+        Else
+            Throw Err.GetException()
         End If
         Return z
     End Function
