@@ -54,13 +54,14 @@ Public Class BaoBiaoTests
         Return g
     End Function
 
-    ' Answers the next message box (a confirmation) with Yes.
-    Private Shared Sub AnswerYes()
+    ' Answers the next message boxes (confirmations) with Yes.
+    Private Shared Sub AnswerYes(Optional times As Integer = 1)
         Dim t As New Timer With {.Interval = 300}
         AddHandler t.Tick, Sub()
                                For Each f As Form In Application.OpenForms
                                    If f.GetType().Name = "MessageBoxForm" Then
-                                       t.Stop()
+                                       times -= 1
+                                       If times = 0 Then t.Stop()
                                        f.DialogResult = DialogResult.Yes
                                        Exit For
                                    End If
@@ -88,7 +89,7 @@ Public Class BaoBiaoTests
         Dim g = Sheet(5, 4)
         g.Cell(1, 1).Text = "2"
         g.Cell(2, 1).Text = "3.456"
-        For Each f In {New Object() {1, 2, "=sum(A1:A2)"}, New Object() {2, 2, "=round(A2,1)"}, New Object() {3, 2, "=if(A1>1,10,20)"}, New Object() {4, 2, "=A1*B1"}}
+        For Each f In {New Object() {1, 2, "=sum(A1:A2)"}, New Object() {2, 2, "=round(A2,1)"}, New Object() {3, 2, "=if(A1>1,10,20)"}, New Object() {4, 2, "=A1*B1"}, New Object() {1, 3, "=count(A1:A3)"}}
             g.Cell(f(0), f(1)).Tag = f(2)
         Next
         Dim bb As New baobiao.yonghubaobiao("", "", "", False)
@@ -97,6 +98,20 @@ Public Class BaoBiaoTests
         Assert.Equal(3.5, Val(g.Cell(2, 2).Text), 3)
         Assert.Equal("10", g.Cell(3, 2).Text)
         Assert.Equal(10.912, Val(g.Cell(4, 2).Text), 3)
+        Assert.Equal("2", g.Cell(1, 3).Text)
+    End Sub
+
+    ' Filling a formula down and inserting a row shift each reference as a whole cell name.
+    <Fact>
+    Public Sub ReferencesShiftAsWholeCells()
+        Dim bb As New baobiao.yonghubaobiao("", "", "", False)
+        Assert.Equal("=SUM(A2:A11)", bb.XiuGai修改单元格("=sum(a1:a10)", 1, 0))
+        Dim g = Sheet(15, 4)
+        g.Cell(12, 2).Tag = "=sum(a1:a10)"
+        bb.sj计算表格(g, True)
+        g.Range(1, 1, 1, 1).SelectCells()
+        bb.grid表格操作改公式(baobiao.yonghubaobiao.grid操作.插入行, g)
+        Assert.Equal("=SUM(A2:A11)", g.Cell(12, 2).Tag)
     End Sub
 
     ' A formula that refers to itself through another cell is marked, not computed.
@@ -348,5 +363,17 @@ Public Class BaoBiaoTests
         CType(menu.Items("查看VToolStripMenuItem"), ToolStripMenuItem).DropDownItems("公式重算ToolStripMenuItem").PerformClick()
         Assert.Equal("kehu", g.Cell(3, 3).Text)
         st.Close()
+    End Sub
+
+    ' frm我的报表's 操作人员姓名同步 writes the user's name into every sub-table row that differs.
+    <Fact>
+    Public Sub OperatorNameSyncCorrectsEveryRow()
+        For Each z In {"ZB1", "ZB2"}
+            Exec("insert into BaoBiaoZiBiao (bid,zhangtao,mobanbid,name,savewhere,XiuGaiRenBid,XiuGairenName) values (@p0,'001',@p1,'月报','年=2024;','admin','旧名')", z, MoBanBid)
+        Next
+        AnswerYes(2)
+        GetType(baobiao.frm我的报表).GetMethod("操作人员姓名同步ToolStripMenuItem_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(New baobiao.frm我的报表, New Object() {Nothing, EventArgs.Empty})
+        Assert.Equal("管理员", Cell("select XiuGairenName from BaoBiaoZiBiao where bid='ZB1'"))
+        Assert.Equal("管理员", Cell("select XiuGairenName from BaoBiaoZiBiao where bid='ZB2'"))
     End Sub
 End Class

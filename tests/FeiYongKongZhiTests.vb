@@ -102,6 +102,10 @@ Public Class FeiYongKongZhiTests
             Assert.Equal(2, t.Rows.Count)
             Assert.True(IsDBNull(t.Rows(0)("delCheck")))
             Assert.Equal("d2", t.Rows(1)("danwei").ToString)
+
+            ' Clearing row 3's unit wipes the row, and the total follows.
+            g.Cell(3, Col(g, "控制单位编号")).Text = ""
+            Assert.Equal("300.5", g.Cell(g.Rows - 1, Col(g, "预算金额")).Text)
             frm.Dispose()
             gl.Conn.Close()
         End Using

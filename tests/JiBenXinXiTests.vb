@@ -54,6 +54,17 @@ Public Class JiBenXinXiTests
         Assert.True(lb.Items.Contains("默认账套"))
         Assert.Equal("001", zt.getBID固定号("默认账套"))
         Assert.Equal(#1/1/2024#, zt.RiQi("001"))
+        ' Closings of months 2, 4, 3 of 2024: the last closed is April, the next to close is May.
+        Using c As New SqlClient.SqlConnection(db.ConnectionString)
+            c.Open()
+            For Each m In {"2", "4", "3"}
+                Dim cmd As New SqlClient.SqlCommand("insert into ztedit (Zhangtao, nian, Lei, Name, zhi1) values ('001', '2024', '帐套流程控制', '结帐记录', @p0)", c)
+                cmd.Parameters.AddWithValue("@p0", m)
+                cmd.ExecuteNonQuery()
+            Next
+        End Using
+        Assert.Equal("2024年4月", zt.JieZhangjindate("001"))
+        Assert.Equal(#5/31/2024#, zt.GetDaiJiezhangdate待结账日期("001"))
     End Sub
 
     <Fact>

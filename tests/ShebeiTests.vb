@@ -11,9 +11,11 @@ Public Class ShebeiTests
     Private Shared Sub Click(frm As Object, handler As String)
         frm.GetType().GetMethod(handler, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, New Object() {Nothing, EventArgs.Empty})
     End Sub
-    Private Shared Function Rows(cs As String) As DataTable
+    Private Shared Function Rows(cs As String, Optional xiangMu As String = "固定资产分类") As DataTable
         Dim t As New DataTable
-        Call New SqlDataAdapter("select * from XiangMuMingXi where XiangMuName='固定资产分类' order by bh", cs).Fill(t)
+        Dim da As New SqlDataAdapter("select * from XiangMuMingXi where XiangMuName=@p0 order by bh", cs)
+        da.SelectCommand.Parameters.AddWithValue("@p0", xiangMu)
+        da.Fill(t)
         Return t
     End Function
 
@@ -105,6 +107,28 @@ Public Class ShebeiTests
                 Dim t = Rows(db.ConnectionString)
                 Assert.Equal("房屋建筑物", t.Rows(0)("name").ToString)
                 Assert.Equal("f1,,w|80", t.Rows(0)("Zhi2").ToString)
+            Finally
+                frm.Dispose()
+                gl.Conn.Close()
+            End Try
+        End Using
+    End Sub
+
+    ' 卡片字段设置: a field saved with 新建 after another was loaded for editing is a new row.
+    <Fact>
+    Public Sub FieldAfterAnEditIsAdded()
+        Using db As New SqlStandIn()
+            Dim frm = OpenOn(db)
+            Try
+                Click(frm, "Button6_Click")
+                CType(Ctl(frm, "TextBox4"), TextBox).Text = "原值"
+                Click(frm, "Button5_Click")
+                CType(Ctl(frm, "Grid1"), FlexCell.Grid).Range(1, 1, 1, 1).SelectCells()
+                Click(frm, "Button7_Click")
+                Click(frm, "Button6_Click")
+                CType(Ctl(frm, "TextBox4"), TextBox).Text = "残值"
+                Click(frm, "Button5_Click")
+                Assert.Equal(2, Rows(db.ConnectionString, "固定资产卡片字段设置").Rows.Count)
             Finally
                 frm.Dispose()
                 gl.Conn.Close()

@@ -34,6 +34,10 @@ Public Class UpdateTests
                 gl.Module1.G_MeTime = Now ' set by START in the program
                 FaBu(Path.Combine(src, "a.dll"))
                 FaBu(Path.Combine(src, "说明.txt"))
+                Using c As New SqlConnection(db.ConnectionString)
+                    c.Open()
+                    Assert.Equal(big, CType(New SqlCommand("select shuju from updateTab where filename='a.dll'", c).ExecuteScalar(), Byte()))
+                End Using
                 File.WriteAllLines(Path.Combine(app, "edit.txt"), {"127.0.0.1", "JiTuanGuanKong", "u", "p", "", "", "", "", "", "old", "11"})
 
                 update.Conn = New SqlConnection(db.ConnectionString)
