@@ -978,10 +978,6 @@ Public Class frm我的报表
           bJLbid = bJLbid & "," & Grid2.Cell(bhang, 0).Tag
         End If
       Next
-    Else
-      Me.UseWaitCursor = False
-      Label4.Text = "无查询子表内容"
-      Exit Sub
     End If
 
     If bJLbid = "" Then
