@@ -1285,7 +1285,6 @@ Public Class frm我的报表
   Private Sub 操作人员姓名同步ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 操作人员姓名同步ToolStripMenuItem.Click
     If MsgBox("将要报子表中，操作人员名称与用户设置中不同的改为相同，是否继续？", MsgBoxStyle.Information + MsgBoxStyle.YesNo, "提示") = MsgBoxResult.Yes Then
       Dim bt As New DataTable
-      bt = gllei.GetDataTable("select * from BaoBiaoZiBiao where zhangtao='" & Replace(gllei.gShezhi公设置.G_zhangTao, "'", "''") & "'")
       Dim ta As New JiBenXinXi.YongHu(gllei.gShezhi公设置.G_zhangTao)
       Dim da As New SqlClient.SqlDataAdapter("select id,bid,XiuGaiRenBid,XiuGairenName from BaoBiaoZiBiao where zhangtao=@zhangtao", Conn)
       da.SelectCommand.Parameters.AddWithValue("@zhangtao", gllei.gShezhi公设置.G_zhangTao)
@@ -1297,12 +1296,10 @@ Public Class frm我的报表
       If Conn.State = ConnectionState.Closed Then
         Conn.Open()
       End If
-      bt.Clear()
       da.Fill(bt)
 
       If bt.Rows.Count = 0 Then
         MsgBox("没有要修改的内容", MsgBoxStyle.Information, "提示")
-        Conn.Close()
         Exit Sub
       End If
 
@@ -1320,7 +1317,6 @@ Public Class frm我的报表
         Conn.Open()
       End If
       da.Update(bt)
-      Conn.Close()
       Finally
         Conn.Close()
       End Try
