@@ -67,12 +67,11 @@ Partial Public Class yonghubaobiao
                         ' then that B2 into C3. With placeholders the result is "=B2+C3".
                         tihuanstr(i) = gllei.ts.QuShu(TJgs, i) & "_" & i & Rnd(1000)
                         YSFWstr(i) = ExcelMode(l1 + c) & r + h1
-                        gs = Regex.Replace(gs, "(?<![a-z0-9_])" & Regex.Escape(gllei.ts.QuShu(TJgs, i)) & "(?![0-9_])", tihuanstr(i).ToLower)
                     Else
                         tihuanstr(i) = "#错误"
                         YSFWstr(i) = "#错误"
-                        gs = Regex.Replace(gs, "(?<![a-z0-9_])" & Regex.Escape(gllei.ts.QuShu(TJgs, i)) & "(?![0-9_])", tihuanstr(i).ToLower)
                     End If
+                    gs = Regex.Replace(gs, "(?<![a-z0-9_])" & Regex.Escape(gllei.ts.QuShu(TJgs, i)) & "(?![0-9_])", tihuanstr(i).ToLower)
                 Next
                 ' Second pass turns each placeholder into its shifted name. Both sides are
                 ' lowercased, so case never blocks the match.
