@@ -449,7 +449,7 @@ Partial Public Class yonghubaobiao
                     If tcs <> "" Then
                         If InStr(tcs, ":") > 0 Then
                             zhiji = zhiji + get范围计数(tcs, g)
-                        ElseIf getRC(tcs, 2) > 0 AndAlso tcs.ToLower = (ExcelMode(getRC(tcs, 2)) & getRC(tcs, 1)).ToLower Then
+                        ElseIf jiance单元格名称检测(tcs) Then
                             zhiji = zhiji + get范围计数(tcs & ":" & tcs, g)
                         Else
                             If IsNumeric(JSgs计算一个单独文本公式(tcs, g)) Then zhiji = zhiji + 1
@@ -463,7 +463,7 @@ Partial Public Class yonghubaobiao
                 If tcs <> "" Then
                     If InStr(tcs, ":") > 0 Then
                         zhiji = zhiji + get范围计数(tcs, g)
-                    ElseIf getRC(tcs, 2) > 0 AndAlso tcs.ToLower = (ExcelMode(getRC(tcs, 2)) & getRC(tcs, 1)).ToLower Then
+                    ElseIf jiance单元格名称检测(tcs) Then
                         zhiji = zhiji + get范围计数(tcs & ":" & tcs, g)
                     Else
                         If IsNumeric(JSgs计算一个单独文本公式(tcs, g)) Then zhiji = zhiji + 1
