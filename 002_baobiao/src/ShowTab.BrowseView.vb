@@ -48,7 +48,8 @@ Partial Public Class ShowTab
             Exit Sub
         End If
         If bxmoban.qx有权追踪所有系统内置表(bJLMoBanRow) = False Then
-            If bxmoban.qx查看表(mobanRW) = CType(TiaoJian, Boolean) Then
+            bxmoban.bxt.GText = mobanRW("quanxian").ToString
+            If bxmoban.qx查看表(mobanRW) = True Then
                 boo浏览权限 = True
             End If
         Else
