@@ -55,6 +55,9 @@ Public Class frm权限共享
             Else
                 Me.Close()
             End If
+        Else
+            Me.Close()
+            Exit Sub
         End If
 
         Grid1.Cell(0, 1).Text = "用户名"
