@@ -126,6 +126,9 @@ Public Class Frm存储表设置3
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim i As Integer
+        ' The rows are written again from the grids, so a cleared row leaves no old entry behind.
+        bxt.del清除指定id("主体分类")
+        bxt.del清除指定id("日分类")
         For i = 1 To Grid1.Rows - 1
 
             ' A row is saved only if it was picked through the selector, since that is what sets
