@@ -204,6 +204,44 @@ Public Class BaoBiaoTests
             Assert.Equal(u = "u2", mb.qx是否只读(row))
             Assert.Equal(u = "u3", mb.qx保存公式权(row))
         Next
+        ' The read-only user still opens a sub-table in browse mode.
+        gl.Module1.G_Shezhi.G_yonghu = "u2"
+        Dim g As FlexCell.Grid = Nothing
+        Dim st = OpenSheet(g)
+        st.bMoShi模式为浏览 = True
+        st.showGrid浏览模式(MoBanBid, "年=2023;")
+        Assert.Equal("5", g.Cell(2, 2).Text)
+        st.Close()
+    End Sub
+
+    ' The sharing form of a template that is gone closes instead of failing.
+    <Fact>
+    Public Sub SharingFormOfAMissingTemplateCloses()
+        Dim err As Exception = Nothing
+        Dim h As Threading.ThreadExceptionEventHandler = Sub(s, e) err = e.Exception
+        AddHandler Application.ThreadException, h
+        Dim f As New baobiao.frm权限共享 With {.MobanID = "MB000"}
+        f.Show()
+        RemoveHandler Application.ThreadException, h
+        Assert.Null(err)
+        Assert.False(f.Visible)
+        f.Dispose()
+    End Sub
+
+    ' Frm存储表设置3: a day row cleared and saved is gone from the stored rule.
+    <Fact>
+    Public Sub StorageRuleDropsAClearedDayRow()
+        For Each t In {"T1", ""}
+            Dim f As New baobiao.Frm存储表设置3
+            f.Show()
+            CType(f.Controls.Find("Grid2", True)(0), FlexCell.Grid).Cell(1, 1).Text = t
+            CType(f.Controls.Find("Button1", True)(0), Button).PerformClick()
+            f.Dispose()
+        Next
+        Dim f2 As New baobiao.Frm存储表设置3
+        f2.Show()
+        Assert.Equal("", CType(f2.Controls.Find("Grid2", True)(0), FlexCell.Grid).Cell(1, 1).Text)
+        f2.Dispose()
     End Sub
 
     ' Job 4: deleting a sub-table removes its row and its saved cells, the other one stays.
