@@ -207,4 +207,23 @@ Public Class JiBenXinXiTests
         Assert.Equal("q1", back(JiBenXinXi.JianDanset简单设置.Lie数据列.name))
         Assert.Equal("tag1", back(JiBenXinXi.JianDanset简单设置.Lie数据列.Tag))
     End Sub
+
+    <Fact>
+    Public Sub MessageToALongerIdIsNotShownAndReadMarkIsExact()
+        Dim x As New JiBenXinXi.XiaoXi
+        x.FaSong发送("u12", "给u12", "内容", 1, False)
+        x.FaSong发送("xu1", "给xu1", "内容", 1, False)
+        x.FaSong发送("u12,u1", "给两人", "内容", 1, False)
+        Dim t As DataTable = x.GetMe发送给我的消息("u1")
+        Assert.Equal(1, t.Rows.Count)
+        Assert.Equal("给两人", t.Rows(0)("biaoti").ToString)
+        gl.Module1.G_Shezhi.G_yonghu = "u1"
+        Using f As New JiBenXinXi.XiaoXiShow3(t.Rows(0)("bid").ToString)
+            f.Show()
+        End Using
+        Dim g As New FlexCell.Grid
+        x.show我的消息(g, "u1")
+        Dim d As Object = GetType(FlexCell.Cell).GetProperty("D", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(g.Cell(1, 1))
+        Assert.Equal("open", d.GetType().GetField("ImageKey").GetValue(d).ToString)
+    End Sub
 End Class

@@ -93,7 +93,7 @@ Public Class XiaoXi
                     g.Cell(iii, 3).Text = CStr(ds.Rows(iii - 1).Item("shijian").ToString)
                     g.Cell(iii, 4).Text = CStr(ds.Rows(iii - 1).Item("用户名").ToString)
 
-                    If InStr(CStr(ds.Rows(iii - 1).Item("Openok").ToString), bxme) > 0 Then
+                    If gllei.ts.YouOrWu有无此字符(CStr(ds.Rows(iii - 1).Item("Openok").ToString), bxme) Then
                         g.Cell(iii, 1).SetImage("Clols")
 
                     Else
@@ -107,7 +107,7 @@ Public Class XiaoXi
                     g.Cell(iii, 3).Text = CStr(ds.Rows(iii - 1).Item("biaoti").ToString)
                     g.Cell(iii, 4).Text = CStr(ds.Rows(iii - 1).Item("shijian").ToString)
                     g.Cell(iii, 5).Text = CStr(ds.Rows(iii - 1).Item("用户名").ToString)
-                    If InStr(CStr(ds.Rows(iii - 1).Item("Openok").ToString), bxme) > 0 Then
+                    If gllei.ts.YouOrWu有无此字符(CStr(ds.Rows(iii - 1).Item("Openok").ToString), bxme) Then
                         g.Cell(iii, 2).SetImage("Clols")
 
                     Else
@@ -212,10 +212,10 @@ Public Class XiaoXi
             ' With 0 or less, no TOP is added and every matching row is returned.
             s1 = " top " & shu显示数.ToString
         End If
-        ' AND binds tighter than OR, so each branch repeats the account filter. The three LIKE
-        ' forms match the id first, inside or last in a comma list; for "a,b,c", "b" matches the
-        ' middle form.
-        Return gllei.GetDataTable("select " & s1 & " * from xiaoxi where  zhangtao='" & gllei.gShezhi公设置.G_zhangTao & "' and Jieshouren like '" & bxme & "%' or  zhangtao='" & gllei.gShezhi公设置.G_zhangTao & "' and Jieshouren like '%," & bxme & ",%' or  zhangtao='" & gllei.gShezhi公设置.G_zhangTao & "' and Jieshouren like '%" & bxme & "' order by Paixu,id desc ")
+        ' AND binds tighter than OR, so each branch repeats the account filter. The id must be the
+        ' whole list, or a whole comma-delimited entry first, inside or last; for "a,b,c", "b"
+        ' matches the middle form, and "u1" does not match "u12".
+        Return gllei.GetDataTable("select " & s1 & " * from xiaoxi where  zhangtao='" & gllei.gShezhi公设置.G_zhangTao & "' and Jieshouren='" & bxme & "' or  zhangtao='" & gllei.gShezhi公设置.G_zhangTao & "' and Jieshouren like '" & bxme & ",%' or  zhangtao='" & gllei.gShezhi公设置.G_zhangTao & "' and Jieshouren like '%," & bxme & ",%' or  zhangtao='" & gllei.gShezhi公设置.G_zhangTao & "' and Jieshouren like '%," & bxme & "' order by Paixu,id desc ")
     End Function
 
     Public Sub show我发送的消息toGrid(ByVal g As FlexCell.Grid)
