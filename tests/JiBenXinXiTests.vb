@@ -226,4 +226,18 @@ Public Class JiBenXinXiTests
         Dim d As Object = GetType(FlexCell.Cell).GetProperty("D", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(g.Cell(1, 1))
         Assert.Equal("open", d.GetType().GetField("ImageKey").GetValue(d).ToString)
     End Sub
+
+    <Fact>
+    Public Sub OpenedMessageListsOnlyTheSendersMessagesToMe()
+        Dim x As New JiBenXinXi.XiaoXi
+        x.FaSong发送("u12", "给u12", "内容", 1, False)
+        x.FaSong发送("u1", "给u1", "内容", 1, False)
+        gl.Module1.G_Shezhi.G_yonghu = "u1"
+        Using f As New JiBenXinXi.XiaoXiShow3(Scalar("select bid from xiaoxi where biaoti='给u1'"))
+            f.Show()
+            Dim g As FlexCell.Grid = CType(f.Controls.Find("Grid1", True)(0), FlexCell.Grid)
+            Assert.Equal(2, g.Rows)
+            Assert.Equal("给u1", g.Cell(1, 1).Text)
+        End Using
+    End Sub
 End Class

@@ -59,8 +59,9 @@ Public Class XiaoXiShow3
     Private Sub showlishi所有发送人的消息(ByVal fasongren As String)
         If fasongren <> "" Then
             Dim sjb As New DataTable
-            ' Jieshouren is matched as a substring of the current user name.
-            sjb = gllei.GetDataTable("select biaoti,bid,shijian from XiaoXi where zhangtao='" & SqlText(gllei.gShezhi公设置.G_zhangTao) & "' and YuanFasongren='" & SqlText(fasongren) & "' and Jieshouren like '%" & SqlText(gllei.gShezhi公设置.G_yonghu) & "%' order by Paixu,id desc ")
+            ' Jieshouren must be the current user id alone, or hold it as a whole comma-delimited
+            ' entry; "u1" does not match "u12".
+            sjb = gllei.GetDataTable("select biaoti,bid,shijian from XiaoXi where zhangtao='" & SqlText(gllei.gShezhi公设置.G_zhangTao) & "' and YuanFasongren='" & SqlText(fasongren) & "' and (Jieshouren='" & SqlText(gllei.gShezhi公设置.G_yonghu) & "' or Jieshouren like '" & SqlText(gllei.gShezhi公设置.G_yonghu) & ",%' or Jieshouren like '%," & SqlText(gllei.gShezhi公设置.G_yonghu) & ",%' or Jieshouren like '%," & SqlText(gllei.gShezhi公设置.G_yonghu) & "') order by Paixu,id desc ")
 
             Grid1.AutoRedraw = False
             Grid1.Cols = 3
