@@ -240,4 +240,19 @@ Public Class JiBenXinXiTests
             Assert.Equal("给u1", g.Cell(1, 1).Text)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub SecondSendFromOneInstanceKeepsItsOwnAttachment()
+        Dim x As New JiBenXinXi.XiaoXi
+        Assert.Equal("", x.FaSong发送("u1", "一", "内容", 1, False) & "")
+        Dim fs As Object = GetType(JiBenXinXi.XiaoXi).GetField("bWenJian", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(x)
+        Dim path As String = IO.Path.GetTempFileName()
+        IO.File.WriteAllText(path, "附件")
+        Assert.Equal("", fs.bxfilelei.AddFile("", path) & "")
+        IO.File.Delete(path)
+        Assert.Equal("", x.FaSong发送("u1", "二", "内容", 1, False) & "")
+        Dim bid As String = Scalar("select bid from xiaoxi where biaoti='二'")
+        Assert.Equal("1", Scalar("select Wenjiandaxiao from xiaoxi where biaoti='二'"))
+        Assert.Equal("1", Scalar("select count(*) from filesave where xitong='" & bid & "'"))
+    End Sub
 End Class

@@ -20,8 +20,8 @@ Public Class XiaoXi
         ds = byhlei.GetAllYongHu(gllei.gShezhi公设置.G_zhangTao)
         Dim s As New gl.shuju数据控制
 
-        ' Bid is made once per instance, so a second send from the same instance finds its earlier
-        ' row and draws one new Bid; a second clash stops the send.
+        ' A Bid that another message already holds is drawn anew once; a second clash stops the
+        ' send.
         s.Begin("XiaoXi", "Zhangtao='" & gllei.gShezhi公设置.G_zhangTao & "' and Bid='" & BBid & "'")
         If s.Count > 0 Then
             BBid = gllei.ts.GetRnd生成随机字符(Now, 6, 0, "")
@@ -55,7 +55,12 @@ Public Class XiaoXi
         ' when the user's id is not found in it.
         s.row("Openok") = jinShou接收人id
         s.row("jieshourenName") = byhlei.Get串bid名称_fortab(jinShou接收人id, ds)
-        Return s.update()
+        Dim r As String = s.update()
+        ' A later send from this instance is a new message: it gets a fresh Bid, and the attachment
+        ' window files its uploads under that Bid.
+        BBid = gllei.ts.GetRnd生成随机字符(Now, 6, 0, "")
+        bWenJian.bxfilelei.xitong = BBid
+        Return r
     End Function
     Sub show我的消息(ByVal g As FlexCell.Grid, ByVal bxme As String, Optional ByVal jia加复选 As Boolean = False)
         g.Locked = True
