@@ -255,4 +255,20 @@ Public Class JiBenXinXiTests
         Assert.Equal("1", Scalar("select Wenjiandaxiao from xiaoxi where biaoti='二'"))
         Assert.Equal("1", Scalar("select count(*) from filesave where xitong='" & bid & "'"))
     End Sub
+
+    <Fact>
+    Public Sub KeywordSavedTwiceInAddModeIsStoredOnce()
+        Using f As New JiBenXinXi.Frmgj关键字定义
+            f.Show()
+            Dim cb As ComboBox = CType(f.Controls.Find("ComboBox1", True)(0), ComboBox)
+            cb.SelectedIndex = cb.Items.IndexOf("系统用户管理")
+            f.Controls.Find("TextBox1", True)(0).Text = "关键字一"
+            Dim save As Button = CType(f.Controls.Find("Button1", True)(0), Button)
+            save.PerformClick()
+            f.Controls.Find("TextBox3", True)(0).Text = "别名"
+            save.PerformClick()
+        End Using
+        Assert.Equal("1", Scalar("select count(*) from Guize_Key where name='关键字一'"))
+        Assert.Equal("别名", Scalar("select name2 from Guize_Key where name='关键字一'"))
+    End Sub
 End Class

@@ -249,6 +249,11 @@ Public Class Frmgj关键字定义
 
         If z <> "" Then
             MsgBox(z, MsgBoxStyle.Exclamation, "提示")
+        ElseIf bid = "" Then
+            ' The added record is loaded for editing, so a second save changes it instead of
+            ' adding it again.
+            bid = bgjty.bty.zjAddBid
+            bgjty.edit(bid)
         End If
 
     End Sub
