@@ -1140,6 +1140,9 @@ Public Class Cla模板规则设定
                 End If
 
             Next
+            If GetBianHao自动编号 = "" Then
+                GetBianHao自动编号 = HaoQianBu & gllei.ts.BuZu(Trim(Str(r + 1)), ShuZiBu, HaoWei)
+            End If
         End If
     End Function
     Public Function GetSuXing(ByVal GJZ As String, ByVal sx As clas属性读写.sx属性) As String
