@@ -346,7 +346,7 @@ Public Class Cla模板规则设定
             If InStr(SaveGuiZe.Col(TongYong.TongYongData.sx属性.Where), "=") <= 1 Then
                 bGuiZeU.Col(TongYong.TongYongData.sx属性.Where) = " "
             End If
-            BStrU = BStrU + " and " + SaveGuiZe.Col(TongYong.TongYongData.sx属性.Where)
+            BStrU = SaveGuiZe.bty.GetWhereSqlForOr(SaveGuiZe.Col(TongYong.TongYongData.sx属性.Where), " and " + BStrU)
             bGuiZeU.Col(TongYong.TongYongData.sx属性.Where) = BStrU
             Dim bTab As New DataTable
             bTab = Me.gllei.GetDataTable("select " & bGuiZe & "," & BSaveColu & " from " & bGuiZeU.Col(TongYong.TongYongData.sx属性.Table) & " where " & BStrU)
