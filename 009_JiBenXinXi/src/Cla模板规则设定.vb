@@ -789,9 +789,9 @@ Public Class Cla模板规则设定
                 End If
             End If
         Next
-        GetLeftOuterJoinSQL = "select " + rgbao + " FROM " + dzhi + " where " + Me.BsaveSQL
+        GetLeftOuterJoinSQL = "select " + rgbao + " FROM " + dzhi + " where " + Me.SaveGuiZe.bty.GetWhereSqlForOr(Me.BsaveSQL)
         If BID <> "" Then
-            GetLeftOuterJoinSQL = "select top 1 " + rgbao + " FROM " + dzhi + " where " + Me.BsaveSQL + " and " + MoBanBiaoTiTab + "." + Me.SaveGuiZe.Col(TongYong.TongYongData.sx属性.Bid) + "='" + Replace(BID, "'", "''") + "'"
+            GetLeftOuterJoinSQL = "select top 1 " + rgbao + " FROM " + dzhi + " where " + Me.SaveGuiZe.bty.GetWhereSqlForOr(Me.BsaveSQL, " and " + MoBanBiaoTiTab + "." + Me.SaveGuiZe.Col(TongYong.TongYongData.sx属性.Bid) + "='" + Replace(BID, "'", "''") + "'")
         End If
         Return GetLeftOuterJoinSQL
     End Function
