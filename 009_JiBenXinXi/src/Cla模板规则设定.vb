@@ -450,16 +450,16 @@ Public Class Cla模板规则设定
                     Exit Sub
                 End If
                 If PanDuanColName <> "" Then
-                    PanDuanColName = PanDuanColName + " and " + gllei.ts.QuShu(BianHaoName, i) + " = " + DataDRow.Item(gllei.ts.QuShu(BianHaoName, i)).ToString
+                    PanDuanColName = PanDuanColName + " and " + gllei.ts.QuShu(BianHaoName, i) + " = '" + Replace(DataDRow.Item(gllei.ts.QuShu(BianHaoName, i)).ToString, "'", "''") + "'"
                 Else
-                    PanDuanColName = gllei.ts.QuShu(BianHaoName, i) + " = " + DataDRow.Item(gllei.ts.QuShu(BianHaoName, i)).ToString
+                    PanDuanColName = gllei.ts.QuShu(BianHaoName, i) + " = '" + Replace(DataDRow.Item(gllei.ts.QuShu(BianHaoName, i)).ToString, "'", "''") + "'"
                 End If
             Next
         End If
         If PanDuanColName <> "" Then
-            PanDuanColName = Me.SaveGuiZe.Col(TongYong.TongYongData.sx属性.Where) + " and " + PanDuanColName
+            PanDuanColName = " and " + PanDuanColName
         End If
-        PanDuanColName = Me.SaveGuiZe.Col(TongYong.TongYongData.sx属性.Where) + " order by " + ShuJuKuColName
+        PanDuanColName = Me.SaveGuiZe.bty.GetWhereSqlForOr(Me.SaveGuiZe.Col(TongYong.TongYongData.sx属性.Where), PanDuanColName) + " order by " + ShuJuKuColName
         Dim PanDuanValue As String = ""
         If DataDRow Is Nothing = False Then
             PanDuanValue = DataDRow.Item(ShuJuKuColName).ToString.ToLower
