@@ -271,4 +271,31 @@ Public Class JiBenXinXiTests
         Assert.Equal("1", Scalar("select count(*) from Guize_Key where name='关键字一'"))
         Assert.Equal("别名", Scalar("select name2 from Guize_Key where name='关键字一'"))
     End Sub
+
+    <Fact>
+    Public Sub TemplateRuleNumbersLoadsAndPagesWithinItsDepartment()
+        ' A rule with no where and no special condition: a department picked from 部门设置, and a
+        ' number counted per department.
+        Using c As New SqlClient.SqlConnection(db.ConnectionString)
+            c.Open()
+            For Each q In {"insert into datatab (tabName, shuxing, zhi) values ('费用计划', '表名', 'FeiYongKongzhi_JiHuaAndShiyong'), ('费用计划', 'Bid名称', 'Bid')",
+                    "insert into Guize_Key (guizename, Bid, name, texing, shuxing) values ('费用计划', 'k1', '部门', '文本', '保存的数据库列&*5#danwei;;%#保存时的取值&*5#tag;;%#选择项目&*5#部门设置;;%#选择时grid的text得到的项目列&*5#name;;%#选择时grid的tag得到的项目列&*5#bid'), ('费用计划', 'k2', '编号', '编号', '保存的数据库列&*5#Bianhao;;%#规则关键字&*5#danwei')",
+                    "insert into MoBanDuiYing (bid, Bianhao, filename, guizi) values ('m1', '01', '计划', '费用计划')",
+                    "insert into FeiYongKongzhi_JiHuaAndShiyong (Bid, danwei, Bianhao) values ('b1', 'd1', '00001'), ('b2', 'd1', '00003'), ('b3', 'd2', '00002')"}
+                Call New SqlClient.SqlCommand(q, c).ExecuteNonQuery()
+            Next
+        End Using
+        Dim g As New FlexCell.Grid With {.Rows = 2, .Cols = 3}
+        g.Cell(1, 1).Tag = "k1" : g.Cell(1, 2).Tag = "k2"
+        Dim gz As New JiBenXinXi.Cla模板规则设定(g, "m1")
+        gz.SetGeShi()
+        Dim t As New DataTable : t.Columns.Add("Bianhao") : t.Rows.Add("00001") : t.Rows.Add("00002")
+        Assert.Equal("00003", gz.GetBianHao自动编号(t, "Bianhao", JiBenXinXi.Cla模板规则设定.BuOrTian填补.t填补))
+        g.Cell(1, 1).Tag = "d1"
+        Assert.Equal("00004", gz.BianHao计算编号且执行("k2"))
+        Assert.Equal("", gz.Edit("b1", JiBenXinXi.Cla模板规则设定.Edit显示方式.可改) & "")
+        Assert.Equal("00001", g.Cell(1, 2).Text)
+        gz.UPOpen上张下张("b1", JiBenXinXi.Cla模板规则设定.Edit显示方式.可改, JiBenXinXi.Cla模板规则设定.sx上下.down)
+        Assert.Equal("b2", gz.bBid当前)
+    End Sub
 End Class
