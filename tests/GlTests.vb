@@ -61,6 +61,21 @@ Public Class GlTableTests
         Assert.Equal(2, t.Rows.Count)
         Assert.Equal("02", t.Rows(1)("bh"))
     End Sub
+
+    <Fact>
+    Public Sub MergesGoOnPastAKeyTheOtherTableLacks()
+        Dim g As New gl.gl(False)
+        ' 019 is on the right only; 03, after it, is on both sides.
+        Dim kemu = Tab("bh,name", "System.String,System.String", {"01", "现金"}, {"02", "银行"}, {"03", "应收"}, {"04", "应付"})
+        Dim je = Tab("bh,jine", "System.String,System.Double", {"01", 5.0}, {"019", 6.0}, {"03", 7.0})
+        Dim t = g.Get左联接文本(kemu, "bh", "name", je, "bh", "jine")
+        Assert.Equal("7", t.Rows(2)("jine"))
+        t = g.Get左联接数值(kemu, "bh", je, "bh", "jine")
+        Assert.Equal(7.0, t.Rows(2)("jine"))
+        t = g.HiuZongDatatab汇总两个(kemu, "bh", je, "bh", "jine")
+        Assert.Equal(2, t.Rows.Count)
+        Assert.Equal("03", t.Rows(1)("bh"))
+    End Sub
 End Class
 
 Public Class BianMaGuiZeJianChaTests

@@ -1215,10 +1215,8 @@ ErrorHandler:
                                 dba.Item(sj(z)) = AddTo.Rows(i).Item(sj(z)).ToString
                             Next
                             NewTab.Rows.Add(dba)
-                            If row1 < OldTab.Rows.Count - 1 Then row1 = row1 + 1
+                            row1 = j + 1
                             Exit For
-                        Else
-                            If row1 < OldTab.Rows.Count - 1 Then row1 = row1 + 1
                         End If
                     Next
                     If row1 = OldTab.Rows.Count Then Exit For
@@ -1457,10 +1455,8 @@ ErrorHandler:
                     For jishu = 1 To zs
                         newtab.Rows(j).Item(slz2(jishu)) = btab2.Rows(i).Item(slz2(jishu))
                     Next
-                    If row1 < newtab.Rows.Count - 1 Then row1 = row1 + 1
+                    row1 = j + 1
                     Exit For
-                Else
-                    If row1 < newtab.Rows.Count - 1 Then row1 = row1 + 1
                 End If
             Next
             If row1 = newtab.Rows.Count Then Exit For
@@ -1519,10 +1515,8 @@ ErrorHandler:
                     For zdz = 1 To zs
                         newtab.Rows(j).Item(sl(zdz)) = btab2.Rows(i).Item(sl(zdz))
                     Next
-                    If row1 < newtab.Rows.Count - 1 Then row1 = row1 + 1
+                    row1 = j + 1
                     Exit For
-                Else
-                    If row1 < newtab.Rows.Count - 1 Then row1 = row1 + 1
                 End If
             Next
             If row1 = newtab.Rows.Count Then Exit For
