@@ -76,6 +76,14 @@ Public Class GlTableTests
         Assert.Equal(2, t.Rows.Count)
         Assert.Equal("03", t.Rows(1)("bh"))
     End Sub
+
+    <Fact>
+    Public Sub TotalOfTheListedValuesOnly()
+        Dim g As New gl.gl(False)
+        Dim t = Tab("lx,je", "System.String,System.Double", {"A", 1.0}, {"B", 2.0}, {"C", 4.0})
+        Assert.Equal(3.0, g.HeJi合计tab(t, "je", "lx", "A,B", True))
+        Assert.Equal(4.0, g.HeJi合计tab(t, "je", "lx", "A,B"))
+    End Sub
 End Class
 
 Public Class BianMaGuiZeJianChaTests

@@ -552,12 +552,12 @@ Public Class gl
                         Dim bl As Boolean
                         bl = False
                         For i = 1 To ss
-                            If tab.Rows(j).Item(TiaoJianLie).ToString <> Tcuzhi(i) Then
+                            If tab.Rows(j).Item(TiaoJianLie).ToString = Tcuzhi(i) Then
                                 bl = True
                                 Exit For
                             End If
                         Next
-                        If bl = False Then HJ = HJ + Val(tab.Rows(j).Item(lie).ToString)
+                        If bl = True Then HJ = HJ + Val(tab.Rows(j).Item(lie).ToString)
                     Else
                         If ss = 0 Then
                             HJ = HJ + Val(tab.Rows(j).Item(lie).ToString)
