@@ -180,4 +180,25 @@ Public Class GlSettingsTests
             IO.File.Delete(src) : IO.File.Delete(dst)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub RenameKeepsOrMovesTheMonth()
+        Dim src = IO.Path.GetTempFileName()
+        Try
+            IO.File.WriteAllBytes(src, {1, 2, 3})
+            Dim m1 As New gl.FileSet文件控制("001", "", "2024", "附件", "消息", "1")
+            Dim m2 As New gl.FileSet文件控制("001", "", "2024", "附件", "消息", "2")
+            Assert.Null(m1.AddFile("x", src))
+            Assert.Null(m2.AddFile("y", src))
+            ' A y in another month does not block renaming x to y in month 1.
+            Assert.Null(m1.edit改系统及名称月("消息", "x", "y"))
+            ' Same system and name, no new month: nothing to change.
+            Assert.Equal("", m1.edit改系统及名称月("消息", "y", "y"))
+            Assert.Null(m1.edit改系统及名称月("消息", "y", "y", "3"))
+            Assert.Equal(1, New gl.FileSet文件控制("001", "", "2024", "附件", "消息", "3").GetCount("001", "", "y"))
+            Assert.Equal(0, m1.GetCount("001", "", "y"))
+        Finally
+            IO.File.Delete(src)
+        End Try
+    End Sub
 End Class

@@ -227,10 +227,10 @@ Public Class FileSet文件控制
         If ghname = "" Then Return "没有指定改后名称！"
         If ghxt改后系统 = "" Then Return "没有指定改后系统！"
         ' When system and name are unchanged and there is no current month, there is nothing to
-        ' change. With a month, the month must also be unchanged.
+        ' change. With a month, the month must also be unchanged or not given.
         If xitong = ghxt改后系统 And gqname改前名称 = ghname Then
             If _month = "" Then Return ""
-            If yue改后月 = _month Then Return ""
+            If yue改后月 = "" Or yue改后月 = _month Then Return ""
         End If
         ' A month cannot be added to files stored without a month.
         If _month = "" Then
@@ -239,7 +239,7 @@ Public Class FileSet文件控制
         End If
 
 
-        Dim str As String = "select xitong,name,shuoming,id from filesave where zhangtao='" & SqlText(_accountSet) & "' and lei='" & SqlText(_category) & "' and xitong='" & SqlText(xitong) & "' and name='" & SqlText(gqname改前名称) & "'"
+        Dim str As String = "select xitong,name,shuoming,id,yue from filesave where zhangtao='" & SqlText(_accountSet) & "' and lei='" & SqlText(_category) & "' and xitong='" & SqlText(xitong) & "' and name='" & SqlText(gqname改前名称) & "'"
         If nian <> "" Then str = str & " and nian='" & SqlText(nian) & "' "
         If _month <> "" Then str = str & " and yue='" & SqlText(_month) & "' "
         Dim da As New SqlDataAdapter(str, Conn)
@@ -259,7 +259,7 @@ Public Class FileSet文件控制
         End If
         Dim str2 As String = "select yue,xitong,name,shuoming,id from filesave where zhangtao='" & SqlText(_accountSet) & "' and lei='" & SqlText(_category) & "' and xitong='" & SqlText(ghxt改后系统) & "' and name='" & SqlText(ghname) & "'"
         If nian <> "" Then str2 = str2 & " and nian='" & SqlText(nian) & "' "
-        If _month <> "" Then If yue改后月 <> "" Then str2 = str2 & " and yue='" & SqlText(yue改后月) & "' "
+        If _month <> "" Then If yue改后月 <> "" Then str2 = str2 & " and yue='" & SqlText(yue改后月) & "' " Else str2 = str2 & " and yue='" & SqlText(_month) & "' "
         Dim dt2 As New DataTable
         dt2 = gllei.GetDataTable(str2)
         ' The rename is refused if the target system and name already exist, which keeps names
