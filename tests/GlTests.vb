@@ -201,4 +201,18 @@ Public Class GlSettingsTests
             IO.File.Delete(src)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub NewRecordCanBeUpdatedTwice()
+        Dim g As New gl.gl(False)
+        Dim sj As New gl.shuju数据控制
+        sj.Begin("yonghu", "Bid='u9'")
+        sj("zhangtao") = "001" : sj("Bid") = "u9" : sj("Nameid") = "甲"
+        sj.update()
+        sj("Nameid") = "乙"
+        sj.update()
+        Dim t = g.GetDataTable("select Nameid from yonghu where Bid='u9'")
+        Assert.Equal(1, t.Rows.Count)
+        Assert.Equal("乙", t.Rows(0)(0).ToString)
+    End Sub
 End Class

@@ -98,6 +98,12 @@ Public Class shuju数据控制
 
         If Rjl = False Then re.Tables("b").Rows.Add(brow) '记录不存在则添加
         dapter.Update(re, "b")
+        If Rjl = False Then '新加的记录再读回，带上库给的编号，再次更新时改的就是它
+            re.Tables.Clear()
+            dapter.Fill(re, "b")
+            Count = re.Tables("b").Rows.Count
+            If Count > 0 Then brow = re.Tables("b").Rows(0) : Rjl = True
+        End If
         Conn.Close()
     End Function
     Function SQLdel(ByVal text As String) As Integer
