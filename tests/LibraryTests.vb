@@ -8,6 +8,8 @@ Public Class TextSetTests
         Assert.Equal("bb", ts.QuShu("a,bb,c", 2))
         Assert.Equal("", ts.QuShu("a,bb,c", 4))
         Assert.Equal(0, ts.ZuShu(""))
+        Assert.Equal("a,b", ts.Del空格子("a,,b,"))
+        Assert.Equal("a", ts.Del空格子("a"))
     End Sub
 
     <Fact>

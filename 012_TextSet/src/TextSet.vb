@@ -1319,9 +1319,8 @@ End Function
         Dim re_text As String = ""
         Dim zushu, A As Integer
         zushu = Me.ZuShu(zhi)
-        ' Input without a comma returns "" even when non-empty. Otherwise empty fields are
-        ' dropped.
-        If zushu > 1 Then
+        ' Empty fields are dropped; a single non-empty field comes back as it is.
+        If zushu > 0 Then
             Dim newtext As String
             For A = 1 To zushu
                 newtext = QuShu(zhi, A)
