@@ -46,6 +46,40 @@ Public Class JiBenXinXiTests
         Assert.Equal("zt2", New JiBenXinXi.YongHu("001").HSZTbid("u2"))
     End Sub
 
+    ' The account-set right is read from the user's own row; an empty user has no entities.
+    <Fact>
+    Public Sub AccountSetRightIsReadFromTheUsersRow()
+        Dim sj As New gl.shuju数据控制
+        sj.Begin("yonghu", "Bid='u2'")
+        sj("zhangtao") = "001" : sj("Bid") = "u2" : sj("Nameid") = "u2" : sj("Quanxian") = "账套管理员权限设定<>账套管理员<>1"
+        sj.update()
+        Dim yh As New JiBenXinXi.YongHu("001")
+        Assert.True(yh.jiance检测账套级管理("", "报表", "u2"))
+        Assert.Equal("", yh.get用户可操作主体(""))
+    End Sub
+
+    ' The user picker picks, and a later cancel returns nothing.
+    <Fact>
+    Public Sub UserPickerCancelledReturnsNothing()
+        Dim picks As New Queue(Of String)({"admin", ""})
+        Dim t As New Timer With {.Interval = 300}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms
+                                   If TypeOf f Is JiBenXinXi.frm选择用户 Then
+                                       Dim p As String = picks.Dequeue()
+                                       If p <> "" Then CType(f, JiBenXinXi.frm选择用户).GYongHuBid = p
+                                       f.Close()
+                                       Exit For
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+        Dim yh As New JiBenXinXi.YongHu("001")
+        Assert.Equal("admin", yh.ShowYongHufrom("", "", "", True))
+        Assert.Null(yh.ShowYongHufrom("", "", "", True))
+        t.Stop()
+    End Sub
+
     <Fact>
     Public Sub ZhangTaoLeiListsSeedSetAndDate()
         Dim zt As New JiBenXinXi.ZhangTaoLei

@@ -19,7 +19,7 @@ Public Class YongHu
         Dim r As String = ""
         Dim Dtab As New DataTable
         Dtab = GetYongHutabfortext(YongHubid)
-        If Dtab.Rows.Count > 0 Then
+        If Dtab IsNot Nothing AndAlso Dtab.Rows.Count > 0 Then
             Dim qx As String
             qx = Dtab.Rows(0).Item("Quanxian").ToString
             bqxtext.GText = qx
@@ -441,6 +441,7 @@ Public Class YongHu
                 tRow = tylei.GetRowForBid(YhID)
                 If tRow Is Nothing = False Then
                     If tRow.Item("Quanxian").ToString <> "" Then
+                        If quanxian = "" Then bqxtext.GText = tRow.Item("Quanxian").ToString
                         bzhi = (bqxtext.SetOrGet属性("账套管理员权限设定", "账套管理员", True) = "1")
                         If bzhi = True Then
                             r = True
@@ -619,9 +620,9 @@ Public Class YongHu
     ''' <remarks></remarks>
     Public Function ShowYongHufrom(ByVal findText As String, Optional ByVal 显示的选项卡 As String = "", Optional ByVal 主体 As String = "", Optional ByVal sel多选 As Boolean = False) As Object
         If bfrm用户 Is Nothing = False Then
-        Else
-            bfrm用户 = New frm选择用户(findText, 显示的选项卡, 主体, sel多选)
+            bfrm用户.Dispose()
         End If
+        bfrm用户 = New frm选择用户(findText, 显示的选项卡, 主体, sel多选)
         bfrm用户.ShowDialog()
 
         If bfrm用户.GYongHuBid <> "" Then
