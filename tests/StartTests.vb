@@ -95,6 +95,39 @@ Public Class StartTests
         End Using
     End Sub
 
+    ' Form数据维护 in replace mode: a save that fails keeps the table's old rows.
+    <Fact>
+    Public Sub ReplaceThatFailsKeepsTheOldRows()
+        Using db As New SqlStandIn()
+            gl.Module1.Conn.Close()
+            gl.Module1.Conn.ConnectionString = db.ConnectionString
+            Dim lei As New gl.gl(False)
+            lei.SQLdel("create table T1 (id bigint identity(1,1) not null primary key, a nvarchar(10) not null, b nvarchar(10) null)")
+            lei.SQLdel("insert into T1 (a, b) values ('old', 'x')")
+            Dim t As New Timer With {.Interval = 200}
+            AddHandler t.Tick, Sub()
+                                   For Each m As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                       If m.GetType().Name = "MessageBoxForm" Then m.DialogResult = DialogResult.Yes
+                                   Next
+                               End Sub
+            t.Start()
+            Dim f As New 集团协同管控.Form数据维护
+            f.Show()
+            Dim c = Function(n As String) f.Controls.Find(n, True)(0)
+            c("TextBox2").Text = "T1"
+            CType(c("Button3"), Button).PerformClick()
+            ' Only b is mapped: the new rows leave the required column a empty.
+            CType(c("Grid2"), FlexCell.Grid).Cell(3, 3).Text = "b"
+            c("TextBox3").Text = "T1"
+            CType(c("RadioButton2"), RadioButton).Checked = True
+            CType(c("Button4"), Button).PerformClick()
+            t.Dispose()
+            f.Dispose()
+            Assert.Equal("old", lei.GetDataTable("select a from T1").Rows(0)(0))
+            gl.Module1.Conn.Close()
+        End Using
+    End Sub
+
     <Fact>
     Public Sub LicenceCheckGivesTheFreeLevelForAMissingOrWrongRegistration()
         Dim zhuce = GetType(集团协同管控.START).Assembly.GetType("集团协同管控.zhuce注册代码")

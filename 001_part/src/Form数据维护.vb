@@ -111,15 +111,6 @@ Public Class Form数据维护
                 dd.Rows.Add(row)
             End If
         Next
-        Try
-            If RadioButton2.Checked = True Then
-                If TextBox4.Text = "" Then gllei.SQLdel("delete " & TextBox3.Text) Else gllei.SQLdel("delete " & TextBox3.Text & " where " & TextBox4.Text)
-            End If
-        Catch ex As Exception
-            MsgBox("执行删除表内容时出错", 48, "出错")
-            Exit Sub
-        End Try
-
         Dim da As New SqlDataAdapter("select top 1 * from  " & TextBox3.Text, Conn)
         Dim myda As New SqlCommandBuilder(da)
         Dim dtu As New DataTable
@@ -140,12 +131,29 @@ Public Class Form数据维护
             dtu.Rows.Add(row)
         Next
         If Conn.State = ConnectionState.Closed Then Conn.Open()
+        ' Replace mode deletes the old rows in the same transaction that saves the new ones, so a
+        ' failed save keeps them.
+        Dim sw As New SqlCommand("begin transaction", Conn)
+        sw.ExecuteNonQuery()
+        Try
+            If RadioButton2.Checked = True Then
+                If TextBox4.Text = "" Then sw.CommandText = "delete " & TextBox3.Text Else sw.CommandText = "delete " & TextBox3.Text & " where " & TextBox4.Text
+                sw.ExecuteNonQuery()
+            End If
+        Catch ex As Exception
+            sw.CommandText = "rollback transaction" : sw.ExecuteNonQuery() : Conn.Close()
+            MsgBox("执行删除表内容时出错", 48, "出错")
+            Exit Sub
+        End Try
         Try
             da.Update(dtu)
+            sw.CommandText = "commit transaction"
         Catch ex As Exception
+            sw.CommandText = "rollback transaction"
             MsgBox(Err.Description, 48, "出错")
             Exit Sub
         Finally
+            sw.ExecuteNonQuery()
             Conn.Close()
         End Try
         MsgBox("保存成功！共保存数据" & Btab.Rows.Count.ToString & "条。", vbOKOnly, "提示")
