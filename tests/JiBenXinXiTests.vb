@@ -331,5 +331,17 @@ Public Class JiBenXinXiTests
         Assert.Equal("00001", g.Cell(1, 2).Text)
         gz.UPOpen上张下张("b1", JiBenXinXi.Cla模板规则设定.Edit显示方式.可改, JiBenXinXi.Cla模板规则设定.sx上下.down)
         Assert.Equal("b2", gz.bBid当前)
+        ' A rule on another table, with a special condition on its account-set column.
+        For Each q In {"insert into datatab (tabName, shuxing, zhi) values ('单位', '表名', 'ztdanwei'), ('单位', 'Bid名称', 'bid'), ('单位', '特别数据列', 'Zhangtao')",
+                "insert into Guize_Key (guizename, Bid, name, texing, shuxing) values ('单位', 'k5', '分组', '文本', '保存的数据库列&*5#zhi1;;%#保存时的取值&*5#tag'), ('单位', 'k6', '编号', '编号', '保存的数据库列&*5#bh;;%#规则关键字&*5#zhi1')",
+                "insert into MoBanDuiYing (bid, Bianhao, filename, guizi) values ('m2', '02', '单位', '单位')",
+                "insert into ztdanwei (Zhangtao, bid, zhi1, bh) values ('001', 'x1', 'g', '00001')"}
+            gllei.SQLdel(q)
+        Next
+        g.Cell(1, 1).Tag = "k5" : g.Cell(1, 2).Tag = "k6"
+        gz = New JiBenXinXi.Cla模板规则设定(g, "m2")
+        gz.SetGeShi()
+        g.Cell(1, 1).Tag = "g"
+        Assert.Equal("00002", gz.BianHao计算编号且执行("k6"))
     End Sub
 End Class

@@ -92,7 +92,7 @@ Public Class Cla模板规则设定
 
         If SaveGuiZe.Col(TongYong.TongYongData.sx属性.特殊条件) <> "" Then
             Dim fz As New SelectGet("", "")
-            SaveGuiZe.Col(TongYong.TongYongData.sx属性.Where) = fz.TeBieWhere特别列分析(SaveGuiZe.Col(TongYong.TongYongData.sx属性.特殊条件), SaveGuiZe.Col(TongYong.TongYongData.sx属性.Where), zx特别条件, "FeiYongKongzhi_JiHuaAndShiyong")
+            SaveGuiZe.Col(TongYong.TongYongData.sx属性.Where) = fz.TeBieWhere特别列分析(SaveGuiZe.Col(TongYong.TongYongData.sx属性.特殊条件), SaveGuiZe.Col(TongYong.TongYongData.sx属性.Where), zx特别条件, SaveGuiZe.Col(TongYong.TongYongData.sx属性.Table))
             BsaveSQL = SaveGuiZe.Col(TongYong.TongYongData.sx属性.Where)
 
         End If
