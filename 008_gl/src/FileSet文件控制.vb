@@ -259,7 +259,7 @@ Public Class FileSet文件控制
         End If
         Dim str2 As String = "select yue,xitong,name,shuoming,id from filesave where zhangtao='" & SqlText(_accountSet) & "' and lei='" & SqlText(_category) & "' and xitong='" & SqlText(ghxt改后系统) & "' and name='" & SqlText(ghname) & "'"
         If nian <> "" Then str2 = str2 & " and nian='" & SqlText(nian) & "' "
-        If _month <> "" Then If yue改后月 <> "" Then str2 = str2 & " and yue='" & SqlText(yue改后月) & "' " Else str2 = str2 & " and yue='" & SqlText(_month) & "' "
+        If _month <> "" Then str2 = str2 & " and yue='" & SqlText(IIf(yue改后月 <> "", yue改后月, _month)) & "' "
         Dim dt2 As New DataTable
         dt2 = gllei.GetDataTable(str2)
         ' The rename is refused if the target system and name already exist, which keeps names
