@@ -35,12 +35,17 @@ Public Class JiBenXinXiTests
         Assert.NotEqual("", yh.YangZheng验证("admin", ""))
     End Sub
 
-    <Fact>
-    Public Sub UserEntityChoiceIsReadAtNextLogin()
+    ' User u2 of set 001, with one more column set.
+    Private Sub AddU2(col As String, value As String)
         Dim sj As New gl.shuju数据控制
         sj.Begin("yonghu", "Bid='u2'")
-        sj("zhangtao") = "001" : sj("Bid") = "u2" : sj("Nameid") = "u2" : sj("zhuti") = "zt1"
+        sj("zhangtao") = "001" : sj("Bid") = "u2" : sj("Nameid") = "u2" : sj(col) = value
         sj.update()
+    End Sub
+
+    <Fact>
+    Public Sub UserEntityChoiceIsReadAtNextLogin()
+        AddU2("zhuti", "zt1")
         Dim yh As New JiBenXinXi.YongHu("001")
         yh.HSZTbid("u2") = "zt2"
         Assert.Equal("zt2", New JiBenXinXi.YongHu("001").HSZTbid("u2"))
@@ -49,10 +54,7 @@ Public Class JiBenXinXiTests
     ' The account-set right is read from the user's own row; an empty user has no entities.
     <Fact>
     Public Sub AccountSetRightIsReadFromTheUsersRow()
-        Dim sj As New gl.shuju数据控制
-        sj.Begin("yonghu", "Bid='u2'")
-        sj("zhangtao") = "001" : sj("Bid") = "u2" : sj("Nameid") = "u2" : sj("Quanxian") = "账套管理员权限设定<>账套管理员<>1"
-        sj.update()
+        AddU2("Quanxian", "账套管理员权限设定<>账套管理员<>1")
         Dim yh As New JiBenXinXi.YongHu("001")
         Assert.True(yh.jiance检测账套级管理("", "报表", "u2"))
         Assert.Equal("", yh.get用户可操作主体(""))
