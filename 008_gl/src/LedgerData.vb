@@ -1249,6 +1249,7 @@ ErrorHandler:
         Dim newtab, tab1 As New DataTable, NewTab2 As DataTable
         Dim nu As New DataColumn("yuanshipaiXuss", Type.GetType("System.Double"))
         tab1 = ToDataTabDesc(btab1, bh1, "ASC")
+        btab2 = btab2.Copy
         btab2.Columns.Add(nu)
         Dim j As Integer
         If btab2.Rows.Count > 0 Then
