@@ -76,7 +76,7 @@ Public Class GlTableTests
         Assert.Equal(2, t.Rows.Count)
         Assert.Equal("03", t.Rows(1)("bh"))
         ' The unsorted right join keeps the right table's order and can be called again with the same table.
-        je = Tab("bh,jine", "System.String,System.Double", {"03", 7.0}, {"01", 5.0})
+        je = Tab("bh,jine", "System.String,System.Double", {"03", 7.0}, {"019", 6.0}, {"01", 5.0})
         t = g.Get无排序右联接(kemu, "bh", "name", je, "bh", "jine")
         t = g.Get无排序右联接(kemu, "bh", "name", je, "bh", "jine")
         Assert.Equal("应收", t.Rows(0)("name"))

@@ -1362,7 +1362,7 @@ ErrorHandler:
                     End If
 
                     Exit For
-                Else
+                ElseIf String.Compare(btab1.Rows(inn).Item(bh1).ToString, newtab.Rows(j).Item(bh2).ToString, True) < 0 Then
                     If j > 0 Then
                         If Youtab右表重复 = True Then
                             If SrepeatBH.ToLower <> newtab.Rows(j - 1).Item(bh2).ToString.ToLower Then
